@@ -1,0 +1,3 @@
+Partial Module DMXfaceLIB
+
+End Module

@@ -1,0 +1,55 @@
+Partial Class FrmDMXFACE
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents dCG As System.Windows.Forms.RadioButton
+    Friend WithEvents gpCHANNELGROUP As System.Windows.Forms.GroupBox
+    Friend WithEvents tmrABFRAGEN As System.Windows.Forms.Timer
+    Friend WithEvents dCHBUTT As Button
+    Friend WithEvents mnuTEST As MenuStrip
+    Friend WithEvents mnuCOM As ToolStripMenuItem
+    Friend WithEvents lbCONNECTION As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents mnuLoadSetup As ToolStripMenuItem
+    Friend WithEvents mnuSaveSetup As ToolStripMenuItem
+    Friend WithEvents ODLG As OpenFileDialog
+    Friend WithEvents SDLG As SaveFileDialog
+    Friend WithEvents lbCURRINPORT As Label
+    Friend WithEvents mnuINPORTTrigger As ToolStripMenuItem
+    Friend WithEvents dlbOUT As Label
+    Friend WithEvents cmdRELEASE As Button
+    Friend WithEvents cmdALLOFF As Button
+    Friend WithEvents cmdSAVEchanges As Button
+    Friend WithEvents cmdTEXT As Button
+    Friend WithEvents cmdBLOCKNEXT As Button
+    Friend WithEvents tmrBLINKEN As Timer
+    Friend WithEvents mnuDATE_TIME As ToolStripMenuItem
+    Friend WithEvents mnuDMXfaceSETTINGS As ToolStripMenuItem
+    Friend WithEvents cmdDMXreadMODE As Button
+    Friend WithEvents mnuEditProgramms As ToolStripMenuItem
+    Friend WithEvents mnuClearEntireMemory As ToolStripMenuItem
+    Friend WithEvents cmdSHOWANALOG As Button
+    Friend WithEvents lbDMX_OUT As Label
+    Friend WithEvents mnuReadStatusRegister As ToolStripMenuItem
+    Friend WithEvents cmdSZlink As Button
+    Friend WithEvents pnlBUTTON As Panel
+    Friend WithEvents mnuIRSequence As ToolStripMenuItem
+    Friend WithEvents lbTIMERBOX As Label
+    Friend WithEvents dcmdTMR As Button
+    Friend WithEvents dcmdOUT As Button
+    Friend WithEvents dcmdIN1 As Button
+    Friend WithEvents lbOUTPORT As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents pnlTIMER As Panel
+    Friend WithEvents cmdCHASEclear As Button
+    Friend WithEvents chkTIMERaudio As CheckBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents dcmdSOUT As Button
+    Friend WithEvents gpPROGRAM As GroupBox
+    Friend WithEvents dPNL As Panel
+    Friend WithEvents dCHANNEL As Label
+    Friend WithEvents dVAL As Label
+    Friend WithEvents dCHANNEL2 As Label
+    Friend WithEvents txtINFO As Label
+End Class

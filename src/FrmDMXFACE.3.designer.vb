@@ -1,0 +1,49 @@
+Partial Class FrmDMXFACE
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdSHOWtimers As System.Windows.Forms.Button
+    Friend WithEvents cmdLOOPerror As System.Windows.Forms.Button
+    Friend WithEvents lbSEQ As System.Windows.Forms.Label
+    Friend WithEvents lbCURROUTPORT As System.Windows.Forms.Label
+    Friend WithEvents mnuShowPropertys As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dcmdTMRi As System.Windows.Forms.Button
+    Friend WithEvents cmdBUSINPORTanzeige As System.Windows.Forms.Button
+    Friend WithEvents cmbSEQUENCE As System.Windows.Forms.ComboBox
+    Friend WithEvents ResetWindowLocationsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtFADEtime As System.Windows.Forms.TextBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents cmdF25 As System.Windows.Forms.Button
+    Friend WithEvents cmdF20 As System.Windows.Forms.Button
+    Friend WithEvents cmdF05 As System.Windows.Forms.Button
+    Friend WithEvents cmdF15 As System.Windows.Forms.Button
+    Friend WithEvents cmdF10 As System.Windows.Forms.Button
+    Friend WithEvents txtTIMERtime As System.Windows.Forms.TextBox
+    Friend WithEvents cmdBLINDMODE As System.Windows.Forms.Button
+    Friend WithEvents chkALLOFFport As System.Windows.Forms.CheckBox
+    Friend WithEvents chkALLOFFdmx As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTIMERimmediate As System.Windows.Forms.CheckBox
+    Friend WithEvents lstTIMERcalls As System.Windows.Forms.ListBox
+    Friend WithEvents txtTIMERruns As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents chkTIMERoverride As System.Windows.Forms.CheckBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuTIMELINE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDMXtools As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MyCONTROLConfigurationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDMXinCAPTURE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrSHOWfaders As System.Windows.Forms.Timer
+    Friend WithEvents mnuDMXpatch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimerRefresh As System.Windows.Forms.Timer
+    Friend WithEvents mnuPortnamesAndText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdADDszeneMODE As System.Windows.Forms.Button
+    Friend WithEvents cmdtoZERO As System.Windows.Forms.Button
+    Friend WithEvents mnuBASICsetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMEMORY As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNETWORKsetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdDMXgroup3 As System.Windows.Forms.Button
+    Friend WithEvents cmdDMXgroup2 As System.Windows.Forms.Button
+    Friend WithEvents cmdDMXgroup1 As System.Windows.Forms.Button
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuPASSWORT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLCDpages As System.Windows.Forms.ToolStripMenuItem
+End Class

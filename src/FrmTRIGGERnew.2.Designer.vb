@@ -1,0 +1,54 @@
+Partial Class FrmTRIGGERnew
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdSAVEall As System.Windows.Forms.Button
+    Friend WithEvents cmdRELOAD As System.Windows.Forms.Button
+    Friend WithEvents pnlINPORT As System.Windows.Forms.GroupBox
+    Friend WithEvents lbTITEL As System.Windows.Forms.Label
+    Friend WithEvents rbMODEwaitANDrepeat As System.Windows.Forms.RadioButton
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents rbMODErepeat As System.Windows.Forms.RadioButton
+    Friend WithEvents rbMODErelease As System.Windows.Forms.RadioButton
+    Friend WithEvents rbMODEnormal As System.Windows.Forms.RadioButton
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtINPORTtime As System.Windows.Forms.TextBox
+    Friend WithEvents cmdCLEARinport As System.Windows.Forms.Button
+    Friend WithEvents lbHOLD As System.Windows.Forms.Label
+    Friend WithEvents pnlINFRARED As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdIRlearn As System.Windows.Forms.Button
+    Friend WithEvents cmdIRclear As System.Windows.Forms.Button
+    Friend WithEvents pnlRTC As System.Windows.Forms.GroupBox
+    Friend WithEvents txtTIME As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtDATE As System.Windows.Forms.TextBox
+    Friend WithEvents cmdRTCclear As System.Windows.Forms.Button
+    Friend WithEvents chkSO As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSA As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFR As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDO As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMI As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDI As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMO As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdCLEARall As System.Windows.Forms.Button
+    Friend WithEvents pnlMIDI As System.Windows.Forms.GroupBox
+    Friend WithEvents cmbMIDIvalueA As System.Windows.Forms.ComboBox
+    Friend WithEvents lbMIDIvalueA As System.Windows.Forms.Label
+    Friend WithEvents cmbMIDIchannel As System.Windows.Forms.ComboBox
+    Friend WithEvents cmdMIDIlastRECEIVED As System.Windows.Forms.Button
+    Friend WithEvents cmbMIDIaktion As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents cmdMIDIclear As System.Windows.Forms.Button
+    Friend WithEvents pnlRS232 As System.Windows.Forms.GroupBox
+    Friend WithEvents dtxtRS232 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdRS232INPUTbySTRING As System.Windows.Forms.Button
+    Friend WithEvents dlbRS232byte As System.Windows.Forms.Label
+    Friend WithEvents cmdRS232lastRECEIVED As System.Windows.Forms.Button
+    Friend WithEvents cmdRS232CLEAR As System.Windows.Forms.Button
+    Friend WithEvents pnlDALI As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdDALIlastRX As System.Windows.Forms.Button
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents cmdDALIclear As System.Windows.Forms.Button
+End Class
