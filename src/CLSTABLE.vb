@@ -55,7 +55,7 @@ Public Class ClsTABLE 'uses 128 Bytes
             USED = True
             ' High byte first, e.g. Chr(1) & Chr(44) gives 300.
             WERT = (Asc(txtDATEN.Chars(0)) * 256) + Asc(txtDATEN.Chars(1))
-            TEXT = VelvaLinLIB.MidReplace0(txtDATEN, 2, 8, False)
+            TEXT = DMXfaceLIB.MidReplace0(txtDATEN, 2, 8, False)
         End Sub
         Public Function READtoSTRING() As String
             ' Gives exactly 10 chars only while TEXT has at most 8 chars, since PadRight never
@@ -102,11 +102,11 @@ Public Class ClsTABLE 'uses 128 Bytes
             Exit Sub
         End If
 
-        TEXT = VelvaLinLIB.MidReplace0(TBLdata, POS_NAME, 20, False)
+        TEXT = DMXfaceLIB.MidReplace0(TBLdata, POS_NAME, 20, False)
         KOMMAS = Asc(TBLdata.Chars(POS_KOMMA))
-        UNIT = VelvaLinLIB.MidReplace0(TBLdata, POS_UNIT, 8, False)
-        lowRESPONSE = VelvaLinLIB.MidReplace0(TBLdata, POS_LOW, 8, False)
-        highRESPONSE = VelvaLinLIB.MidReplace0(TBLdata, POS_HIGH, 8, False)
+        UNIT = DMXfaceLIB.MidReplace0(TBLdata, POS_UNIT, 8, False)
+        lowRESPONSE = DMXfaceLIB.MidReplace0(TBLdata, POS_LOW, 8, False)
+        highRESPONSE = DMXfaceLIB.MidReplace0(TBLdata, POS_HIGH, 8, False)
         ' Takes the 32 object bytes, two per slot.
         Dim CHANNELS() As Byte = System.Text.Encoding.Default.GetBytes(TBLdata.ToCharArray, POS_OBJECTS, 32)
         ChannelsToObject(CHANNELS)
@@ -183,7 +183,7 @@ Public Class ClsTABLE 'uses 128 Bytes
                         OBJ_ADDED(cntr) = 8192 + CHANNELS(NrPos + 1) + 509
                     Case Asc("I")
                         ' The port number in letter form counts from 1.
-                        OBJ_ADDED(cntr) = VelvaLinLIB.PortOldToObject(CHANNELS(NrPos + 1) - 1S, True)
+                        OBJ_ADDED(cntr) = DMXfaceLIB.PortOldToObject(CHANNELS(NrPos + 1) - 1S, True)
                     Case Else
                         Dim kkk As Integer = CHANNELS(NrPos)
                         kkk = (kkk << 8) + CHANNELS(NrPos + 1)
@@ -205,9 +205,9 @@ Public Class ClsTABLE 'uses 128 Bytes
     Private Function ObjectsToOldString() As String
         Dim retSTR As String = ""
         For cntr As Integer = 0 To 15
-            Select Case VelvaLinLIB.TYPEofOBJECT(OBJ_ADDED(cntr), 0)
+            Select Case DMXfaceLIB.TYPEofOBJECT(OBJ_ADDED(cntr), 0)
                 Case ObjectNr.INPORT_AD, ObjectNr.BUSPORT_AD
-                    retSTR &= "I" & Chr(VelvaLinLIB.ObjectToPortOld(OBJ_ADDED(cntr)) + 1)
+                    retSTR &= "I" & Chr(DMXfaceLIB.ObjectToPortOld(OBJ_ADDED(cntr)) + 1)
                 Case ObjectNr.DMXOUT
                     Dim kkk As UShort = OBJ_ADDED(cntr) - 8192UI
                     ' kkk counts DMX outputs from 1. Object 8500 gives 309, which is written as

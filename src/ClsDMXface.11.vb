@@ -1,5 +1,5 @@
 Imports System.IO.Ports
-Imports DMXface.COMM_CHANNEL
+Imports VelvaLin.COMM_CHANNEL
 Imports System.Threading
 
 

@@ -1,5 +1,5 @@
 Imports System.Text
-Imports DMXface.COMM_ERRORS
+Imports VelvaLin.COMM_ERRORS
 
 
 Partial Public Class ClsDMXface

@@ -1,7 +1,5 @@
 Option Explicit On
 Partial Public Class ClsDMXface
-    Public Property MyCOMM As COMM_CHANNEL
-    Public Property MyBUSADDRESS As Integer
 
 #Region "DMXOUT"
     Public Function SAVE_DMXOUT_TEXTS() As COMM_ERRORS

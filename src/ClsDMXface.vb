@@ -46,7 +46,6 @@ Partial Public Class ClsDMXface
 
     Public TEXTPAGE_LAST_USED As Integer = 255
 
-    Public Const TEXTPAGE_HIGHEST_NUMBER As Integer = 447
     Public TRIGGER() As ClsTRIGGER
     Public SEQUENCE() As ClsSEQUENZ
     Public PROGRAM() As ClsPROGRAM

@@ -159,11 +159,11 @@ Public Class ClsDMXlibrary
             If SAVEszenes Then
                 Dim SXnot As Boolean = False
 
-                FS.WriteLine("CHN:" & VelvaLin.DMX_LIMIT_SCENE.ToString)
-                For i = 0 To VelvaLin.SCENE.Count - 1
+                FS.WriteLine("CHN:" & DMXFACEconsole.DMXface.DMX_LIMIT_SCENE.ToString)
+                For i = 0 To DMXFACEconsole.DMXface.SCENE.Count - 1
                     SXnot = True
                     ' Scenes with empty text are not saved.
-                    If VelvaLin.SCENE(i).TEXT = "" Then
+                    If DMXFACEconsole.DMXface.SCENE(i).TEXT = "" Then
                         SXnot = False
                     End If
                     ' Scenes are protected in blocks by scene group: indices 0 to 59 belong to
@@ -188,12 +188,12 @@ Public Class ClsDMXlibrary
                     End If
                     If SXnot Then
                         'check if protected end
-                        VelvaLin.LOAD_SCENE(VelvaLin.SCENE(i), False)
-                        Dim SAVEstring As String = VelvaLin.CreateFILEstringfromSCENEold(i, False)
+                        DMXFACEconsole.DMXface.LOAD_SCENE(DMXFACEconsole.DMXface.SCENE(i), False)
+                        Dim SAVEstring As String = DMXFACEconsole.DMXface.CreateFILEstringfromSCENEold(i, False)
                         FS.WriteLine(SAVEstring)
                         ' LOADfromFILE takes the scene name from character 8 on, so the length of
                         ' this prefix must stay in step with it.
-                        FS.WriteLine("TXT" & INTtoHEX16(i + 256) & ":" & VelvaLin.SCENE(i).TEXT)
+                        FS.WriteLine("TXT" & INTtoHEX16(i + 256) & ":" & DMXFACEconsole.DMXface.SCENE(i).TEXT)
                     End If
 
                 Next
@@ -327,7 +327,7 @@ scanTXTLINES:
                     ' A scene is only built once a CHN line has set the channel count, so CHN must
                     ' come before the scene lines.
                     If maxDMX > 0 Then
-                        VelvaLin.CreateSZENEfromFILEstringOld(RDline, maxDMX, SZNR, 5.2F)
+                        DMXFACEconsole.DMXface.CreateSZENEfromFILEstringOld(RDline, maxDMX, SZNR, 5.2F)
                     End If
                     ' The line after a scene line should be its TXT name line. If it is not, the
                     ' jump rescans it as an ordinary line so it is not dropped. At end of stream

@@ -1,5 +1,5 @@
-Imports DMXface.DMXfaceLIB
-Imports DMXface.DMXFACEconsole
+Imports VelvaLin.DMXfaceLIB
+Imports VelvaLin.DMXFACEconsole
 
 ''' <summary>
 ''' Holds one ClsLCDpage per controller page and converts a page to and from the transfer format,

@@ -78,8 +78,8 @@ Public Class ClsTIMELINE
         For IDX = STARTINDEX To ENDINDEX
             ' The time is written high byte first, followed by one call code for each object.
             retSTR &= Chr(ENTRY(IDX).EVENT_TIME >> 8) & Chr(ENTRY(IDX).EVENT_TIME And 255)
-            retSTR &= Chr(VelvaLinLIB.OBJECTtoCALLold(ENTRY(IDX).CALL_OBJECTS0, 0))
-            retSTR &= Chr(VelvaLinLIB.OBJECTtoCALLold(ENTRY(IDX).CALL_OBJECTS1, 0))
+            retSTR &= Chr(DMXfaceLIB.OBJECTtoCALLold(ENTRY(IDX).CALL_OBJECTS0, 0))
+            retSTR &= Chr(DMXfaceLIB.OBJECTtoCALLold(ENTRY(IDX).CALL_OBJECTS1, 0))
         Next
         Return retSTR
     End Function
@@ -93,8 +93,8 @@ Public Class ClsTIMELINE
         ' past the end of INDATA keep their previous contents.
         While cntr + 3 < INDATA.Length AndAlso ENT < ENTRY.Length
             ENTRY(ENT).EVENT_TIME = (Asc(INDATA.Chars(cntr)) * 256) + Asc(INDATA.Chars(cntr + 1))
-            ENTRY(ENT).CALL_OBJECTS0 = VelvaLinLIB.CallOldToObject(Asc(INDATA.Chars(cntr + 2)), ObjectNr.NOTHNG)
-            ENTRY(ENT).CALL_OBJECTS1 = VelvaLinLIB.CallOldToObject(Asc(INDATA.Chars(cntr + 3)), ObjectNr.NOTHNG)
+            ENTRY(ENT).CALL_OBJECTS0 = DMXfaceLIB.CallOldToObject(Asc(INDATA.Chars(cntr + 2)), ObjectNr.NOTHNG)
+            ENTRY(ENT).CALL_OBJECTS1 = DMXfaceLIB.CallOldToObject(Asc(INDATA.Chars(cntr + 3)), ObjectNr.NOTHNG)
             cntr += 4
             ENT += 1
         End While

@@ -10,11 +10,11 @@ Partial Public Class FrmDMXFACE
     ''' Only in offline mode is the simulated inport set back to False on mouse-up.
     ''' </summary>
     Private Sub CmdIN1_MouseUP(ByVal sender As Object, ByVal e As System.EventArgs) Handles dcmdIN1.MouseUp
-        If VelvaLin.OfflineMode Then
+        If DMXFACEconsole.DMXface.OfflineMode Then
             Try
                 ' sender is late-bound. Any failure is swallowed, so the click then does nothing.
                 Dim number As Integer = ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
-                VelvaLin.OFFLINE.IO_INPORT_SET(number, False)
+                DMXFACEconsole.DMXface.OFFLINE.IO_INPORT_SET(number, False)
             Catch
             End Try
         End If
@@ -60,18 +60,18 @@ Partial Public Class FrmDMXFACE
             INSERTtext(nummer + 36864)
         Else
             Dim i As Integer
-            If VelvaLin.Version <= 5.02F Then
-                VelvaLin.currentSCENE.TIMERnumber = nummer
+            If DMXFACEconsole.DMXface.Version <= 5.02F Then
+                DMXFACEconsole.DMXface.currentSCENE.TIMERnumber = nummer
                 If cmdTMRi(nummer).BackColor = pnlTIMER.BackColor Then
                     cmdTMRi(nummer).BackColor = COL_ON
-                    VelvaLin.currentSCENE.TIMERaction = 1 'on
+                    DMXFACEconsole.DMXface.currentSCENE.TIMERaction = 1 'on
                 ElseIf cmdTMRi(nummer).BackColor = COL_ON Then
                     cmdTMRi(nummer).BackColor = COL_OFF
-                    VelvaLin.currentSCENE.TIMERaction = 2 'off
+                    DMXFACEconsole.DMXface.currentSCENE.TIMERaction = 2 'off
                 Else
                     cmdTMRi(nummer).BackColor = pnlTIMER.BackColor
-                    VelvaLin.currentSCENE.TIMERaction = 0
-                    VelvaLin.currentSCENE.TIMERnumber = 0
+                    DMXFACEconsole.DMXface.currentSCENE.TIMERaction = 0
+                    DMXFACEconsole.DMXface.currentSCENE.TIMERnumber = 0
                 End If
                 For i = 0 To 7
                     If i <> nummer Then cmdTMRi(i).BackColor = pnlTIMER.BackColor
@@ -88,7 +88,7 @@ Partial Public Class FrmDMXFACE
                 End If
                 Select Case BF
                     Case 0
-                        If VelvaLin.currentSCENE.TIMERaction > 0 Then
+                        If DMXFACEconsole.DMXface.currentSCENE.TIMERaction > 0 Then
                             cmdTMRi(nummer).BackColor = COL_OFF
                         Else
                             cmdTMRi(nummer).BackColor = COL_ON
@@ -98,24 +98,24 @@ Partial Public Class FrmDMXFACE
                     Case 2
                         cmdTMRi(nummer).BackColor = pnlTIMER.BackColor
                 End Select
-                VelvaLin.currentSCENE.TIMERaction = 0
-                VelvaLin.currentSCENE.TIMERnumber = 0
+                DMXFACEconsole.DMXface.currentSCENE.TIMERaction = 0
+                DMXFACEconsole.DMXface.currentSCENE.TIMERnumber = 0
                 ' The masks are rebuilt from the button colours. Bit i of TIMERnumber means timer
                 ' i is used, and bit i of TIMERaction means it switches on. Example: timer 0 on
                 ' and timer 2 off gives TIMERnumber 5 and TIMERaction 1.
                 For i = 0 To 7
                     If cmdTMRi(i).BackColor = COL_ON Then
-                        VelvaLin.currentSCENE.TIMERaction = VelvaLin.currentSCENE.TIMERaction Or 2 ^ i
-                        VelvaLin.currentSCENE.TIMERnumber = VelvaLin.currentSCENE.TIMERnumber Or 2 ^ i
+                        DMXFACEconsole.DMXface.currentSCENE.TIMERaction = DMXFACEconsole.DMXface.currentSCENE.TIMERaction Or 2 ^ i
+                        DMXFACEconsole.DMXface.currentSCENE.TIMERnumber = DMXFACEconsole.DMXface.currentSCENE.TIMERnumber Or 2 ^ i
                     ElseIf cmdTMRi(i).BackColor = COL_OFF Then
-                        VelvaLin.currentSCENE.TIMERnumber = VelvaLin.currentSCENE.TIMERnumber Or 2 ^ i
+                        DMXFACEconsole.DMXface.currentSCENE.TIMERnumber = DMXFACEconsole.DMXface.currentSCENE.TIMERnumber Or 2 ^ i
                     End If
                 Next
                 ' The buttons are repainted from the masks, so the colours always match what was
                 ' stored.
                 For i = 0 To 7
-                    If VelvaLin.currentSCENE.TIMERnumber And 2 ^ i Then
-                        If VelvaLin.currentSCENE.TIMERaction And 2 ^ i Then
+                    If DMXFACEconsole.DMXface.currentSCENE.TIMERnumber And 2 ^ i Then
+                        If DMXFACEconsole.DMXface.currentSCENE.TIMERaction And 2 ^ i Then
                             cmdTMRi(i).BackColor = COL_ON
                         Else
                             cmdTMRi(i).BackColor = COL_OFF
@@ -129,12 +129,12 @@ Partial Public Class FrmDMXFACE
     End Sub
     Private Sub ShowTIMERbuttons()
         Dim i As Integer
-        If VelvaLin.Version < 5.03F Then
+        If DMXFACEconsole.DMXface.Version < 5.03F Then
             For i = 0 To 7
-                If i = VelvaLin.currentSCENE.TIMERnumber Then
-                    If VelvaLin.currentSCENE.TIMERaction = 1 Then        'on
+                If i = DMXFACEconsole.DMXface.currentSCENE.TIMERnumber Then
+                    If DMXFACEconsole.DMXface.currentSCENE.TIMERaction = 1 Then        'on
                         cmdTMRi(i).BackColor = COL_ON
-                    ElseIf VelvaLin.currentSCENE.TIMERaction = 2 Then    'off
+                    ElseIf DMXFACEconsole.DMXface.currentSCENE.TIMERaction = 2 Then    'off
                         cmdTMRi(i).BackColor = COL_OFF
                     Else                                                'none
                         cmdTMRi(i).BackColor = pnlTIMER.BackColor
@@ -148,8 +148,8 @@ Partial Public Class FrmDMXFACE
             ' writes.
             Dim BF As Integer = 1
             For i = 0 To 7
-                If BF And VelvaLin.currentSCENE.TIMERnumber Then
-                    If BF And VelvaLin.currentSCENE.TIMERaction Then
+                If BF And DMXFACEconsole.DMXface.currentSCENE.TIMERnumber Then
+                    If BF And DMXFACEconsole.DMXface.currentSCENE.TIMERaction Then
                         cmdTMRi(i).BackColor = COL_ON
                     Else
                         cmdTMRi(i).BackColor = COL_OFF
@@ -235,10 +235,10 @@ Partial Public Class FrmDMXFACE
         End If
     End Sub
     Private Sub TxtFADEtime_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFADEtime.Leave
-        VelvaLin.GetFade10telByString(txtFADEtime.Text, VelvaLin.currentSCENE.FADEtime)
+        DMXFACEconsole.DMXface.GetFade10telByString(txtFADEtime.Text, DMXFACEconsole.DMXface.currentSCENE.FADEtime)
         ' The box is rewritten from the stored FADEtime, so it shows the value actually kept
         ' rather than what was typed.
-        txtFADEtime.Text = VelvaLin.GetFadeStringFrom10tel(VelvaLin.currentSCENE.FADEtime)
+        txtFADEtime.Text = DMXFACEconsole.DMXface.GetFadeStringFrom10tel(DMXFACEconsole.DMXface.currentSCENE.FADEtime)
     End Sub
 #End Region
 #Region "BLINDmode"
@@ -253,10 +253,10 @@ Partial Public Class FrmDMXFACE
 #Region "MENU"
 #Region "sceneCONSOLE view / TEXT"
     Private Sub MENÜ_OVERVIEW_AND_TEXT(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPortnamesAndText.Click
-        If Not VelvaLin.OfflineMode Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
             ' Offline mode always passes. Online needs loaded scenes and an open channel. Or
             ' evaluates both sides, so COMMchannel is read even when there are no scenes.
-            If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
+            If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
                 Exit Sub
             End If
         End If
@@ -343,8 +343,8 @@ Partial Public Class FrmDMXFACE
         End If
     End Sub
     Private Sub MyCONTROLConfigurationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyCONTROLConfigurationToolStripMenuItem.Click
-        If Not VelvaLin.OfflineMode Then
-            If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
+            If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
                 Exit Sub
             End If
         End If
@@ -353,8 +353,8 @@ Partial Public Class FrmDMXFACE
         FrmDATAdisplay.BringToFront()
     End Sub
     Private Sub MnuTIMELINE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTIMELINE.Click
-        If Not VelvaLin.OfflineMode Then
-            If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
+            If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
                 Exit Sub
             End If
         End If
@@ -366,8 +366,8 @@ Partial Public Class FrmDMXFACE
     ''' Unlike the other tools, this one is refused in offline mode.
     ''' </summary>
     Private Sub MnuDMXinCAPTURE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDMXinCAPTURE.Click
-        If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Or _
-            VelvaLin.OfflineMode = True Then
+        If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Or _
+            DMXFACEconsole.DMXface.OfflineMode = True Then
             MsgBox("DMXin capture tool is only available with DMXface connected", MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -377,8 +377,8 @@ Partial Public Class FrmDMXFACE
     End Sub
 
     Private Sub MnuDATAconversionTABLES_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not VelvaLin.OfflineMode Then
-            If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
+            If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
                 Exit Sub
             End If
         End If
@@ -386,8 +386,8 @@ Partial Public Class FrmDMXFACE
         SET_WINDOW_LOCATION(FrmDATAtranslation, My.Settings.frmLOCATION_DATA_CONVERSION)
     End Sub
     Private Sub TablesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTABLES.Click
-        If Not VelvaLin.OfflineMode Then
-            If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
+            If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
                 Exit Sub
             End If
         End If
@@ -399,13 +399,13 @@ Partial Public Class FrmDMXFACE
         SET_WINDOW_LOCATION(frmDMXpatch, My.Settings.frmLOCATION_DMXPATCH)
     End Sub
     Private Sub MnuNETWORKsetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNETWORKsetup.Click
-        If Not VelvaLin.OfflineMode Then
-            If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
+            If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
                 Exit Sub
             End If
         End If
         ' Nothing opens until the device properties are loaded.
-        If VelvaLin.DMXface_PROPERTYS_LOADED Then
+        If DMXFACEconsole.DMXface.DMXface_PROPERTYS_LOADED Then
             FrmNETWORKsetup.Show()
             FrmNETWORKsetup.WindowState = FormWindowState.Normal
             FrmNETWORKsetup.BringToFront()
@@ -427,25 +427,25 @@ Partial Public Class FrmDMXFACE
         Select Case TYPEofOBJECT(OBJNR, 0)
             Case ObjectNr.DMXOUT
                 Dim DMX As UShort = OBJNR - 8192
-                INPUTboxHUFI = New frmTEXTinput("Change DMX channel name", "DMX " & (DMX + 1).ToString, OBJNR, VelvaLin.DMX_Channels(DMX).TEXT)
+                INPUTboxHUFI = New frmTEXTinput("Change DMX channel name", "DMX " & (DMX + 1).ToString, OBJNR, DMXFACEconsole.DMXface.DMX_Channels(DMX).TEXT)
                 INPUTboxHUFI.Show()
             Case ObjectNr.SCENE
                 Dim B As UShort = OBJNR
-                INPUTboxHUFI = New frmTEXTinput("Change scene name", "Scene " & (B + 1).ToString, OBJNR, VelvaLin.SCENE(B).TEXT)
+                INPUTboxHUFI = New frmTEXTinput("Change scene name", "Scene " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.SCENE(B).TEXT)
                 INPUTboxHUFI.Show()
             Case ObjectNr.OUTPORT
                 Dim B As UShort = OBJNR - 28672
-                INPUTboxHUFI = New frmTEXTinput("Change outport name", "Outport " & (B + 1).ToString, OBJNR, VelvaLin.OUTPORT(B).TEXT)
+                INPUTboxHUFI = New frmTEXTinput("Change outport name", "Outport " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.OUTPORT(B).TEXT)
                 INPUTboxHUFI.Show()
             Case ObjectNr.PORTS
                 Dim B As UShort = OBJNR - 32768
-                INPUTboxHUFI = New frmTEXTinput("Change inport name", "Inport " & (B + 1).ToString, OBJNR, VelvaLin.INPORT(B).TEXT)
+                INPUTboxHUFI = New frmTEXTinput("Change inport name", "Inport " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.INPORT(B).TEXT)
                 INPUTboxHUFI.Show()
             Case ObjectNr.TIMER
                 ' Timer names are only editable above version 5.5.
-                If VelvaLin.Version <= 5.5 Then Exit Sub
+                If DMXFACEconsole.DMXface.Version <= 5.5 Then Exit Sub
                 Dim B As UShort = OBJNR - 36864
-                INPUTboxHUFI = New frmTEXTinput("Change timer name", "Timer " & (B + 1).ToString, OBJNR, VelvaLin.TIMER(B).TEXT)
+                INPUTboxHUFI = New frmTEXTinput("Change timer name", "Timer " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.TIMER(B).TEXT)
                 INPUTboxHUFI.Show()
         End Select
 
@@ -487,8 +487,8 @@ Partial Public Class FrmDMXFACE
 
     Private Sub MnuPASSWORT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPASSWORT.Click
         ' There is no offline bypass here. A connection is always required.
-        If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then Exit Sub
-        If VelvaLin.DMXface_PROPERTYS_LOADED Then
+        If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then Exit Sub
+        If DMXFACEconsole.DMXface.DMXface_PROPERTYS_LOADED Then
             Dim NEW_PW As New frmPASSWORD
             NEW_PW.frmMODE = frmPASSWORD.MODE.NEW_PASSWORD
             NEW_PW.Show()
@@ -510,8 +510,8 @@ Partial Public Class FrmDMXFACE
 #End Region
 #Region "TOUCHpanel"
     Private Sub MnuTOUCHDISPLAY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLCDpages.Click
-        If Not VelvaLin.OfflineMode Then
-            If VelvaLin.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
+            If DMXFACEconsole.DMXface.SCENE.Count = 0 Or Not CONNdata.COMMchannel.CONN_STATUS = G_STATUS.OPEN Then
                 Exit Sub
             End If
         End If

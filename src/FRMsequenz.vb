@@ -1,5 +1,5 @@
 Option Explicit On
-Imports DMXFACEconsole
+Imports VelvaLin.DMXFACEconsole
 
 ''' <summary>
 ''' Each stored sequence gets one row of controls copied from the designer's template row.

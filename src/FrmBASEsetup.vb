@@ -43,15 +43,15 @@ Public Class FrmBASEsetup
 
         ' Offline, SETUP is not reset or reloaded, and the form shows whatever is already in
         ' memory.
-        If VelvaLin.OfflineMode = False Then
-            VelvaLin.SETUP.SET_DEFAULT(Nothing)                 ' um Datenistos sicher auszugeben (wird offline nicht geladen)
-            VelvaLin.lOAD_SETUP(VelvaLin.SETUP)
+        If DMXFACEconsole.DMXface.OfflineMode = False Then
+            DMXFACEconsole.DMXface.SETUP.SET_DEFAULT(Nothing)                 ' um Datenistos sicher auszugeben (wird offline nicht geladen)
+            DMXFACEconsole.DMXface.lOAD_SETUP(DMXFACEconsole.DMXface.SETUP)
         End If
         SHOWDATA()
 
         ' This runs after SHOWDATA, so it overrides what SHOWDATA put in these boxes. The outport
         ' text set here is still read by CmdOK through TXTREF_OUTPORT.
-        If VelvaLin.DMXfaceModell = DMXfaceTYPES.DMXfaceXE Or VelvaLin.DMXfaceModell = DMXfaceTYPES.DMXfaceXEpro Then
+        If DMXFACEconsole.DMXface.DMXfaceModell = DMXfaceTYPES.DMXfaceXE Or DMXFACEconsole.DMXface.DMXfaceModell = DMXfaceTYPES.DMXfaceXEpro Then
             cmbLEDBLUE.Enabled = False
             cmbLEDBLUE.Text = "Audio trigger"
         Else
@@ -62,12 +62,12 @@ Public Class FrmBASEsetup
         End If
 
         ' ReadSERIALPORT2 reads this text, so a save writes mode 30.
-        If VelvaLin.MIDI = 1 Then
+        If DMXFACEconsole.DMXface.MIDI = 1 Then
             cmbSP2mode.Text = GetMODEtext(30)
             grpSP2.Enabled = False
         End If
         ' Hidden boxes are also unchecked, so ACTIVE_SEND_READ adds none of bits 16-128.
-        If VelvaLin.LANintegrated = False Then
+        If DMXFACEconsole.DMXface.LANintegrated = False Then
             chkLAN6_ACTS.Checked = False
             chkLAN6_ACTS.Visible = False
             chkLAN7_ACTS.Checked = False
@@ -81,14 +81,14 @@ Public Class FrmBASEsetup
         ' This runs before isSHOWN is set, so LocationChanged does not write this move back.
         SET_WINDOW_LOCATION(Me, My.Settings.frmLOCATION_BASIC_SETUP)
 
-        If VelvaLin.DMX_PRO_EDITION = True Then
+        If DMXFACEconsole.DMXface.DMX_PRO_EDITION = True Then
             grpXPWM.Text = "Control outport by DMX channel"
         Else
             grpXPWM.Text = "Control outport by DMX channel  1-127"
         End If
 
         ' The options hidden here match CmdOK, which adds bits 2 and 128 only from 5.5.
-        If VelvaLin.Version < 5.5 Then
+        If DMXFACEconsole.DMXface.Version < 5.5 Then
             GrpFading.Visible = False
             ChkDMXfaceHighResolution.Visible = False
             ChkCallsAll.Visible = False
@@ -112,23 +112,23 @@ Public Class FrmBASEsetup
 
         ' ChangeBits is rebuilt on every save. Each block below adds its flag only when the form
         ' value differs from SETUP, and SAVE_SETUP then sends the flagged parts.
-        VelvaLin.SETUP.ChangeBits = ClsSETUP.SetupBits.NoChange
+        DMXFACEconsole.DMXface.SETUP.ChangeBits = ClsSETUP.SetupBits.NoChange
 
         ' A result of &HFFFF is replaced by &HFFE, so StartObject is never saved as &HFFFF.
         startSCENEnr = TEXTtoOBJECT(txtSCENE.Text, txtSCENE.Text, "", DMXfaceLib.ALLOW_SCENE_PROG, "ALL OFF", False)
         If startSCENEnr = &HFFFF Then
             startSCENEnr = &HFFE%               ' Kalt-Lichtszene = 4094
         End If
-        If VelvaLin.SETUP.StartObject <> startSCENEnr Then
-            VelvaLin.SETUP.StartObject = CType(startSCENEnr, UInt16)
-            VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits + ClsSETUP.SetupBits.ColdStartCall
+        If DMXFACEconsole.DMXface.SETUP.StartObject <> startSCENEnr Then
+            DMXFACEconsole.DMXface.SETUP.StartObject = CType(startSCENEnr, UInt16)
+            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits + ClsSETUP.SetupBits.ColdStartCall
         End If
 
         For n = 0 To 7                  ' Ausgang auf DMX umschalten
             intVALUE = GET_DMXvalue(TXTREF_OUTPORT(n))
-            If intVALUE <> VelvaLin.SETUP.OutportToDMX(n) Then
-                VelvaLin.SETUP.OutportToDMX(n) = CType(intVALUE, UInt16)
-                VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.OutportToDMX
+            If intVALUE <> DMXFACEconsole.DMXface.SETUP.OutportToDMX(n) Then
+                DMXFACEconsole.DMXface.SETUP.OutportToDMX(n) = CType(intVALUE, UInt16)
+                DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.OutportToDMX
             End If
         Next
 
@@ -137,55 +137,55 @@ Public Class FrmBASEsetup
         ' other bits are cleared, and before 5.5 only bit 1 can be set.
         intVALUE = 0
         If ChkInportHoldtimeStart.Checked Then intVALUE = intVALUE + 1
-        If VelvaLin.Version >= 5.5 Then
+        If DMXFACEconsole.DMXface.Version >= 5.5 Then
             If ChkCallsAll.Checked Then intVALUE = intVALUE + 2
             If ChkDMXfaceLOWResolution.Checked Then intVALUE = intVALUE + 128
         End If
-        If intVALUE <> VelvaLin.SETUP.TriggerSetup Then
-            VelvaLin.SETUP.TriggerSetup = intVALUE
-            VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.TriggerSetup
+        If intVALUE <> DMXFACEconsole.DMXface.SETUP.TriggerSetup Then
+            DMXFACEconsole.DMXface.SETUP.TriggerSetup = intVALUE
+            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.TriggerSetup
         End If
 
 
-        If VelvaLin.XRGB = True Then           ' RGB PWM und DMX setup
+        If DMXFACEconsole.DMXface.XRGB = True Then           ' RGB PWM und DMX setup
             inVALUE5 = ToInteger(txtRGBCHANNEL.Text, 0, Integer.MaxValue, 0, True)
             ' The highest accepted start is DMX_LIMIT_TOTAL - 11, so start + 11 never passes the
             ' limit.
-            If inVALUE5 > VelvaLin.DMX_LIMIT_TOTAL - 11 Then inVALUE5 = VelvaLin.DMX_LIMIT_TOTAL - 11    ' limite
+            If inVALUE5 > DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL - 11 Then inVALUE5 = DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL - 11    ' limite
             If inVALUE5 < 0 Then inVALUE5 = 0
             intVALUE = FREQU_RGBteiler(txtRGBfrequenz.Text)
             ' A channel above 0 is stored with an offset of 8191, so channel 1 is stored as 8192.
             ' A channel of 0 is stored as &HFFFF, which SHOWDATA displays as "OFF".
             If inVALUE5 > 0 Then inVALUE5 = inVALUE5 + 8191 Else inVALUE5 = &HFFFF
-            If inVALUE5 <> VelvaLin.SETUP.RGBstartDMX Or intVALUE <> VelvaLin.SETUP.RGBclkDIVIDER Then
-                VelvaLin.SETUP.RGBstartDMX = CType(inVALUE5, UInt16)
-                VelvaLin.SETUP.RGBclkDIVIDER = intVALUE
-                VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits + ClsSETUP.SetupBits.RGBsetup
+            If inVALUE5 <> DMXFACEconsole.DMXface.SETUP.RGBstartDMX Or intVALUE <> DMXFACEconsole.DMXface.SETUP.RGBclkDIVIDER Then
+                DMXFACEconsole.DMXface.SETUP.RGBstartDMX = CType(inVALUE5, UInt16)
+                DMXFACEconsole.DMXface.SETUP.RGBclkDIVIDER = intVALUE
+                DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits + ClsSETUP.SetupBits.RGBsetup
             End If
         End If
 
         intVALUE = STRtoLED(cmbLEDGREEN.Text)       ' LED Einstellungen erstellen
-        If intVALUE <> VelvaLin.SETUP.LEDgreen Then
-            VelvaLin.SETUP.LEDgreen = intVALUE
-            VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.LEDsetup
+        If intVALUE <> DMXFACEconsole.DMXface.SETUP.LEDgreen Then
+            DMXFACEconsole.DMXface.SETUP.LEDgreen = intVALUE
+            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.LEDsetup
         End If
         ' cmbLEDRED is the box labelled Orange LED and feeds LEDorange.
         intVALUE = STRtoLED(cmbLEDRED.Text)
-        If intVALUE <> VelvaLin.SETUP.LEDorange Then
-            VelvaLin.SETUP.LEDorange = intVALUE
-            VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.LEDsetup
+        If intVALUE <> DMXFACEconsole.DMXface.SETUP.LEDorange Then
+            DMXFACEconsole.DMXface.SETUP.LEDorange = intVALUE
+            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.LEDsetup
         End If
         ' A disabled box holds display text such as "Audio trigger" rather than a choice, so
         ' LEDblue keeps its stored value.
         If cmbLEDBLUE.Enabled = True Then
             intVALUE = STRtoLED(cmbLEDBLUE.Text)
-            If intVALUE <> VelvaLin.SETUP.LEDblue Then
-                VelvaLin.SETUP.LEDblue = intVALUE
-                VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.LEDsetup
+            If intVALUE <> DMXFACEconsole.DMXface.SETUP.LEDblue Then
+                DMXFACEconsole.DMXface.SETUP.LEDblue = intVALUE
+                DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.LEDsetup
             End If
         End If
 
-        oldADR = VelvaLin.SETUP.BUSaddress ' Ermittle Geräteadresse
+        oldADR = DMXFACEconsole.DMXface.SETUP.BUSaddress ' Ermittle Geräteadresse
         inVALUE5 = ToInteger(txtADRESS.Text, 0, Integer.MaxValue, 0, True)
         If inVALUE5 < 0 Then inVALUE5 = 0
         If inVALUE5 > LASTBUSaddress Then      ' darf nur bis Limit gehen
@@ -194,7 +194,7 @@ Public Class FrmBASEsetup
         End If
 
         If inVALUE5 <> oldADR Then
-            If VelvaLin.MyCOMM.PROTOCOLL = COMM_CHANNEL._PROTOCOL.ECP_BUSADDRESS Then
+            If DMXFACEconsole.DMXface.MyCOMM.PROTOCOLL = COMM_CHANNEL._PROTOCOL.ECP_BUSADDRESS Then
                 stringVALUE = CONNdata.COMMchannel.CheckBUSadress(inVALUE5)   ' teste ob adresse schon vergeben
                 If stringVALUE <> "" Then
                     MsgBox("Bus address can not be set, the device " & stringVALUE & "  already uses the " +
@@ -204,8 +204,8 @@ Public Class FrmBASEsetup
                     ' stays yellow.
                     Exit Sub
                 Else        ' Adresse ernsthaft ändern, auch am DMXface Gerät wenn verlöangt!
-                    VelvaLin.SETUP.BUSaddress = CType(inVALUE5, Integer)
-                    VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.BusAddress
+                    DMXFACEconsole.DMXface.SETUP.BUSaddress = CType(inVALUE5, Integer)
+                    DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.BusAddress
                     ' The stored connection gets the new address in the same step as the device
                     ' setup.
                     CONNdata.BUSaddress = inVALUE5
@@ -214,33 +214,33 @@ Public Class FrmBASEsetup
             Else        ' anderes Protokoll
                 ' Other protocols skip the duplicate check and leave the connection file
                 ' unchanged.
-                VelvaLin.SETUP.BUSaddress = CType(inVALUE5, Integer)
-                VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.BusAddress
+                DMXFACEconsole.DMXface.SETUP.BUSaddress = CType(inVALUE5, Integer)
+                DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.BusAddress
             End If
         End If
 
         ' The name is trimmed and cut to 32 characters, the same as the MaxLength of txtSYSNAME.
         stringVALUE = Mid(txtSYSNAME.Text.Trim, 1, 32)     ' Gerätename in DMXface setzen
-        If VelvaLin.SETUP.DMXfaceName <> stringVALUE Then
-            VelvaLin.SETUP.DMXfaceName = stringVALUE
-            VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.DMXfaceName
-            FrmDMXFACE.lbCONNECTION.Text = VelvaLin.GET_CONNECTIONasString
+        If DMXFACEconsole.DMXface.SETUP.DMXfaceName <> stringVALUE Then
+            DMXFACEconsole.DMXface.SETUP.DMXfaceName = stringVALUE
+            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.DMXfaceName
+            FrmDMXFACE.lbCONNECTION.Text = DMXFACEconsole.DMXface.GET_CONNECTIONasString
         End If
 
         intVALUE = 0                    ' Serial PORT 1 BAUD Setup
         intVALUE2 = 0
         GetBAUDbytesfromTEXT(intVALUE2, intVALUE, cmbSP1baud, cmbSP1protokoll)
-        If VelvaLin.SETUP.SerialPort1_BAUD <> intVALUE2 Or VelvaLin.SETUP.SerialPort1_PARITY <> intVALUE Then
-            VelvaLin.SETUP.SerialPort1_PARITY = intVALUE
-            VelvaLin.SETUP.SerialPort1_BAUD = intVALUE2
-            VelvaLin.SETUP.ChangeBits = VelvaLin.SETUP.ChangeBits Or ClsSETUP.SetupBits.SerialPort1
+        If DMXFACEconsole.DMXface.SETUP.SerialPort1_BAUD <> intVALUE2 Or DMXFACEconsole.DMXface.SETUP.SerialPort1_PARITY <> intVALUE Then
+            DMXFACEconsole.DMXface.SETUP.SerialPort1_PARITY = intVALUE
+            DMXFACEconsole.DMXface.SETUP.SerialPort1_BAUD = intVALUE2
+            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.SerialPort1
         End If
 
         ' Both calls add their own flags to ChangeBits, so they must run before SAVE_SETUP.
         ReadSERIALPORT2()
         ACTIVE_SEND_READ()
 
-        VelvaLin.SAVE_SETUP(VelvaLin.SETUP, False)             ' nach auswertung so speichern
+        DMXFACEconsole.DMXface.SAVE_SETUP(DMXFACEconsole.DMXface.SETUP, False)             ' nach auswertung so speichern
 
         ' The form is redrawn from SETUP so the user sees the clamped values, such as the bus
         ' address, DMX window or LED codes.
@@ -266,8 +266,8 @@ Public Class FrmBASEsetup
     End Sub
 
     Public Sub SHOW_SERIAL_PORT_1()
-        If VelvaLin.RS232 Then
-            GetTEXTfromBAUDbytes(VelvaLin.SETUP.SerialPort1_BAUD, VelvaLin.SETUP.SerialPort1_PARITY, cmbSP1baud, cmbSP1protokoll)
+        If DMXFACEconsole.DMXface.RS232 Then
+            GetTEXTfromBAUDbytes(DMXFACEconsole.DMXface.SETUP.SerialPort1_BAUD, DMXFACEconsole.DMXface.SETUP.SerialPort1_PARITY, cmbSP1baud, cmbSP1protokoll)
         Else
             cmbSP1baud.Text = ""
             cmbSP1protokoll.Text = ""
@@ -281,8 +281,8 @@ Public Class FrmBASEsetup
     ''' 40 and 41. Mode 30 and unknown modes clear everything, and unknown modes display as "OFF".
     ''' </summary>
     Public Sub SHOW_SERIAL_PORT_2()
-        With VelvaLin.SETUP
-            Select Case VelvaLin.SETUP.SerialPort2_MODE
+        With DMXFACEconsole.DMXface.SETUP
+            Select Case DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE
                 Case 1                                          ' serieller mode
                     cmbSP2mode.Text = GetMODEtext(1)
                     cmbSP2baud.Enabled = True
@@ -381,7 +381,7 @@ Public Class FrmBASEsetup
         Dim inDMXwindow As Integer
         Dim NewMODE As Integer
 
-        With VelvaLin.SETUP
+        With DMXFACEconsole.DMXface.SETUP
             NewMODE = 0                                       ' sendet DMX aus
 
             Dim ModeUPPER As String = cmbSP2mode.Text.ToUpper
@@ -427,11 +427,11 @@ Public Class FrmBASEsetup
                                 If inDMXwindow > 16 Then inDMXwindow = 16
 
                         End Select
-                        If inVALUE2 > VelvaLin.DMX_LIMIT_TOTAL Then inVALUE2 = VelvaLin.DMX_LIMIT_TOTAL   ' range is 1 - 512
+                        If inVALUE2 > DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL Then inVALUE2 = DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL   ' range is 1 - 512
                         ' This keeps start + window - 1 within DMX_LIMIT_TOTAL. Example: with a
                         ' limit of 512, start 500 and window 32 become window 13, covering
                         ' channels 500 to 512.
-                        If inDMXwindow > VelvaLin.DMX_LIMIT_TOTAL - inVALUE2 + 1 Then inDMXwindow = VelvaLin.DMX_LIMIT_TOTAL - inVALUE2 + 1
+                        If inDMXwindow > DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL - inVALUE2 + 1 Then inDMXwindow = DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL - inVALUE2 + 1
                     End If
                 Case 30                                         ' MIDI
                     'WIRD in SHOW angezeigt
@@ -631,7 +631,7 @@ Public Class FrmBASEsetup
                 Return "ON"
             ' -1 is the stored code when the blue LED has no selectable option.
             Case -1                    ' option frei lassen
-                If VelvaLin.DMXfaceModell = DMXfaceTYPES.DMXfaceXE Or VelvaLin.DMXfaceModell = DMXfaceTYPES.DMXfaceXEpro Then
+                If DMXFACEconsole.DMXface.DMXfaceModell = DMXfaceTYPES.DMXfaceXE Or DMXFACEconsole.DMXface.DMXfaceModell = DMXfaceTYPES.DMXfaceXEpro Then
                     Return "Audio trigger"
                 Else
                     Return "ON"
@@ -643,30 +643,30 @@ Public Class FrmBASEsetup
     End Function
 
     Public Sub SHOWDATA(Optional SetSavebuttonGreen As Boolean = False)
-        txtSCENE.Text = OBJECTtoTEXT(VelvaLin.SETUP.StartObject, False, "", False)
-        If VelvaLin.XRGB = False Then
+        txtSCENE.Text = OBJECTtoTEXT(DMXFACEconsole.DMXface.SETUP.StartObject, False, "", False)
+        If DMXFACEconsole.DMXface.XRGB = False Then
             txtRGBCHANNEL.Text = "OFF"
             txtRGBfrequenz.Text = ""
             grpRGB.Enabled = False
         Else
             grpRGB.Enabled = True
-            If VelvaLin.SETUP.RGBstartDMX = &HFFFF Then
+            If DMXFACEconsole.DMXface.SETUP.RGBstartDMX = &HFFFF Then
                 txtRGBCHANNEL.Text = "OFF"
                 txtRGBfrequenz.Text = ""
             Else
-                txtRGBCHANNEL.Text = OBJECTtoTEXT(VelvaLin.SETUP.RGBstartDMX, True, "", False)
-                txtRGBfrequenz.Text = RGBteiler_FREQU(VelvaLin.SETUP.RGBclkDIVIDER)
+                txtRGBCHANNEL.Text = OBJECTtoTEXT(DMXFACEconsole.DMXface.SETUP.RGBstartDMX, True, "", False)
+                txtRGBfrequenz.Text = RGBteiler_FREQU(DMXFACEconsole.DMXface.SETUP.RGBclkDIVIDER)
             End If
         End If
 
         For n = 0 To 7
             Dim ausgabetext = ""
-            If VelvaLin.SETUP.OutportToDMX(n) > 0 Then
+            If DMXFACEconsole.DMXface.SETUP.OutportToDMX(n) > 0 Then
                 ' The low 10 bits hold the channel and &H8000 holds the invert flag, matching
                 ' GET_DMXvalue. The channel is shifted by -1 + 8192 for OBJECTtoTEXT. A stored 0
                 ' shows as an empty box.
-                ausgabetext = OBJECTtoTEXT((VelvaLin.SETUP.OutportToDMX(n) And 1023) - 1 + 8192, True, "", False)
-                If (VelvaLin.SETUP.OutportToDMX(n) And &H8000) <> 0 Then ausgabetext = ausgabetext & " INVERT"
+                ausgabetext = OBJECTtoTEXT((DMXFACEconsole.DMXface.SETUP.OutportToDMX(n) And 1023) - 1 + 8192, True, "", False)
+                If (DMXFACEconsole.DMXface.SETUP.OutportToDMX(n) And &H8000) <> 0 Then ausgabetext = ausgabetext & " INVERT"
             End If
             TXTREF_OUTPORT(n).Text = ausgabetext
         Next
@@ -674,19 +674,19 @@ Public Class FrmBASEsetup
         ChkInportHoldtimeStart.Checked = Not ChkInportHoldtimeChange.Checked
 
 
-        cmbLEDGREEN.Text = LEDtoSTRING(VelvaLin.SETUP.LEDgreen)
-        cmbLEDRED.Text = LEDtoSTRING(VelvaLin.SETUP.LEDorange)
-        If VelvaLin.SETUP.LEDblue = -1 Then
+        cmbLEDGREEN.Text = LEDtoSTRING(DMXFACEconsole.DMXface.SETUP.LEDgreen)
+        cmbLEDRED.Text = LEDtoSTRING(DMXFACEconsole.DMXface.SETUP.LEDorange)
+        If DMXFACEconsole.DMXface.SETUP.LEDblue = -1 Then
             cmbLEDBLUE.Enabled = False
             cmbLEDBLUE.Text = "ON"
         Else
             cmbLEDBLUE.Enabled = True
-            cmbLEDBLUE.Text = LEDtoSTRING(VelvaLin.SETUP.LEDblue)
+            cmbLEDBLUE.Text = LEDtoSTRING(DMXFACEconsole.DMXface.SETUP.LEDblue)
         End If
-        txtSYSNAME.Text = VelvaLin.SETUP.DMXfaceName
-        txtADRESS.Text = VelvaLin.SETUP.BUSaddress.ToString
+        txtSYSNAME.Text = DMXFACEconsole.DMXface.SETUP.DMXfaceName
+        txtADRESS.Text = DMXFACEconsole.DMXface.SETUP.BUSaddress.ToString
 
-        If VelvaLin.RS232 Then
+        If DMXFACEconsole.DMXface.RS232 Then
             SHOW_SERIAL_PORT_1()
         Else
             cmbSP1baud.Text = ""
@@ -697,27 +697,27 @@ Public Class FrmBASEsetup
 
         ' This writes into SETUP itself. If both DALI and MIDI are set, MIDI wins because it is
         ' assigned last.
-        If VelvaLin.DALI Then VelvaLin.SETUP.SerialPort2_MODE = 40
+        If DMXFACEconsole.DMXface.DALI Then DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = 40
 
-        If VelvaLin.MIDI Then VelvaLin.SETUP.SerialPort2_MODE = 30
+        If DMXFACEconsole.DMXface.MIDI Then DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = 30
         SHOW_SERIAL_PORT_2()
 
         ' This must follow SHOW_SERIAL_PORT_2, because it enables the MIDI and DALI boxes from
         ' SerialPort2_MODE.
         SHOW_ACTIVE_SEND()      ' Zeige Aktiv Senden in Oberfläche
 
-        ChkInportHoldtimeStart.Checked = (VelvaLin.SETUP.TriggerSetup And 1) <> 0        ' zeigt ob die inporthohltezeiten die nach intervall starten
+        ChkInportHoldtimeStart.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And 1) <> 0        ' zeigt ob die inporthohltezeiten die nach intervall starten
         ChkInportHoldtimeChange.Checked = Not ChkInportHoldtimeStart.Checked
 
-        If VelvaLin.Version < 5.5 Then
+        If DMXFACEconsole.DMXface.Version < 5.5 Then
             ChkDMXfaceLOWResolution.Checked = False
             ChkCallsAll.Checked = False
             ChkDMXfaceHighResolution.Checked = False
             ChkCallsSingle.Checked = False
         Else
-            ChkCallsAll.Checked = (VelvaLin.SETUP.TriggerSetup And 2) <> 0        ' zeigt ob die ANFRAGEN alle oder nur eine pro Inport intervall kommen
+            ChkCallsAll.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And 2) <> 0        ' zeigt ob die ANFRAGEN alle oder nur eine pro Inport intervall kommen
             ChkCallsSingle.Checked = Not ChkCallsAll.Checked
-            ChkDMXfaceLOWResolution.Checked = (VelvaLin.SETUP.TriggerSetup And 128) <> 0
+            ChkDMXfaceLOWResolution.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And 128) <> 0
             ChkDMXfaceHighResolution.Checked = Not ChkDMXfaceLOWResolution.Checked
         End If
 
@@ -740,10 +740,10 @@ Public Class FrmBASEsetup
         If InStr(BOX.text.toupper, "I") Then FADE = &H8000
         ' Before 5.14 only the low 7 bits are kept, so the channel is 0-127 and 200 turns into 72.
         ' From 5.14 the channel is capped at DMX_LIMIT_TOTAL instead.
-        If VelvaLin.Version < 5.14F Then
+        If DMXFACEconsole.DMXface.Version < 5.14F Then
             voltVALUE = voltVALUE And 127
         Else
-            If voltVALUE > VelvaLin.DMX_LIMIT_TOTAL Then voltVALUE = VelvaLin.DMX_LIMIT_TOTAL
+            If voltVALUE > DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL Then voltVALUE = DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL
         End If
         ' A channel of 0 drops the invert flag, so "OFF", empty or non-numeric text is stored as
         ' 0.
@@ -783,7 +783,7 @@ Public Class FrmBASEsetup
 
         cmbLEDGREEN.Text = "ON"
         cmbLEDRED.Text = "TRIGGER"
-        If VelvaLin.DMXfaceModell = DMXfaceTYPES.DMXfaceXE Or VelvaLin.DMXfaceModell = DMXfaceTYPES.DMXfaceXEpro Then
+        If DMXFACEconsole.DMXface.DMXfaceModell = DMXfaceTYPES.DMXfaceXE Or DMXFACEconsole.DMXface.DMXfaceModell = DMXfaceTYPES.DMXfaceXEpro Then
             cmbLEDBLUE.Text = "Audio trigger"
         Else
             cmbLEDBLUE.Text = "ON"
@@ -792,9 +792,9 @@ Public Class FrmBASEsetup
         cmbSP1baud.Text = "19200 BAUD"
         cmbSP1protokoll.Text = "n,8,1"
 
-        If VelvaLin.MIDI = 1 Then
+        If DMXFACEconsole.DMXface.MIDI = 1 Then
             cmbSP2mode.Text = GetMODEtext(30)
-        ElseIf VelvaLin.DALI = 1 Then
+        ElseIf DMXFACEconsole.DMXface.DALI = 1 Then
             cmbSP2mode.Text = GetMODEtext(40)
         Else
             cmbSP2mode.Text = "OFF"
@@ -826,7 +826,7 @@ Public Class FrmBASEsetup
     End Sub
 
     Private Function RGBteiler_FREQU(RGBdivider As Integer) As String
-        If VelvaLin.Version > 5.02F AndAlso RGBdivider = UInt16.MaxValue Then Return "SWITCH"
+        If DMXFACEconsole.DMXface.Version > 5.02F AndAlso RGBdivider = UInt16.MaxValue Then Return "SWITCH"
 
         ' The frequency is 200 / (divider + 1), rounded to 3 decimals. Divider 0 gives 200Hz and
         ' divider 3 gives 50Hz.
@@ -840,7 +840,7 @@ Public Class FrmBASEsetup
         Indata = Indata.ToUpper.Trim
         ' Empty text gives divider 0, the same as 200Hz.
         If Indata = "" Then Return 0
-        If VelvaLin.Version >= 5.03F Then
+        If DMXFACEconsole.DMXface.Version >= 5.03F Then
             If InStr(Indata, "S") Then Return UInt16.MaxValue
         End If
         Frequenz = ToSingle(Indata, False)
@@ -862,14 +862,14 @@ Public Class FrmBASEsetup
     ''' boxes are cleared first, so disabled options show unchecked.
     ''' </summary>
     Private Sub SHOW_ACTIVE_SEND()
-        With VelvaLin.SETUP
+        With DMXFACEconsole.DMXface.SETUP
             cmbACTIVEsendDMXchannels.Items.Clear()
             cmbACTIVEsendDMXchannels.Items.Add("DMX channel 1 to 8")
             cmbACTIVEsendDMXchannels.Items.Add("DMX channel 1 to 16")
             cmbACTIVEsendDMXchannels.Items.Add("DMX channel 1 to 32")
             cmbACTIVEsendDMXchannels.Items.Add("DMX channel 1 to 64")
             cmbACTIVEsendDMXchannels.Items.Add("DMX channel 1 to 128")
-            If VelvaLin.Version >= 5.18F Then
+            If DMXFACEconsole.DMXface.Version >= 5.18F Then
                 cmbACTIVEsendDMXchannels.Items.Add("All DMX Channels")          ' wie Aufnahme Kanalwahl
             Else
                 cmbACTIVEsendDMXchannels.Items.Add("DMX channel 1 to 224")
@@ -925,28 +925,28 @@ Public Class FrmBASEsetup
             If repeatNR >= cmbACTIVEsendDMXrepeat.Items.Count Then repeatNR = cmbACTIVEsendDMXrepeat.Items.Count - 1
             cmbACTIVEsendDMXchannels.Text = cmbACTIVEsendDMXchannels.Items(channelNR)
             cmbACTIVEsendDMXrepeat.Text = cmbACTIVEsendDMXrepeat.Items(repeatNR)
-            If VelvaLin.SETUP.SerialPort2_MODE = 30 Then     ' Nur bei richtiger Einstellung erlauben
+            If DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = 30 Then     ' Nur bei richtiger Einstellung erlauben
                 chkACTIVE_MIDI.Enabled = True
             Else
                 chkACTIVE_MIDI.Checked = False
                 chkACTIVE_MIDI.Enabled = False
             End If
-            If VelvaLin.SETUP.SerialPort2_MODE = 40 Or VelvaLin.SETUP.SerialPort2_MODE = 41 Then     ' Nur bei richtiger Einstellung erlauben
+            If DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = 40 Or DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = 41 Then     ' Nur bei richtiger Einstellung erlauben
                 chkACTIVE_DALI.Enabled = True
             Else
                 chkACTIVE_DALI.Checked = False
                 chkACTIVE_DALI.Enabled = False
             End If
             ' verbote
-            If VelvaLin.INPORT.Length = 0 Then             ' no inport setting no import send option
+            If DMXFACEconsole.DMXface.INPORT.Length = 0 Then             ' no inport setting no import send option
                 chkACTIVE_INPORT.Checked = False
                 chkACTIVE_INPORT.Enabled = False
             End If
-            If VelvaLin.OUTPORT.Length = 0 Then            ' no outport setting no outport send option
+            If DMXFACEconsole.DMXface.OUTPORT.Length = 0 Then            ' no outport setting no outport send option
                 chkACTIVE_OUTPORT.Checked = False
                 chkACTIVE_OUTPORT.Enabled = False
             End If
-            If VelvaLin.RS232 = 0 Then            ' no RS232 exists no receive send option
+            If DMXFACEconsole.DMXface.RS232 = 0 Then            ' no RS232 exists no receive send option
                 chkACTIVE_RS232.Checked = False
                 chkACTIVE_RS232.Enabled = False
             End If
@@ -956,7 +956,7 @@ Public Class FrmBASEsetup
         Dim outVALUE As Integer
         Dim outVALUE2, channelNR, REPEATnr As Integer
 
-        With VelvaLin.SETUP
+        With DMXFACEconsole.DMXface.SETUP
             ' A disabled group leaves ACTIVE_SEND_MODE, ACTIVE_SEND_ITEM and ACTIVE_SEND_ADR as
             ' stored.
             If grpACTIVESEND.Enabled = False Then Exit Sub

@@ -10,7 +10,7 @@ Public Class FrmCHARbuffer
 
     Private Sub FrmCHARbuffer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim grp As Integer = 25
-        For I As Integer = 0 To VelvaLin.CHARbuffer.Count - 1
+        For I As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
             '--1
             lbNUMMER(I) = New Label
             ' The label shows object number I + 40960, e.g. row 3 gives 40963.
@@ -21,7 +21,7 @@ Public Class FrmCHARbuffer
             CopyLABEL(dlbLEN, lbLEN(I), Me, CStr(I), "Bytes:0")
             lbLEN(I).Location = New Point(dlbLEN.Location.X, (dlbLEN.Location.Y + I * grp))
             '
-            If VelvaLin.Version >= 5.31F Then
+            If DMXFACEconsole.DMXface.Version >= 5.31F Then
                 '--cmdSET
                 cmdSET(I) = New Button
                 CopyBUTTON(dcmdSET, cmdSET(I), Me, CStr(I), "Set")
@@ -39,10 +39,10 @@ Public Class FrmCHARbuffer
             AddHandler txtBUFFER(I).KeyDown, AddressOf DtxtBUFFER_KeyDown
         Next
         'lbRELOAD
-        lbRELOAD.Location = New Point(lbRELOAD.Location.X, ((VelvaLin.CHARbuffer.Count + 1) * 25))
-        chkSHOWall.Location = New Point(chkSHOWall.Location.X, ((VelvaLin.CHARbuffer.Count + 1) * 25))
+        lbRELOAD.Location = New Point(lbRELOAD.Location.X, ((DMXFACEconsole.DMXface.CHARbuffer.Count + 1) * 25))
+        chkSHOWall.Location = New Point(chkSHOWall.Location.X, ((DMXFACEconsole.DMXface.CHARbuffer.Count + 1) * 25))
         'Me-Resize
-        Me.Height = ((VelvaLin.CHARbuffer.Count + 2) * 25)
+        Me.Height = ((DMXFACEconsole.DMXface.CHARbuffer.Count + 2) * 25)
         'Timer1
         Timer1.Interval = 10
         ' The first reload runs after 10 ms; each tick then sets the interval to 1 s.
@@ -63,15 +63,15 @@ Public Class FrmCHARbuffer
 
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         lbRELOAD.Visible = True
-        If VelvaLin.MyCOMM.CONN_STATUS = G_STATUS.OPEN Then
+        If DMXFACEconsole.DMXface.MyCOMM.CONN_STATUS = G_STATUS.OPEN Then
             Dim g_style As TEXTofDATAFormat
-            For I As Integer = 0 To VelvaLin.CHARbuffer.Count - 1
+            For I As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
                 ' A row that fails to load keeps its previous length and text.
-                If VelvaLin.GET_CHARBUFFER(I, chkSHOWall.Checked) = G_ERROR.NONE Then
-                    lbLEN(I).Text = "Bytes:" & VelvaLin.CHARbuffer(I).DATA.Length
+                If DMXFACEconsole.DMXface.GET_CHARBUFFER(I, chkSHOWall.Checked) = G_ERROR.NONE Then
+                    lbLEN(I).Text = "Bytes:" & DMXFACEconsole.DMXface.CHARbuffer(I).DATA.Length
                     g_style = TEXTofDATAFormat.MIXED
                     If chkSHOWall.Checked = True Then g_style = TEXTofDATAFormat.HEX
-                    txtBUFFER(I).Text = TEXTofDATA(VelvaLin.CHARbuffer(I).DATA, g_style)
+                    txtBUFFER(I).Text = TEXTofDATA(DMXFACEconsole.DMXface.CHARbuffer(I).DATA, g_style)
                 End If
             Next
             Timer2.Interval = 200
@@ -90,7 +90,7 @@ Public Class FrmCHARbuffer
         ' txtBUFFER and CHARbuffer.
         Dim ID As Integer = sender.name
         Dim data_ As String = DATAofTEXT(txtBUFFER(ID).Text)
-        VelvaLin.SET_CHARBUFFER(ID, data_)
+        DMXFACEconsole.DMXface.SET_CHARBUFFER(ID, data_)
         'Timer 
         Timer1.Enabled = False
         ' Restarting makes the next reload come a full second after sending, showing what the

@@ -27,7 +27,7 @@ Partial Public Class FrmDMXFACE
         dPNL.Visible = False
         gpPROGRAM.Text = "SCENE Control Area"
         Dim Z As Integer = 0
-        VelvaLin.currentSCENE.Initialize(VelvaLin.DMX_LIMIT_TOTAL, -1)
+        DMXFACEconsole.DMXface.currentSCENE.Initialize(DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL, -1)
         '==============================================================
         'FADER + Label
         For Z = 0 To 15 'MAXfader
@@ -229,11 +229,11 @@ Partial Public Class FrmDMXFACE
             PASSWORTEINGABE = Nothing
         End If
         ' Read mode and timer block are switched off before a new connection is chosen.
-        If VelvaLin.STATUS.DMXreadMODE Then
-            VelvaLin.SET_DMXreadmode_OFF()
+        If DMXFACEconsole.DMXface.STATUS.DMXreadMODE Then
+            DMXFACEconsole.DMXface.SET_DMXreadmode_OFF()
         End If
-        If VelvaLin.STATUS.TIMERblock Then
-            VelvaLin.SET_TIMERblock_OFF()
+        If DMXFACEconsole.DMXface.STATUS.TIMERblock Then
+            DMXFACEconsole.DMXface.SET_TIMERblock_OFF()
         End If
         If IsNothing(CONNECTIONselect) Then CONNECTIONselect = New FrmCONNECTION
         BLINDmode = False
@@ -249,15 +249,15 @@ Partial Public Class FrmDMXFACE
     ''' session keeps its selected model.
     ''' </summary>
     Private Sub NewCONNselected() Handles CONNECTIONselect.NEWconnectionSELECTED
-        Dim MODei As DMXfaceTYPES = VelvaLin.DMXfaceModell
-        Dim OFFLINEi As Boolean = VelvaLin.OfflineMode
-        VelvaLin.INITIALIZE()
-        VelvaLin.SETUP.setupLOADED = False
-        VelvaLin.GetCHANNELSETandSTATUS_RESET()
+        Dim MODei As DMXfaceTYPES = DMXFACEconsole.DMXface.DMXfaceModell
+        Dim OFFLINEi As Boolean = DMXFACEconsole.DMXface.OfflineMode
+        DMXFACEconsole.DMXface.INITIALIZE()
+        DMXFACEconsole.DMXface.SETUP.setupLOADED = False
+        DMXFACEconsole.DMXface.GetCHANNELSETandSTATUS_RESET()
         Call UNDO_CLEAR_ALL()
         If OFFLINEi Then
-            VelvaLin.OfflineMode = True
-            VelvaLin.DMXfaceModell = MODei
+            DMXFACEconsole.DMXface.OfflineMode = True
+            DMXFACEconsole.DMXface.DMXfaceModell = MODei
         End If
         Call StartTIMER()
     End Sub
@@ -268,7 +268,7 @@ Partial Public Class FrmDMXFACE
     ''' whatever the timer interval is.
     ''' </summary>
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles tmrABFRAGEN.Tick
-        If Not VelvaLin.OfflineMode Then
+        If Not DMXFACEconsole.DMXface.OfflineMode Then
             ' STATUS echoes the control request, which shows that the tick has seen it. STOP_EXIT
             ' also stops the timer for good, while BREAK only skips ticks.
             If COMM_THREAD_CTRL = _COMM_THREAD_CONTROL.BREAK Then
@@ -303,17 +303,17 @@ Partial Public Class FrmDMXFACE
         End If
 
         If CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.CLOSED_ERR Then
-            If Not VelvaLin.DMXface_PROPERTYS_LOADED Then
+            If Not DMXFACEconsole.DMXface.DMXface_PROPERTYS_LOADED Then
                 Dim COMMers As COMM_ERRORS
                 ' Timer is paused while properties load, because the MsgBox below runs a modal
                 ' loop that could otherwise fire this Tick again and start a second load.
                 tmrABFRAGEN.Enabled = False
-                If VelvaLin.OfflineMode Then
-                    COMMers = VelvaLin.GETPROPERTIES(VelvaLin.DMXfaceModell)
+                If DMXFACEconsole.DMXface.OfflineMode Then
+                    COMMers = DMXFACEconsole.DMXface.GETPROPERTIES(DMXFACEconsole.DMXface.DMXfaceModell)
                 Else
                     ' Online, properties are always requested as DMXfaceXH. Offline, the model
                     ' chosen earlier is used.
-                    COMMers = VelvaLin.GETPROPERTIES(DMXfaceTYPES.DMXfaceXH)
+                    COMMers = DMXFACEconsole.DMXface.GETPROPERTIES(DMXfaceTYPES.DMXfaceXH)
                 End If
                 If COMMers = COMM_ERRORS.PASSWORD_REQUIRED Then
                     ' The password form is created once. If it has been closed, the reference is
@@ -327,12 +327,12 @@ Partial Public Class FrmDMXFACE
                         PASSWORTEINGABE = Nothing
                     End If
                 End If
-                If VelvaLin.Version > _REVISION.SWversion Then
+                If DMXFACEconsole.DMXface.Version > _REVISION.SWversion Then
                     MsgBox("The connected DMXface shows a higher version than the console software. It´s strictly recommended to use the current version!" & vbNewLine &
                            "Programming and data request with this version fails.")
                 End If
                 Call SHOW_DMXGROUP(0, False, False)
-                If VelvaLin.LANintegrated Then
+                If DMXFACEconsole.DMXface.LANintegrated Then
                     mnuNETWORKsetup.Visible = True
                 Else
                     mnuNETWORKsetup.Visible = False
@@ -356,14 +356,14 @@ Partial Public Class FrmDMXFACE
             'alle x Sekunden einen TextstringBefehl vom Steuerpuffer empfangen
             Dim CYCLEFLAG As Boolean = False
             Dim DMXscene As String = ""
-            If Not VelvaLin.STATUS.DMXreadMODE Then
+            If Not DMXFACEconsole.DMXface.STATUS.DMXreadMODE Then
                 SUBtimerA += 25
                 'Daten empfangen
                 Dim INSTR As String = ""
                 ' Queued send data always goes first. Polling waits for an empty stack, while
                 ' SUBtimerA keeps counting so the poll runs on the first free tick.
-                If VelvaLin.SENDstack.GetDMXsendDATA(INSTR) Then
-                    VelvaLin.SAY(INSTR, DMXscene, 100)
+                If DMXFACEconsole.DMXface.SENDstack.GetDMXsendDATA(INSTR) Then
+                    DMXFACEconsole.DMXface.SAY(INSTR, DMXscene, 100)
                 Else
                     '=========================================================
                     'POLLER
@@ -372,7 +372,7 @@ Partial Public Class FrmDMXFACE
                         Dim CHSET(15) As Boolean
                         ' Start channel of the visible block of 16, e.g. CHgroup 2 and DMXgroup 1
                         ' give 2*16 + 1*224 = 256. A result of 0 means success.
-                        If VelvaLin.GetCHANNELSETandSTATUS(CHgroup * 16 + DMXgroup * 224, CHSET) = 0 Then
+                        If DMXFACEconsole.DMXface.GetCHANNELSETandSTATUS(CHgroup * 16 + DMXgroup * 224, CHSET) = 0 Then
                             CYCLEFLAG = True
                             'UPDATE OUTPUTS
                             For Z As Integer = 0 To 15
@@ -381,7 +381,7 @@ Partial Public Class FrmDMXFACE
                                 ' that tick.
                                 Try
                                     If CHSET(Z) Then
-                                        VALUEandCOLOR(VelvaLin.DMX_Channels(GetChannelIndex(Z)).VALUE, lbOUT(Z).Text, lbOUT(Z).BackColor)
+                                        VALUEandCOLOR(DMXFACEconsole.DMXface.DMX_Channels(GetChannelIndex(Z)).VALUE, lbOUT(Z).Text, lbOUT(Z).BackColor)
                                     End If
                                 Catch ex As Exception
                                     Exit Sub
@@ -403,13 +403,13 @@ Partial Public Class FrmDMXFACE
                 SUBtimerA += 25
                 If SUBtimerA >= 200 Then
                     SUBtimerA = 0
-                    If VelvaLin.GET_DMXIN() = 0 Then
+                    If DMXFACEconsole.DMXface.GET_DMXIN() = 0 Then
                         ' In read mode, incoming DMX values are copied into the current scene and
                         ' each changed channel is flagged.
-                        For Z As Integer = 0 To VelvaLin.DMX_Channels.Length - 1
-                            If VelvaLin.DMX_Channels(Z).VALUE <> VelvaLin.currentSCENE.CHANNELvalue(Z) Then
-                                VelvaLin.currentSCENE.CHANNELvalue(Z) = VelvaLin.DMX_Channels(Z).VALUE
-                                VelvaLin.currentSCENE.CHANNELflag(Z) = 1
+                        For Z As Integer = 0 To DMXFACEconsole.DMXface.DMX_Channels.Length - 1
+                            If DMXFACEconsole.DMXface.DMX_Channels(Z).VALUE <> DMXFACEconsole.DMXface.currentSCENE.CHANNELvalue(Z) Then
+                                DMXFACEconsole.DMXface.currentSCENE.CHANNELvalue(Z) = DMXFACEconsole.DMXface.DMX_Channels(Z).VALUE
+                                DMXFACEconsole.DMXface.currentSCENE.CHANNELflag(Z) = 1
                                 Call SHOW_ACTIVEchannelGROUPS(False)
                             End If
                         Next
@@ -425,20 +425,20 @@ Partial Public Class FrmDMXFACE
             If SUBtimerB >= 150 Then
                 SUBtimerB = 0
                 If OFFLINEonLABEL Then
-                    lbCONNECTION.Text = VelvaLin.GET_CONNECTIONasString
+                    lbCONNECTION.Text = DMXFACEconsole.DMXface.GET_CONNECTIONasString
                     lbCONNECTION.BackColor = Color.Black
                     OFFLINEonLABEL = False
                 End If
                 'TEXTSTRING get HIGHLIGHT OUTPUTS STATUS
-                If CYCLEFLAG = False Then VelvaLin.GET_STATUS()
+                If CYCLEFLAG = False Then DMXFACEconsole.DMXface.GET_STATUS()
                 '=======================================================================================
                 'highlight OUTPUT
                 SHOW_INPORT_STATUS()
                 SHOW_OUTPORT_STATUS()
                 SHOW_TIMER_STATUS()
-                HIGHLIGHT_BUTTON(VelvaLin.STATUS.LAST_SCENE_PG, BTNhighP)
-                HIGHLIGHT_BUTTON(VelvaLin.STATUS.LAST_SCENE_TMR, BTNhighC)
-                HIGHLIGHT_BUTTON(VelvaLin.STATUS.LAST_SCENE_TRIG, BTNhigh)
+                HIGHLIGHT_BUTTON(DMXFACEconsole.DMXface.STATUS.LAST_SCENE_PG, BTNhighP)
+                HIGHLIGHT_BUTTON(DMXFACEconsole.DMXface.STATUS.LAST_SCENE_TMR, BTNhighC)
+                HIGHLIGHT_BUTTON(DMXFACEconsole.DMXface.STATUS.LAST_SCENE_TRIG, BTNhigh)
             End If
         End If
     End Sub

@@ -1,12 +1,12 @@
 Option Strict On
 Option Explicit On
 Imports System.IO
-Imports DMXface.DMXfaceLIB
+Imports VelvaLin.DMXfaceLIB
 Imports SPAL.Fader
 Imports System.Threading
 Imports System.Net.IPAddress
 Imports System.Net.Sockets
-Imports DMXface.ClsDMXface
+Imports VelvaLin.ClsDMXface
 
 Partial Public Class FrmDMXFACE
     Inherits System.Windows.Forms.Form

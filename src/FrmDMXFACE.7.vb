@@ -14,8 +14,8 @@ Partial Public Class FrmDMXFACE
         Dim i As Integer = 0
         EndTIMER()                          ' disable tiimer
 
-        For i = 0 To VelvaLin.SCENE.Length - 1
-            VelvaLin.SCENE(i).Initialize(DMXFACEconsole.DMXface.DMX_Channels.Length, -1)
+        For i = 0 To DMXFACEconsole.DMXface.SCENE.Length - 1
+            DMXFACEconsole.DMXface.SCENE(i).Initialize(DMXFACEconsole.DMXface.DMX_Channels.Length, -1)
             Me.txtINFO.Text = "Delete scene: " & CStr(i + 1)
             ' Lets the status text repaint during the long loop, but other UI events can also be
             ' handled here.
@@ -31,7 +31,7 @@ Partial Public Class FrmDMXFACE
 
         Me.txtINFO.Text = "Clear scene texts"
         Application.DoEvents()
-        CLEAR_SCENES = VelvaLin.SAVE_SCENE_TEXTS
+        CLEAR_SCENES = DMXFACEconsole.DMXface.SAVE_SCENE_TEXTS
         StartTIMER()
         Me.txtINFO.Text = "All scenes cleared"
 endfunc:
@@ -41,10 +41,10 @@ endfunc:
         Dim i As Integer
         EndTIMER()                          ' disable tiimer
 
-        For i = 0 To VelvaLin.TRIGGER.Length - 1
-            VelvaLin.TRIGGER(i).Clear()
-            VelvaLin.TRIGGER(i).TEXT = ""
-            CLEAR_TRIGGERS = VelvaLin.SAVE_TRIGGER(i)
+        For i = 0 To DMXFACEconsole.DMXface.TRIGGER.Length - 1
+            DMXFACEconsole.DMXface.TRIGGER(i).Clear()
+            DMXFACEconsole.DMXface.TRIGGER(i).TEXT = ""
+            CLEAR_TRIGGERS = DMXFACEconsole.DMXface.SAVE_TRIGGER(i)
             If CLEAR_TRIGGERS <> COMM_ERRORS.OK Then
                 StartTIMER()                                        ' start timer again
                 GoTo endfunc
@@ -55,7 +55,7 @@ endfunc:
 
         Me.txtINFO.Text = "Delete trigger texts"
         Application.DoEvents()
-        CLEAR_TRIGGERS = VelvaLin.SAVE_TRIGGER_TEXTS
+        CLEAR_TRIGGERS = DMXFACEconsole.DMXface.SAVE_TRIGGER_TEXTS
         StartTIMER()
         Me.txtINFO.Text = "All triggers cleared"
 endfunc:
@@ -66,10 +66,10 @@ endfunc:
         EndTIMER()                          ' disable timer
 
         Dim i As Integer
-        For i = 0 To VelvaLin.PROGRAM.Length - 1
-            VelvaLin.PROGRAM(i).Initialize(i)
-            VelvaLin.PROGRAM(i).TEXT = ""
-            CLEAR_PROGRAMS = VelvaLin.SAVE_PROGRAM(i)
+        For i = 0 To DMXFACEconsole.DMXface.PROGRAM.Length - 1
+            DMXFACEconsole.DMXface.PROGRAM(i).Initialize(i)
+            DMXFACEconsole.DMXface.PROGRAM(i).TEXT = ""
+            CLEAR_PROGRAMS = DMXFACEconsole.DMXface.SAVE_PROGRAM(i)
             If CLEAR_PROGRAMS <> COMM_ERRORS.OK Then
                 StartTIMER()                                        ' start timer again
                 GoTo endfunc
@@ -80,11 +80,11 @@ endfunc:
 
         Me.txtINFO.Text = "Clear program texts"
         Application.DoEvents()
-        CLEAR_PROGRAMS = VelvaLin.SAVE_PROGRAM_TEXTS
+        CLEAR_PROGRAMS = DMXFACEconsole.DMXface.SAVE_PROGRAM_TEXTS
         Me.txtINFO.Text = "Clear tasks"
         Application.DoEvents()
-        VelvaLin.CLEAR_TASKS(VelvaLin.SETUP)
-        VelvaLin.SAVE_TASKS(VelvaLin.SETUP)
+        DMXFACEconsole.DMXface.CLEAR_TASKS(DMXFACEconsole.DMXface.SETUP)
+        DMXFACEconsole.DMXface.SAVE_TASKS(DMXFACEconsole.DMXface.SETUP)
         StartTIMER()                                        ' start timer again
         Me.txtINFO.Text = "All programs cleared"
 endfunc:
@@ -93,12 +93,12 @@ endfunc:
     Private Function CLEAR_IR_SEQUENCES() As COMM_ERRORS
         EndTIMER()                          ' disable timer
         Dim i As Integer
-        For i = 0 To VelvaLin.SEQUENCE.Length - 1
-            VelvaLin.SEQUENCE(i).Clear()
-            VelvaLin.SEQUENCE(i).TEXT = ""
+        For i = 0 To DMXFACEconsole.DMXface.SEQUENCE.Length - 1
+            DMXFACEconsole.DMXface.SEQUENCE(i).Clear()
+            DMXFACEconsole.DMXface.SEQUENCE(i).TEXT = ""
             Me.txtINFO.Text = "Delete sequence: " & CStr(i + 1)
             Application.DoEvents()
-            CLEAR_IR_SEQUENCES = VelvaLin.SAVE_SEQUENCE(i)
+            CLEAR_IR_SEQUENCES = DMXFACEconsole.DMXface.SAVE_SEQUENCE(i)
             If CLEAR_IR_SEQUENCES <> COMM_ERRORS.OK Then
                 StartTIMER()                                        ' start timer again
                 GoTo endfunc
@@ -107,7 +107,7 @@ endfunc:
 
         Me.txtINFO.Text = "Delete sequence texts"
         Application.DoEvents()
-        CLEAR_IR_SEQUENCES = VelvaLin.SAVE_SEQUENCE_TEXTS
+        CLEAR_IR_SEQUENCES = DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXTS
         StartTIMER()                                        ' start timer again
         Me.txtINFO.Text = "All sequences cleared"
         Call SEQUENCEStoCOMBO()
@@ -155,7 +155,7 @@ endfunc:
 
         ' Offline mode is always allowed. Online, scenes must be loaded and the channel open. Or
         ' evaluates both sides.
-        If Not VelvaLin.OfflineMode AndAlso (VelvaLin.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
+        If Not DMXFACEconsole.DMXface.OfflineMode AndAlso (DMXFACEconsole.DMXface.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
 
         If MsgBox("Clear entire DMXface memory", MsgBoxStyle.OkCancel, "Are you shure") = MsgBoxResult.Cancel Then Exit Sub
         EndTIMER()                          ' disable timer
@@ -196,11 +196,11 @@ endfunc:
 
         Dim I As Integer
         ' The SAVE_TABLE result is not checked, so every table is visited whatever the answer.
-        For I = 0 To VelvaLin.DATA_TABLE.Count - 1
+        For I = 0 To DMXFACEconsole.DMXface.DATA_TABLE.Count - 1
             Me.txtINFO.Text = "Delete datatable " & CStr(I)
             Application.DoEvents()
-            VelvaLin.DATA_TABLE(I).INITIALIZE(I)
-            VelvaLin.SAVE_TABLE(I, 1)
+            DMXFACEconsole.DMXface.DATA_TABLE(I).INITIALIZE(I)
+            DMXFACEconsole.DMXface.SAVE_TABLE(I, 1)
         Next I
 
         SHOW_SceneButtons(BTNnormal)                  ' SHOW SCENE BUTTONS
@@ -214,17 +214,17 @@ endfunc:
         ' Any answer but Cancel restores. MIDI is checked first, so when both MIDI and DALI are
         ' set, the MIDI port mode wins.
         If MsgBox("Do you want to restore the base settings?", MsgBoxStyle.OkCancel, "Setup restore") <> MsgBoxResult.Cancel Then
-            DMXFACEconsole.DMXface.SETUP.SET_DEFAULT(VelvaLin.DMXfaceModell.ToString())
-            If VelvaLin.MIDI <> 0 Then
+            DMXFACEconsole.DMXface.SETUP.SET_DEFAULT(DMXFACEconsole.DMXface.DMXfaceModell.ToString())
+            If DMXFACEconsole.DMXface.MIDI <> 0 Then
                 DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = &H1E
-            ElseIf VelvaLin.DALI <> 0 Then
+            ElseIf DMXFACEconsole.DMXface.DALI <> 0 Then
                 DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = &H28
             End If
             ' The SAVE_SETUP result is not checked; "Setup restored" is shown either way.
-            DMXFACEconsole.DMXface.SAVE_SETUP(VelvaLin.SETUP, False)
+            DMXFACEconsole.DMXface.SAVE_SETUP(DMXFACEconsole.DMXface.SETUP, False)
             Me.txtINFO.Text = "Setup restored"
         End If
-        Me.lbCONNECTION.Text = VelvaLin.GET_CONNECTIONasString()
+        Me.lbCONNECTION.Text = DMXFACEconsole.DMXface.GET_CONNECTIONasString()
         Me.lbCONNECTION.BackColor = Color.Black
         ' Runs whether or not the setup was restored.
         FORCE_CLOSE_EDITORS(CLOSEoption.CLOSE_ALL)
@@ -236,9 +236,9 @@ endfunc:
     Private Sub MnuShowPropertys_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowPropertys.Click
 
         Dim text As String = ""                                             ' box with propertys
-        If VelvaLin.OfflineMode Then
+        If DMXFACEconsole.DMXface.OfflineMode Then
             text = "Offline mode, using a " & DMXFACEconsole.DMXface.DMXfaceModell.ToString()
-        ElseIf VelvaLin.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN Then
+        ElseIf DMXFACEconsole.DMXface.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN Then
             text = "Controller is not connected, you need a DMXface online to use the program"
         ElseIf DMXFACEconsole.DMXface.GET_SERIALNUMBER() = COMM_ERRORS.OK Then   ' GET SERIAL NUMBER
             text = DMXFACEconsole.DMXface.Kennung & vbNewLine & "Serial Number:" & DMXFACEconsole.DMXface.SerienNummer & text
@@ -272,7 +272,7 @@ endfunc:
 
 #Region "SHOW IR SEQUENCES"
     Private Sub MnuIRSequence_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIRSequence.Click
-        If Not VelvaLin.OfflineMode AndAlso (VelvaLin.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
+        If Not DMXFACEconsole.DMXface.OfflineMode AndAlso (DMXFACEconsole.DMXface.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
 
         txtINFO.Text = "Loading sequences"
         Application.DoEvents()
@@ -285,7 +285,7 @@ endfunc:
 #Region "EDIT TRIGGER"
     Private Sub MnuINPORTTrigger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuINPORTTrigger.Click
 
-        If Not VelvaLin.OfflineMode AndAlso (VelvaLin.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
+        If Not DMXFACEconsole.DMXface.OfflineMode AndAlso (DMXFACEconsole.DMXface.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
 
         txtINFO.Text = "Loading Triggers"
         Application.DoEvents()
@@ -316,14 +316,14 @@ endfunc:
 #Region "BASE SETTINGS"
     Private Sub MnuBASICsetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBASICsetup.Click
 
-        If Not VelvaLin.OfflineMode AndAlso (VelvaLin.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
+        If Not DMXFACEconsole.DMXface.OfflineMode AndAlso (DMXFACEconsole.DMXface.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
 
         ' Version is a Single, so Nothing compares as 0; an unread version exits here.
-        If VelvaLin.Version = Nothing Then Exit Sub
+        If DMXFACEconsole.DMXface.Version = Nothing Then Exit Sub
 
         ' Below 5.12 the older settings form is used; from 5.12 on, the newer one with a stored
         ' window location is used.
-        If VelvaLin.Version < 5.12F Then
+        If DMXFACEconsole.DMXface.Version < 5.12F Then
             FrmBASEsettings.WindowState = FormWindowState.Normal
             FrmBASEsettings.Show()
             FrmBASEsettings.BringToFront()
@@ -361,7 +361,7 @@ endfunc:
 
     Private Sub MnuEditProgramms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditProgramms.Click
 
-        If Not VelvaLin.OfflineMode AndAlso (VelvaLin.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
+        If Not DMXFACEconsole.DMXface.OfflineMode AndAlso (DMXFACEconsole.DMXface.SCENE.Count = 0 Or CONNdata.COMMchannel.CONN_STATUS <> G_STATUS.OPEN) Then Exit Sub
 
         txtINFO.Text = "Opening program editor"
         Application.DoEvents()
@@ -420,14 +420,14 @@ endfunc:
 
     ''' <summary>
     ''' Click runs before DoubleClick in a double click, so SZENEtoEDIT must be copied here.
-    ''' DoubleClick reads only SZENEtoEDIT, because LastSceneNrClicked is reset to -1 right below.
+    ''' DoubleClick reads only SZENEtoEDIT, because LastSceneNrClicked is reset to 0 right below.
     ''' </summary>
     Private Sub LstTIMERcalls_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstTIMERcalls.Click
         ' CLICK IS RIGHT AFTER THE DOUBLE CLICK REACTION
         ' set new scene to LOAD is just clicked
         ' in case its not a single select of multiple select
         SZENEtoEDIT = LastSceneNrClicked                      ' save scene button number, you need to do this here!!!
-        LastSceneNrClicked = -1                                 ' set scene index back, system may run empty
+        LastSceneNrClicked = 0                                  ' set scene index back, system may run empty
 
         ' single clicks loads new scene
         ' DOUBLE CLICKS opens the scenecahnger
@@ -483,7 +483,7 @@ endfunc:
 
 #Region "CHANNELname"
     Private Sub CmdCHASEclear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCHASEclear.Click
-        VelvaLin.currentSCENE.CLEAR_TIMER()
+        DMXFACEconsole.DMXface.currentSCENE.CLEAR_TIMER()
         ShowTimerSettings()
     End Sub
 
@@ -504,11 +504,11 @@ endfunc:
         DMX_LAST_CLICKED = GetChannelIndex(INDEX)
         ' The flag toggles between 0 and 1. Setting it captures the live channel value into the
         ' scene; only then is the channel display refreshed.
-        If VelvaLin.currentSCENE.CHANNELflag(DMX_LAST_CLICKED) = 1 Then
-            VelvaLin.currentSCENE.CHANNELflag(DMX_LAST_CLICKED) = 0
+        If DMXFACEconsole.DMXface.currentSCENE.CHANNELflag(DMX_LAST_CLICKED) = 1 Then
+            DMXFACEconsole.DMXface.currentSCENE.CHANNELflag(DMX_LAST_CLICKED) = 0
         Else
-            VelvaLin.currentSCENE.CHANNELflag(DMX_LAST_CLICKED) = 1
-            VelvaLin.currentSCENE.CHANNELvalue(DMX_LAST_CLICKED) = VelvaLin.DMX_Channels(DMX_LAST_CLICKED).VALUE
+            DMXFACEconsole.DMXface.currentSCENE.CHANNELflag(DMX_LAST_CLICKED) = 1
+            DMXFACEconsole.DMXface.currentSCENE.CHANNELvalue(DMX_LAST_CLICKED) = DMXFACEconsole.DMXface.DMX_Channels(DMX_LAST_CLICKED).VALUE
             SHOW_DMX_Channel_Data()
         End If
         LbVALUES_SHOW()
@@ -544,8 +544,8 @@ endfunc:
 
         ' The master window is shown only while STATUS.DMX_MASTER is below &HFF, and before the
         ' errors are reset.
-        If VelvaLin.STATUS.DMX_MASTER < &HFF Then SHOW_DMX_MASTER()
-        VelvaLin.RESET_ERRORS()
+        If DMXFACEconsole.DMXface.STATUS.DMX_MASTER < &HFF Then SHOW_DMX_MASTER()
+        DMXFACEconsole.DMXface.RESET_ERRORS()
     End Sub
 
     Private Sub DMXMasterFaderToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDMXmaster.Click
@@ -583,7 +583,7 @@ endfunc:
             Exit Sub
         End If
         ' set INPORT_F(INDEX ) AS BEING PRESSED
-        If VelvaLin.OfflineMode Then                                 ' OFFLINE MODE includes sending the imputs to the OFFLINE inports
+        If DMXFACEconsole.DMXface.OfflineMode Then                                 ' OFFLINE MODE includes sending the imputs to the OFFLINE inports
             Try
                 DMXFACEconsole.DMXface.OFFLINE.IO_INPORT_SET(INDEX, True)
             Catch

@@ -76,10 +76,9 @@ Partial Public Class FrmDMXFACE
     Private ADDszeneMODE As Boolean = False             ' set by ADDSZENE BUTTON
     Private BLINKflag As Integer = 0                    ' maintained by BLINK timer
     ''' <summary>
-    ''' -1 lies below every valid button index and marks that no scene has been clicked yet. Test
-    ''' for it before using this value as an index.
+    ''' 1-based scene number of the last button pressed; 0 marks that no scene has been clicked yet.
     ''' </summary>
-    Private LastSceneNrClicked As Integer = -1          ' last button pressed , index of
+    Private LastSceneNrClicked As Integer = 0           ' last button pressed
 
     ' </GENERAL>
     ' ==========================================================================================================
@@ -188,7 +187,7 @@ Partial Public Class FrmDMXFACE
     ' ==========================================================================================================
     ' <FORM GLOBALS REFERENZEN>
 
-    Private WithEvents FRM_UNDO As FrmUNDO
+    Public WithEvents FRM_UNDO As FrmUNDO
 
     ''' <summary>
     ''' -1 means no source object has been chosen for a move, and it is not a valid index.

@@ -80,7 +80,7 @@ Public Class FrmEDITserial
         SetupSequenceCodeText()
 
         'on water set min number of lines
-        If VELVALINconsole.VelvaLin.Version < 5.27F Then
+        If DMXFACEconsole.DMXface.Version < 5.27F Then
             ' Must run before the loop below, which creates only MAX_LINES lines.
             MAX_LINES = 32
         End If
@@ -210,7 +210,7 @@ Public Class FrmEDITserial
 
                 Case SEQcommands.ADD_ASCII 'byte type number and characters 
                     cmbTYPE(IDX).Text = SEQcode_TEXT(CType(SEQ_DATA(CMD_idx), SEQcommands))
-                    txtDATA(IDX).Text = VelvaLinLIB.VISIBLEofASCII(SEQ_DATA(CMD_idx + 1), HEXMODE)
+                    txtDATA(IDX).Text = DMXfaceLIB.VISIBLEofASCII(SEQ_DATA(CMD_idx + 1), HEXMODE)
                     IDX += 1
 
                 Case SEQcommands.DMXfromTABLE_513, SEQcommands.DMXfromTABLE_257, SEQcommands.DMXasHEX_513, SEQcommands.DMXasHEX_257,
@@ -248,7 +248,7 @@ Public Class FrmEDITserial
 
                 Case Else  'others
                     cmbTYPE(IDX).Text = SEQcode_TEXT(CType(SEQ_DATA(CMD_idx), SEQcommands))
-                    txtDATA(IDX).Text = VelvaLinLIB.OBJECTtoTEXT(SEQ_DATA(CMD_idx + 1), False, "", False) 'get string from object
+                    txtDATA(IDX).Text = DMXfaceLIB.OBJECTtoTEXT(SEQ_DATA(CMD_idx + 1), False, "", False) 'get string from object
                     IDX += 1
 
             End Select
@@ -336,44 +336,44 @@ Public Class FrmEDITserial
         SEQcode_TEXT(SEQcommands.DMXas7BIT_257) = SEQcode_TEXT(SEQcommands.DMXas7BIT_1)
         SEQcode_TEXT(SEQcommands.DMXas7BIT_513) = SEQcode_TEXT(SEQcommands.DMXas7BIT_1)
 
-        If VELVALINconsole.VelvaLin.Version >= 5.18F Then
+        If DMXFACEconsole.DMXface.Version >= 5.18F Then
 
             SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_1) = "Insert DMX value, using table, no leading blank"
             AddToSequenceCodeList(SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_1))
         Else
             ' A command the controller version lacks still gets a text but is not added to the
             ' picker.
-            SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_1) = "Not available with VelvaLin Ver. " & VELVALINconsole.VelvaLin.Version
+            SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_1) = "Not available with VelvaLin Ver. " & DMXFACEconsole.DMXface.Version
         End If
         SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_257) = SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_1)
         SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_513) = SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_1)
 
-        If VELVALINconsole.VelvaLin.Version >= 5.18F Then
+        If DMXFACEconsole.DMXface.Version >= 5.18F Then
 
             SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_1) = "Insert DMX value, decimal without leading zeros"
             AddToSequenceCodeList(SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_1))
         Else
-            SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_1) = "Not available with VelvaLin Ver. " & VELVALINconsole.VelvaLin.Version
+            SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_1) = "Not available with VelvaLin Ver. " & DMXFACEconsole.DMXface.Version
         End If
         SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_257) = SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_1)
         SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_513) = SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_1)
 
-        If VELVALINconsole.VelvaLin.Version >= 5.29F Then
+        If DMXFACEconsole.DMXface.Version >= 5.29F Then
 
             SEQcode_TEXT(SEQcommands.InsertXORchecksum) = "Insert XOR checksum from position"
             AddToSequenceCodeList(SEQcode_TEXT(SEQcommands.InsertXORchecksum))
         Else
-            SEQcode_TEXT(SEQcommands.InsertXORchecksum) = "Not available with VelvaLin Ver. " & VELVALINconsole.VelvaLin.Version
+            SEQcode_TEXT(SEQcommands.InsertXORchecksum) = "Not available with VelvaLin Ver. " & DMXFACEconsole.DMXface.Version
         End If
-        If VELVALINconsole.VelvaLin.Version >= 5.31F Then
+        If DMXFACEconsole.DMXface.Version >= 5.31F Then
 
             SEQcode_TEXT(SEQcommands.InsertMODBUSchecksum) = "Insert MODBUS checksum from position"
             AddToSequenceCodeList(SEQcode_TEXT(SEQcommands.InsertMODBUSchecksum))
         Else
-            SEQcode_TEXT(SEQcommands.InsertMODBUSchecksum) = "Not available with VelvaLin Ver. " & VELVALINconsole.VelvaLin.Version
+            SEQcode_TEXT(SEQcommands.InsertMODBUSchecksum) = "Not available with VelvaLin Ver. " & DMXFACEconsole.DMXface.Version
         End If
 
-        If VELVALINconsole.VelvaLin.Version >= 5.41F Then
+        If DMXFACEconsole.DMXface.Version >= 5.41F Then
 
             SEQcode_TEXT(SEQcommands.FillToPositionPrevious) = "Fill up to position with previous character"
             AddToSequenceCodeList(SEQcode_TEXT(SEQcommands.FillToPositionPrevious))
@@ -383,9 +383,9 @@ Public Class FrmEDITserial
             AddToSequenceCodeList(SEQcode_TEXT(SEQcommands.FillToPositionBlank))
 
         Else
-            SEQcode_TEXT(SEQcommands.FillToPositionPrevious) = "Not available with VelvaLin Ver. " & VELVALINconsole.VelvaLin.Version
-            SEQcode_TEXT(SEQcommands.FillToPositionX00) = "Not available with VelvaLin Ver. " & VELVALINconsole.VelvaLin.Version
-            SEQcode_TEXT(SEQcommands.FillToPositionBlank) = "Not available with VelvaLin Ver. " & VELVALINconsole.VelvaLin.Version
+            SEQcode_TEXT(SEQcommands.FillToPositionPrevious) = "Not available with VelvaLin Ver. " & DMXFACEconsole.DMXface.Version
+            SEQcode_TEXT(SEQcommands.FillToPositionX00) = "Not available with VelvaLin Ver. " & DMXFACEconsole.DMXface.Version
+            SEQcode_TEXT(SEQcommands.FillToPositionBlank) = "Not available with VelvaLin Ver. " & DMXFACEconsole.DMXface.Version
         End If
 
     End Sub
@@ -421,74 +421,74 @@ Public Class FrmEDITserial
             Case SEQcode_TEXT(SEQcommands.DMXasBYTE_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXasBYTE_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX.OUT:", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX.OUT:", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.DMXasDEZIMAL_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXasDEZIMAL_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.DMXasHEX_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXasHEX_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.ADasBYTE)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.ADasBYTE
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_INPORT_ADandBUSPORT_AD, "IN.AD:", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_INPORT_ADandBUSPORT_AD, "IN.AD:", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.ADfromTABLE)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.ADfromTABLE
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_INPORT_ADandBUSPORT_AD, "IN.AD:", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_INPORT_ADandBUSPORT_AD, "IN.AD:", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.INPORTasBYTE)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.INPORTasBYTE
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_INPORT, "IN", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_INPORT, "IN", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.INPORTasCHAR)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.INPORTasCHAR
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_INPORT, "IN", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_INPORT, "IN", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.INPORTasONoff)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.INPORTasONoff
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_INPORT, "IN", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_INPORT, "IN", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.INSERTcharbuffer)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.INSERTcharbuffer
                 ' Unlike the other object types, this parses the data even when it is empty.
-                SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_CHARBUFFER, "CHAR", False)
+                SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_CHARBUFFER, "CHAR", False)
                 txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.DMXfromTABLE_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXfromTABLE_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.OUTPORTasBYTE)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.OUTPORTasBYTE
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_OUTPORT, "OUT", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_OUTPORT, "OUT", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.OUTPORTasCHAR)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.OUTPORTasCHAR
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_OUTPORT, "OUT", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_OUTPORT, "OUT", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.OUTPORTasONoff)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.OUTPORTasONoff
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_OUTPORT, "OUT", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_OUTPORT, "OUT", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.DMXasOSCvolume_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXasOSCvolume_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.CurrentDate) 'current date
 
@@ -507,53 +507,53 @@ Public Class FrmEDITserial
             Case SEQcode_TEXT(SEQcommands.DMXasDEZIMAL99_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXasDEZIMAL99_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.DMXas7BIT_1)    'dezimal 7 bit
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXas7BIT_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.DMXfromTABLEnoLEAD_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXfromTABLEnoLEAD_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.DMXasDEZIMALnoTRAIL_1)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.DMXasDEZIMALnoTRAIL_1
-                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", VelvaLinLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
+                If Not PARAMETERisEMPTY Then SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.TEXTtoOBJECT(txtDATA(IDX).Text, TMP_TEXT, "", DMXfaceLIB.ALLOW_DMXOUT, "DMX", False) : txtDATA(IDX).Text = TMP_TEXT
 
             Case SEQcode_TEXT(SEQcommands.InsertXORchecksum) 'insert xor checksum from position ... 
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.InsertXORchecksum
                 ' The position is entered one-based, is bounded to 1..255, and is stored minus
                 ' one. Entering 5 stores 4 and shows "Start position: 5" again.
-                SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
+                SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
                 txtDATA(IDX).Text = "Start position: " & SEQ_DATA(TMP_IDX + 1) + 1.ToString
 
             Case SEQcode_TEXT(SEQcommands.InsertMODBUSchecksum) 'insert modbus checksum from position ... 
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.InsertMODBUSchecksum
-                SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
+                SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
                 txtDATA(IDX).Text = "Start position: " & SEQ_DATA(TMP_IDX + 1) + 1.ToString
 
             Case SEQcode_TEXT(SEQcommands.FillToPositionPrevious)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.FillToPositionPrevious
-                SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
+                SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
                 txtDATA(IDX).Text = "Up to position: " & SEQ_DATA(TMP_IDX + 1) + 1.ToString
 
             Case SEQcode_TEXT(SEQcommands.FillToPositionX00)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.FillToPositionX00
-                SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
+                SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
                 txtDATA(IDX).Text = "Up to position: " & SEQ_DATA(TMP_IDX + 1) + 1.ToString
 
             Case SEQcode_TEXT(SEQcommands.FillToPositionBlank)
 
                 SEQ_DATA(TMP_IDX) = SEQcommands.FillToPositionBlank
-                SEQ_DATA(TMP_IDX + 1) = VelvaLinLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
+                SEQ_DATA(TMP_IDX + 1) = DMXfaceLIB.ToInteger(txtDATA(IDX).Text, 1, 255, 1, True) - 1
                 txtDATA(IDX).Text = "Up to position: " & SEQ_DATA(TMP_IDX + 1) + 1.ToString
 
             Case Else
@@ -567,8 +567,8 @@ Public Class FrmEDITserial
                     Else
                         ' The text becomes a character code and is shown again in the current hex
                         ' or decimal form.
-                        sign = VelvaLinLIB.ASCIIofVISIBLE(txtDATA(IDX).Text)
-                        txtDATA(IDX).Text = VelvaLinLIB.VISIBLEofASCII(sign, HEXMODE)
+                        sign = DMXfaceLIB.ASCIIofVISIBLE(txtDATA(IDX).Text)
+                        txtDATA(IDX).Text = DMXfaceLIB.VISIBLEofASCII(sign, HEXMODE)
                         SEQ_DATA(TMP_IDX + 1) = sign
                     End If
                 End If
@@ -609,19 +609,19 @@ Public Class FrmEDITserial
         ' compared and stored as is.
         ReDim Preserve TEMP_DATA(DATALENGTH - 1)
         'check if has chnages
-        If VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).SequenceType = SequenzType _
-            AndAlso VelvaLinLIB.Compare_Array(TEMP_DATA, VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).Data) Then
+        If DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SequenzType _
+            AndAlso DMXfaceLIB.Compare_Array(TEMP_DATA, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data) Then
             'call back change done
             RaiseEvent EDIT_OKDONE(SEQ_IDX, False) 'not has changes
         Else
             'copy data to sequence object
-            Call VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).CLEAR()  'clear sequence
+            Call DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).CLEAR()  'clear sequence
             ' Reached only when the type or the packed data differ from the stored sequence. CLEAR
             ' runs first, then the type is set and Data is sized to exactly DATALENGTH before the
             ' copy.
-            VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).SequenceType = SequenzType
-            ReDim VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).Data(DATALENGTH - 1)
-            Array.Copy(TEMP_DATA, VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).Data, DATALENGTH)
+            DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SequenzType
+            ReDim DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data(DATALENGTH - 1)
+            Array.Copy(TEMP_DATA, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data, DATALENGTH)
             'call back change done 
             RaiseEvent EDIT_OKDONE(SEQ_IDX, True)   'has changes
             ' This only disposes the Modbus view and does not close this form. The unchanged
@@ -665,7 +665,7 @@ Public Class FrmEDITserial
         If Me.SequenzType = SEQtype.SERIAL_PORT2 Then PORT = 1 Else SequenzType = SEQtype.SERIAL_PORT1 : PORT = 0
 
         'get last data 
-        If VELVALINconsole.VelvaLin.GET_RS232lastRX(RET, PORT) = 0 Then
+        If DMXFACEconsole.DMXface.GET_RS232lastRX(RET, PORT) = 0 Then
 
             If RET = "" Then
                 MsgBox("No received data available!", vbInformation)
@@ -822,7 +822,7 @@ Public Class FrmEDITserial
     Private Sub DcmbTYPE_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         lstSELECT.Hide()    'hide list
         ' Records the clicked line for insert, delete and string input.
-        LastLineCLickend = VelvaLinLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
+        LastLineCLickend = DMXfaceLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
     End Sub
 
     ''' <summary>
@@ -850,7 +850,7 @@ Public Class FrmEDITserial
     Private Sub DtxtDATA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtxtDATA.Click
 
         'last selected data field
-        LastLineCLickend = VelvaLinLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
+        LastLineCLickend = DMXfaceLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
         lstSELECT.Hide()  'hide the list
 
     End Sub
@@ -887,21 +887,21 @@ Public Class FrmEDITserial
                 lstSELECT.Items.Add("Character number as dHexCode format 0x.. e.g. 0x3A")
 
             Case SEQcommands.ADasBYTE, SEQcommands.ADfromTABLE
-                Call VelvaLinLIB.OBJECTStoLISTBOX(lstSELECT, VelvaLinLIB.ALLOW_INPORT_ADandBUSPORT_AD, "", "", Nothing)
+                Call DMXfaceLIB.OBJECTStoLISTBOX(lstSELECT, DMXfaceLIB.ALLOW_INPORT_ADandBUSPORT_AD, "", "", Nothing)
 
             Case SEQcommands.INPORTasBYTE, SEQcommands.INPORTasCHAR, SEQcommands.INPORTasONoff
-                Call VelvaLinLIB.OBJECTStoLISTBOX(lstSELECT, VelvaLinLIB.ALLOW_INPORT, "", "", Nothing)
+                Call DMXfaceLIB.OBJECTStoLISTBOX(lstSELECT, DMXfaceLIB.ALLOW_INPORT, "", "", Nothing)
 
             Case SEQcommands.OUTPORTasBYTE, SEQcommands.OUTPORTasCHAR, SEQcommands.OUTPORTasONoff
-                Call VelvaLinLIB.OBJECTStoLISTBOX(lstSELECT, VelvaLinLIB.ALLOW_OUTPORT, "", "", Nothing)
+                Call DMXfaceLIB.OBJECTStoLISTBOX(lstSELECT, DMXfaceLIB.ALLOW_OUTPORT, "", "", Nothing)
 
             Case SEQcommands.INSERTcharbuffer
-                Call VelvaLinLIB.OBJECTStoLISTBOX(lstSELECT, VelvaLinLIB.ALLOW_CHARBUFFER, "", "", Nothing)
+                Call DMXfaceLIB.OBJECTStoLISTBOX(lstSELECT, DMXfaceLIB.ALLOW_CHARBUFFER, "", "", Nothing)
 
             Case SEQcommands.DMXasBYTE_1, SEQcommands.DMXasDEZIMAL_1, SEQcommands.DMXasHEX_1, SEQcommands.DMXfromTABLE_1,
                 SEQcommands.DMXasOSCvolume_1, SEQcommands.DMXasDEZIMAL99_1, SEQcommands.DMXas7BIT_1, SEQcommands.DMXfromTABLEnoLEAD_1,
                 SEQcommands.DMXasDEZIMALnoTRAIL_1
-                Call VelvaLinLIB.OBJECTStoLISTBOX(lstSELECT, VelvaLinLIB.ALLOW_DMXOUT, "", "", Nothing)
+                Call DMXfaceLIB.OBJECTStoLISTBOX(lstSELECT, DMXfaceLIB.ALLOW_DMXOUT, "", "", Nothing)
 
             Case SEQcommands.CurrentDate, SEQcommands.CurrentTime
                 lstSELECT.Items.Add("No option available")
@@ -927,7 +927,7 @@ Public Class FrmEDITserial
             End If
 
             lstSELECT.Visible = True
-            Call VelvaLinLIB.SET_LISTBOX(lstSELECT, txtDATA(IDX).Text, False)
+            Call DMXfaceLIB.SET_LISTBOX(lstSELECT, txtDATA(IDX).Text, False)
 
         End If
 
@@ -941,7 +941,7 @@ Public Class FrmEDITserial
             ' For the type picker the item is an exact SEQcode_TEXT string, which is what
             ' COMPILE_LINE matches on.
             LAST_LISTBOX_SENDER.text = lstSELECT.SelectedItem
-            Dim IDX As Integer = VelvaLinLIB.ToInteger(LAST_LISTBOX_SENDER.name, 0, Integer.MaxValue, 0, True)
+            Dim IDX As Integer = DMXfaceLIB.ToInteger(LAST_LISTBOX_SENDER.name, 0, Integer.MaxValue, 0, True)
             'compile command 
             If InStr(LAST_LISTBOX_SENDER.name, "DcmbTYPE") = 0 Then
                 Call COMPILE_LINE(IDX)
@@ -971,13 +971,13 @@ Public Class FrmEDITserial
         End If
 
         ' Preselects the line's current type in the list.
-        Call VelvaLinLIB.SET_LISTBOX(lstSELECT, cmbTYPE(IDX).Text, False)
+        Call DMXfaceLIB.SET_LISTBOX(lstSELECT, cmbTYPE(IDX).Text, False)
         lstSELECT.Show() 'show list
 
     End Sub
 
     Private Sub DtxtDATA_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dtxtDATA.KeyDown
-        Dim IDX As Integer = VelvaLinLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
+        Dim IDX As Integer = DMXfaceLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
         ' Ctrl+C copies the whole line, type and data. Ctrl+V fills both only after a Ctrl+C in
         ' this form, and the pasted line is compiled when the box loses focus.
         If e.Control And e.KeyCode = Keys.C Then

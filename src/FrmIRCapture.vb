@@ -99,7 +99,7 @@ Public Class FrmIRcapture
         IRdata(0).Initialize()
         IRdata(1).Initialize()
 
-        With VelvaLin.SEQUENCE(SEQ_IDX)
+        With DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX)
             If .SequenceType <> SEQtype.IR_CODE Then Exit Sub
 
             If .Data.Length < 1 Then Exit Sub
@@ -304,7 +304,7 @@ Public Class FrmIRcapture
         If sender.name = "cmdCAPTURE2" Then STARTindex = 1          'choose buffer2 for upload
 
         If CAPTUREonoff = 0 Then
-            If VelvaLin.SET_IRsequenceCaptureEnable() = 0 Then
+            If DMXFACEconsole.DMXface.SET_IRsequenceCaptureEnable() = 0 Then
                 cmdCAPTURE(STARTindex).Text = "Waiting for IR data"
                 cmdCAPTURE(STARTindex).BackgroundImage = My.Resources.Button_Rot
                 TIMER1.Interval = 200
@@ -315,7 +315,7 @@ Public Class FrmIRcapture
             ' Clicking the button of the buffer that is waiting cancels the capture. Clicking the
             ' other buffer's button only redirects the pending capture to it.
             If CAPTUREonoff = STARTindex + 1 Then
-                VelvaLin.RESET_IRcapture()
+                DMXFACEconsole.DMXface.RESET_IRcapture()
                 cmdCAPTURE(STARTindex).Text = "Start capture"
                 cmdCAPTURE(STARTindex).BackgroundImage = My.Resources.Button_Grün
                 TIMER1.Enabled = False
@@ -337,14 +337,14 @@ Public Class FrmIRcapture
 
         Dim STATUSflag As Integer = 0
 
-        VelvaLin.GET_IRstatus(STATUSflag)
+        DMXFACEconsole.DMXface.GET_IRstatus(STATUSflag)
 
         Dim FARBEstring As String = ""
         ' A clear irfertig bit is taken as capture finished. The timer is then stopped before the
         ' data is read into the waiting buffer.
         If (STATUSflag And _VelvaLin.STATUSbitMaske.irfertig) = 0 Then
             'readout data
-            VelvaLin.GET_IRsequenceDATA(FARBEstring)
+            DMXFACEconsole.DMXface.GET_IRsequenceDATA(FARBEstring)
             TIMER1.Enabled = False
 
             ' CAPTUREonoff may have been reset by a cancel between ticks; data is stored only
@@ -508,7 +508,7 @@ Public Class FrmIRcapture
         ' With both codes unused, the slot is cleared rather than saved empty.
         If IRdata(0).SEQUENZtyp = SEQtype.NOT_USED And IRdata(1).SEQUENZtyp = SEQtype.NOT_USED Then
 
-            VelvaLin.SEQUENCE(SEQ_IDX).CLEAR()
+            DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).CLEAR()
             RaiseEvent IR_DATA_DONE(SEQ_IDX, True)
             Exit Sub
 
@@ -538,14 +538,14 @@ Public Class FrmIRcapture
         End If
 
         If SEQUENCE.Length = 0 Then
-            VelvaLin.SEQUENCE(SEQ_IDX).CLEAR()
+            DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).CLEAR()
             RaiseEvent IR_DATA_DONE(SEQ_IDX, True)
-        ElseIf Compare_Array(VelvaLin.SEQUENCE(SEQ_IDX).Data, SEQUENCE) = True AndAlso VelvaLin.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.IR_CODE Then
+        ElseIf Compare_Array(DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data, SEQUENCE) = True AndAlso DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.IR_CODE Then
             RaiseEvent IR_DATA_DONE(SEQ_IDX, False)
         Else
             If SEQUENCE.Length <> 0 Then
-                VelvaLin.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.IR_CODE
-                Copy_Array(SEQUENCE, VelvaLin.SEQUENCE(SEQ_IDX).Data)
+                DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.IR_CODE
+                Copy_Array(SEQUENCE, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data)
             End If
             RaiseEvent IR_DATA_DONE(SEQ_IDX, True)
         End If

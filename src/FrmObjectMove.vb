@@ -34,7 +34,7 @@ Public Class FrmObjectMove
         ' Skips the row when either side parses to NOTHNG.
         If FromObject = ObjectNr.NOTHNG Or ToObject = ObjectNr.NOTHNG Then Continue For
 
-        Call VelvaLin.ReplaceObject(FromObject, ToObject, ForbiddenObjects, AddressOf _ShowProgress)
+        Call DMXFACEconsole.DMXface.ReplaceObject(FromObject, ToObject, ForbiddenObjects, AddressOf _ShowProgress)
       End If
     Next
 

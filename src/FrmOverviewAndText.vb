@@ -46,14 +46,14 @@ Public Class FrmOverviewAndText
     End Sub
 
     Private Sub FrmSCENENwahl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        VelvaLinLIB.SET_WINDOW_LOCATION(Me, My.Settings.frmLOCATION_OVERVIEW_TEXT)
+        DMXfaceLIB.SET_WINDOW_LOCATION(Me, My.Settings.frmLOCATION_OVERVIEW_TEXT)
         ' The setup must be loaded before the object arrays below are read.
-        If VELVALINconsole.VelvaLin.SETUP.setupLOADED = False Then VELVALINconsole.VelvaLin.LOAD_SETUP(VELVALINconsole.VelvaLin.SETUP)
+        If DMXFACEconsole.DMXface.SETUP.setupLOADED = False Then DMXFACEconsole.DMXface.LOAD_SETUP(DMXFACEconsole.DMXface.SETUP)
         ' Port buttons are hidden when there are no ports of that kind to list.
-        If VELVALINconsole.VelvaLin.OUTPORT.Length = 0 Then cmdOUTPORTS.Visible = False
-        If VELVALINconsole.VelvaLin.INPORT.Length = 0 Then cmdINPORTS.Visible = False
+        If DMXFACEconsole.DMXface.OUTPORT.Length = 0 Then cmdOUTPORTS.Visible = False
+        If DMXFACEconsole.DMXface.INPORT.Length = 0 Then cmdINPORTS.Visible = False
         ' Versions below 5.5 get no Timer or CharBuffer buttons.
-        If VELVALINconsole.VelvaLin.Version < 5.5F Then
+        If DMXFACEconsole.DMXface.Version < 5.5F Then
             CmdTIMER.Visible = False
             CmdCharBuffer.Visible = False
         End If
@@ -77,7 +77,7 @@ Public Class FrmOverviewAndText
     ''' </summary>
     Public Sub SHOWitems(ByVal SHOWITEM As ObjectNr)
         ' The main form keeps the last shown kind so it can be opened on that kind again.
-        FrmVELVALIN.TEXT_AND_OVERVIW_LAST_SHOWN = SHOWITEM
+        FrmDMXFACE.TEXT_AND_OVERVIW_LAST_SHOWN = SHOWITEM
         SHOW_ITEM = SHOWITEM
         Me.DG.Rows.Clear()
         Me.DG.Columns.Clear()
@@ -118,34 +118,34 @@ Public Class FrmOverviewAndText
                     .Columns(7).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .Columns(7).ReadOnly = True
                     ' RowCount is set before the loop so every Rows(s) used below already exists.
-                    .RowCount = VELVALINconsole.VelvaLin.SCENE.Length
-                    For s As Integer = 0 To VELVALINconsole.VelvaLin.SCENE.Length - 1
+                    .RowCount = DMXFACEconsole.DMXface.SCENE.Length
+                    For s As Integer = 0 To DMXFACEconsole.DMXface.SCENE.Length - 1
                         ' Odd indexes (the 2nd, 4th, and so on row) get the Lavender stripe.
                         If (s And 1) Then .Rows(s).DefaultCellStyle.BackColor = Color.Lavender
                         ' Numbers are shown 1-based. Save and compare subtract 1 again.
                         .Rows(s).Cells(0).Value = s + 1
 
-                        .Rows(s).Cells(1).Value = VELVALINconsole.VelvaLin.SCENE(s).TEXT
+                        .Rows(s).Cells(1).Value = DMXFACEconsole.DMXface.SCENE(s).TEXT
                         ' A fade time of 0 leaves the cell empty.
-                        If VELVALINconsole.VelvaLin.SCENE(s).FADEtime > 0 Then
+                        If DMXFACEconsole.DMXface.SCENE(s).FADEtime > 0 Then
                             Dim FADEstring As String = ""
-                            FADEstring = VELVALINconsole.VelvaLin.GetFadeStringFrom10tel(VELVALINconsole.VelvaLin.SCENE(s).FADEtime)
+                            FADEstring = DMXFACEconsole.DMXface.GetFadeStringFrom10tel(DMXFACEconsole.DMXface.SCENE(s).FADEtime)
                             .Rows(s).Cells(2).Value = FADEstring
                         End If
                         ' From version 5.03, TIMERaction and TIMERnumber are read as bit masks
                         ' over timers 1 to 8. Older setups use the Else branch, where TIMERnumber
                         ' is a single 0-based timer and TIMERaction 1 means SET.
-                        If VELVALINconsole.VelvaLin.Version >= 5.03F Then
+                        If DMXFACEconsole.DMXface.Version >= 5.03F Then
                             Dim timer_SET As String = ""
                             Dim timer_reSET As String = ""
                             Dim action As Integer = 0
                             ' A hold time of 65535 leaves the SET, Time and Next Scene cells
                             ' empty. Only the RESET cell can still be filled.
-                            If VELVALINconsole.VelvaLin.SCENE(s).TIMERholdtime < 65535 Then
+                            If DMXFACEconsole.DMXface.SCENE(s).TIMERholdtime < 65535 Then
                                 ' The SET timers are the bits set in both TIMERnumber and
                                 ' TIMERaction. Example: TIMERnumber 5 (binary 101) and TIMERaction
                                 ' 1 give 1, which is timer "1".
-                                action = VELVALINconsole.VelvaLin.SCENE(s).TIMERaction And VELVALINconsole.VelvaLin.SCENE(s).TIMERnumber
+                                action = DMXFACEconsole.DMXface.SCENE(s).TIMERaction And DMXFACEconsole.DMXface.SCENE(s).TIMERnumber
                                 If action <> 0 Then timer_SET = GETtimerNR(action)
                             End If
 
@@ -154,8 +154,8 @@ Public Class FrmOverviewAndText
                             ' bits. Example: TIMERnumber 5 and TIMERaction 1 give 254 And 5 = 4,
                             ' which is timer "3". This is worked out even when TIMERholdtime is
                             ' 65535.
-                            action = 255 - VELVALINconsole.VelvaLin.SCENE(s).TIMERaction
-                            action = action And VELVALINconsole.VelvaLin.SCENE(s).TIMERnumber
+                            action = 255 - DMXFACEconsole.DMXface.SCENE(s).TIMERaction
+                            action = action And DMXFACEconsole.DMXface.SCENE(s).TIMERnumber
                             ' The RESET text keeps a trailing space. It ends up in the cell and in
                             ' any CSV export.
                             If action <> 0 Then timer_reSET &= GETtimerNR(action) & " "
@@ -165,20 +165,20 @@ Public Class FrmOverviewAndText
                                 .Rows(s).Cells(3).Style.BackColor = Color.Lime
 
                                 With .Rows(s).Cells(5) 'TIME
-                                    VelvaLinLIB.ShowTIMERtime(.Value, VELVALINconsole.VelvaLin.SCENE(s).TIMERholdtime)
+                                    DMXfaceLIB.ShowTIMERtime(.Value, DMXFACEconsole.DMXface.SCENE(s).TIMERholdtime)
                                 End With
                                 ' When HasChanged is set, only the first call object is shown,
                                 ' with False as the second argument. Otherwise every entry up to
                                 ' TIMER_CALLS_LEN is listed, comma separated, and entries equal to
                                 ' 65535 are skipped.
-                                If VELVALINconsole.VelvaLin.SCENE(s).HasChanged Then
-                                    .Rows(s).Cells(6).Value = VelvaLinLIB.OBJECTtoTEXT(VELVALINconsole.VelvaLin.SCENE(s).TIMER_CALL_OBJECTS(0), False, "", False)
+                                If DMXFACEconsole.DMXface.SCENE(s).HasChanged Then
+                                    .Rows(s).Cells(6).Value = DMXfaceLIB.OBJECTtoTEXT(DMXFACEconsole.DMXface.SCENE(s).TIMER_CALL_OBJECTS(0), False, "", False)
                                 Else
                                     Dim nextSCENE As String = ""
-                                    For i As Integer = 0 To VELVALINconsole.VelvaLin.SCENE(s).TIMER_CALLS_LEN - 1
-                                        If VELVALINconsole.VelvaLin.SCENE(s).TIMER_CALL_OBJECTS(i) <> 65535 Then
+                                    For i As Integer = 0 To DMXFACEconsole.DMXface.SCENE(s).TIMER_CALLS_LEN - 1
+                                        If DMXFACEconsole.DMXface.SCENE(s).TIMER_CALL_OBJECTS(i) <> 65535 Then
                                             If nextSCENE.Length > 0 Then nextSCENE &= ", "
-                                            nextSCENE &= VelvaLinLIB.OBJECTtoTEXT(VELVALINconsole.VelvaLin.SCENE(s).TIMER_CALL_OBJECTS(i), True, "", False)
+                                            nextSCENE &= DMXfaceLIB.OBJECTtoTEXT(DMXFACEconsole.DMXface.SCENE(s).TIMER_CALL_OBJECTS(i), True, "", False)
                                         End If
                                     Next
                                     .Rows(s).Cells(6).Value = nextSCENE
@@ -189,23 +189,23 @@ Public Class FrmOverviewAndText
                                 .Rows(s).Cells(4).Style.BackColor = Color.Red
                             End If
                         Else
-                            If VELVALINconsole.VelvaLin.SCENE(s).TIMERholdtime < 65535 Then
-                                If VELVALINconsole.VelvaLin.SCENE(s).TIMERaction = 1 Then 'SET
-                                    .Rows(s).Cells(3).Value = (VELVALINconsole.VelvaLin.SCENE(s).TIMERnumber + 1).ToString & " SET"
+                            If DMXFACEconsole.DMXface.SCENE(s).TIMERholdtime < 65535 Then
+                                If DMXFACEconsole.DMXface.SCENE(s).TIMERaction = 1 Then 'SET
+                                    .Rows(s).Cells(3).Value = (DMXFACEconsole.DMXface.SCENE(s).TIMERnumber + 1).ToString & " SET"
                                     .Rows(s).Cells(3).Style.BackColor = Color.Lime
                                     With .Rows(s).Cells(5) 'TIME
-                                        VelvaLinLIB.ShowTIMERtime(.Value, VELVALINconsole.VelvaLin.SCENE(s).TIMERholdtime)
+                                        DMXfaceLIB.ShowTIMERtime(.Value, DMXFACEconsole.DMXface.SCENE(s).TIMERholdtime)
                                     End With
                                 Else
                                     .Rows(s).Cells(4).Style.BackColor = Color.Red 'RESET
-                                    .Rows(s).Cells(4).Value = (VELVALINconsole.VelvaLin.SCENE(s).TIMERnumber + 1).ToString & " RES"
+                                    .Rows(s).Cells(4).Value = (DMXFACEconsole.DMXface.SCENE(s).TIMERnumber + 1).ToString & " RES"
                                 End If
-                                .Rows(s).Cells(6).Value = VelvaLinLIB.OBJECTtoTEXT(VELVALINconsole.VelvaLin.SCENE(s).TIMER_CALL_OBJECTS(0), False, "", False)
+                                .Rows(s).Cells(6).Value = DMXfaceLIB.OBJECTtoTEXT(DMXFACEconsole.DMXface.SCENE(s).TIMER_CALL_OBJECTS(0), False, "", False)
                             End If
                         End If
                         ' An audio trigger is shown only as a dark blue cell, with no text, so it
                         ' does not appear in a CSV export.
-                        If VELVALINconsole.VelvaLin.SCENE(s).AUDIOtrigger > 0 Then .Rows(s).Cells(7).Style.BackColor = Color.DarkBlue
+                        If DMXFACEconsole.DMXface.SCENE(s).AUDIOtrigger > 0 Then .Rows(s).Cells(7).Style.BackColor = Color.DarkBlue
                     Next
                 End With
 
@@ -222,11 +222,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.PROGRAM.Length
-                    For p_nr As Integer = 0 To VELVALINconsole.VelvaLin.PROGRAM.Length - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.PROGRAM.Length
+                    For p_nr As Integer = 0 To DMXFACEconsole.DMXface.PROGRAM.Length - 1
                         If (p_nr And 1) Then .Rows(p_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(p_nr).Cells(0).Value = p_nr + 1
-                        DG.Rows(p_nr).Cells(1).Value = VELVALINconsole.VelvaLin.PROGRAM(p_nr).TEXT
+                        DG.Rows(p_nr).Cells(1).Value = DMXFACEconsole.DMXface.PROGRAM(p_nr).TEXT
                     Next
                 End With
 
@@ -243,11 +243,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.TRIGGER.Length
-                    For p_nr As Integer = 0 To VELVALINconsole.VelvaLin.TRIGGER.Length - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.TRIGGER.Length
+                    For p_nr As Integer = 0 To DMXFACEconsole.DMXface.TRIGGER.Length - 1
                         If (p_nr And 1) Then .Rows(p_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(p_nr).Cells(0).Value = p_nr + 1
-                        DG.Rows(p_nr).Cells(1).Value = VELVALINconsole.VelvaLin.TRIGGER(p_nr).TEXT
+                        DG.Rows(p_nr).Cells(1).Value = DMXFACEconsole.DMXface.TRIGGER(p_nr).TEXT
                     Next
                 End With
 
@@ -264,11 +264,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.SEQUENCE.Length
-                    For p_nr As Integer = 0 To VELVALINconsole.VelvaLin.SEQUENCE.Length - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.SEQUENCE.Length
+                    For p_nr As Integer = 0 To DMXFACEconsole.DMXface.SEQUENCE.Length - 1
                         If (p_nr And 1) Then .Rows(p_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(p_nr).Cells(0).Value = p_nr + 1
-                        DG.Rows(p_nr).Cells(1).Value = VELVALINconsole.VelvaLin.SEQUENCE(p_nr).TEXT
+                        DG.Rows(p_nr).Cells(1).Value = DMXFACEconsole.DMXface.SEQUENCE(p_nr).TEXT
                     Next
                 End With
 
@@ -286,11 +286,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
                     ' The channel list has DMX_LIMIT_TOTAL rows, not the length of DMX_Channels.
-                    DG.RowCount = VELVALINconsole.VelvaLin.DMX_LIMIT_TOTAL
-                    For CHANNEL As Integer = 0 To VELVALINconsole.VelvaLin.DMX_LIMIT_TOTAL - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL
+                    For CHANNEL As Integer = 0 To DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL - 1
                         If (CHANNEL And 1) Then .Rows(CHANNEL).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(CHANNEL).Cells(0).Value = CHANNEL + 1
-                        DG.Rows(CHANNEL).Cells(1).Value = VELVALINconsole.VelvaLin.DMX_Channels(CHANNEL).TEXT
+                        DG.Rows(CHANNEL).Cells(1).Value = DMXFACEconsole.DMXface.DMX_Channels(CHANNEL).TEXT
                     Next
                 End With
 
@@ -307,11 +307,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.OUTPORT.Length
-                    For p_nr As Integer = 0 To VELVALINconsole.VelvaLin.OUTPORT.Length - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.OUTPORT.Length
+                    For p_nr As Integer = 0 To DMXFACEconsole.DMXface.OUTPORT.Length - 1
                         If (p_nr And 1) Then .Rows(p_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(p_nr).Cells(0).Value = p_nr + 1
-                        DG.Rows(p_nr).Cells(1).Value = VELVALINconsole.VelvaLin.OUTPORT(p_nr).TEXT
+                        DG.Rows(p_nr).Cells(1).Value = DMXFACEconsole.DMXface.OUTPORT(p_nr).TEXT
                     Next
                 End With
             ' PORTS and INPORT_AD both show the inport list.
@@ -328,11 +328,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.INPORT.Length
-                    For p_nr As Integer = 0 To VELVALINconsole.VelvaLin.INPORT.Length - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.INPORT.Length
+                    For p_nr As Integer = 0 To DMXFACEconsole.DMXface.INPORT.Length - 1
                         If (p_nr And 1) Then .Rows(p_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(p_nr).Cells(0).Value = p_nr + 1
-                        DG.Rows(p_nr).Cells(1).Value = VELVALINconsole.VelvaLin.INPORT(p_nr).TEXT
+                        DG.Rows(p_nr).Cells(1).Value = DMXFACEconsole.DMXface.INPORT(p_nr).TEXT
                     Next
                 End With
 
@@ -350,11 +350,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.BUSPORT.Count
-                    For p_nr As Integer = 0 To VELVALINconsole.VelvaLin.BUSPORT.Count - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.BUSPORT.Count
+                    For p_nr As Integer = 0 To DMXFACEconsole.DMXface.BUSPORT.Count - 1
                         If (p_nr And 1) Then .Rows(p_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(p_nr).Cells(0).Value = p_nr + 1
-                        DG.Rows(p_nr).Cells(1).Value = VELVALINconsole.VelvaLin.BUSPORT(p_nr).TEXT
+                        DG.Rows(p_nr).Cells(1).Value = DMXFACEconsole.DMXface.BUSPORT(p_nr).TEXT
                     Next
                 End With
 
@@ -377,7 +377,7 @@ Public Class FrmOverviewAndText
                     For t_nr As Integer = 0 To 7
                         If (t_nr And 1) Then .Rows(t_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(t_nr).Cells(0).Value = t_nr + 1
-                        DG.Rows(t_nr).Cells(1).Value = VELVALINconsole.VelvaLin.TIMER(t_nr).TEXT
+                        DG.Rows(t_nr).Cells(1).Value = DMXFACEconsole.DMXface.TIMER(t_nr).TEXT
                     Next
                 End With
             Case ObjectNr.BUFFERS
@@ -393,11 +393,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.CHARbuffer.Count
-                    For b_nr As Integer = 0 To VELVALINconsole.VelvaLin.CHARbuffer.Count - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.CHARbuffer.Count
+                    For b_nr As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
                         If (b_nr And 1) Then .Rows(b_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(b_nr).Cells(0).Value = b_nr + 1
-                        DG.Rows(b_nr).Cells(1).Value = VELVALINconsole.VelvaLin.CHARbuffer(b_nr).TEXT
+                        DG.Rows(b_nr).Cells(1).Value = DMXFACEconsole.DMXface.CHARbuffer(b_nr).TEXT
                     Next
                 End With
 
@@ -414,11 +414,11 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.TIMELINE.Count
-                    For b_nr As Integer = 0 To VELVALINconsole.VelvaLin.TIMELINE.Count - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.TIMELINE.Count
+                    For b_nr As Integer = 0 To DMXFACEconsole.DMXface.TIMELINE.Count - 1
                         If (b_nr And 1) Then .Rows(b_nr).DefaultCellStyle.BackColor = Color.Lavender
                         DG.Rows(b_nr).Cells(0).Value = b_nr + 1
-                        DG.Rows(b_nr).Cells(1).Value = VELVALINconsole.VelvaLin.TIMELINE(b_nr).Text
+                        DG.Rows(b_nr).Cells(1).Value = DMXFACEconsole.DMXface.TIMELINE(b_nr).Text
                     Next
                 End With
 
@@ -435,14 +435,14 @@ Public Class FrmOverviewAndText
                     .Columns(1).Width = 300
                     .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     .Columns(1).DefaultCellStyle.Font = New System.Drawing.Font("ARIAL", 10, FontStyle.Bold)
-                    DG.RowCount = VELVALINconsole.VelvaLin.LCD_DATA.LCDpage.Count
-                    For nr As Integer = 0 To VELVALINconsole.VelvaLin.LCD_DATA.LCDpage.Count - 1
+                    DG.RowCount = DMXFACEconsole.DMXface.LCD_DATA.LCDpage.Count
+                    For nr As Integer = 0 To DMXFACEconsole.DMXface.LCD_DATA.LCDpage.Count - 1
                         If (nr And 1) Then .Rows(nr).DefaultCellStyle.BackColor = Color.Lavender
                         ' LCD pages are numbered from 0, not 1. Here the shown number is the
                         ' LCDpage index itself, so CheckTEXTchanges and CmdSAVE_Click use it
                         ' without the - 1 applied to every other kind.
                         DG.Rows(nr).Cells(0).Value = nr
-                        DG.Rows(nr).Cells(1).Value = VELVALINconsole.VelvaLin.LCD_DATA.LCDpage(nr).TEXT
+                        DG.Rows(nr).Cells(1).Value = DMXFACEconsole.DMXface.LCD_DATA.LCDpage(nr).TEXT
                     Next
                 End With
         End Select
@@ -484,67 +484,67 @@ Public Class FrmOverviewAndText
         Dim data As Integer = 0
         Select Case SHOW_ITEM
             Case ObjectNr.SCENE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.SCENE.Count - 1
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.SCENE.Count - 1
                     ' The store index comes from the number in column 0 minus 1, not from the row
                     ' position. The number cells are read-only so the two stay in step.
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.SCENE(data).TEXT Then Return True
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.SCENE(data).TEXT Then Return True
                 Next
             Case ObjectNr.PROGRAM
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.PROGRAM.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.PROGRAM(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.PROGRAM.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.PROGRAM(data).TEXT Then Return True
                 Next
             Case ObjectNr.TRIGGER
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.TRIGGER.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.TRIGGER(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.TRIGGER.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.TRIGGER(data).TEXT Then Return True
                 Next
             Case ObjectNr.SEQUENCE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.SEQUENCE.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.SEQUENCE(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.SEQUENCE.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.SEQUENCE(data).TEXT Then Return True
                 Next
             Case ObjectNr.DMXOUT
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.DMX_LIMIT_SCENE - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.DMX_Channels(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.DMX_LIMIT_SCENE - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.DMX_Channels(data).TEXT Then Return True
                 Next
             Case ObjectNr.PORTS, ObjectNr.INPORT_AD
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.INPORT.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.INPORT(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.INPORT.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.INPORT(data).TEXT Then Return True
                 Next
             Case ObjectNr.OUTPORT
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.OUTPORT.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.OUTPORT(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.OUTPORT.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.OUTPORT(data).TEXT Then Return True
                 Next
             Case ObjectNr.BUSPORT, ObjectNr.BUSPORT_AD
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.BUSPORT.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.BUSPORT(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.BUSPORT.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.BUSPORT(data).TEXT Then Return True
                 Next
 
             Case ObjectNr.TIMER
                 For rowNr As Integer = 0 To 7
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.TIMER(data).TEXT Then Return True
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.TIMER(data).TEXT Then Return True
                 Next
             Case ObjectNr.BUFFERS
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.CHARbuffer.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.CHARbuffer(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.CHARbuffer(data).TEXT Then Return True
                 Next
             Case ObjectNr.TIMELINE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.TIMELINE.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.TIMELINE(data).Text Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.TIMELINE.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.TIMELINE(data).Text Then Return True
                 Next
             Case ObjectNr.LCDPAGE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.LCD_DATA.LCDpage.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True)
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.LCD_DATA.LCDpage(data).TEXT Then Return True
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.LCD_DATA.LCDpage.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True)
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.LCD_DATA.LCDpage(data).TEXT Then Return True
                 Next
             Case Else
                 ' For a kind it cannot compare, it shows a message and reports no changes, so
@@ -562,88 +562,88 @@ Public Class FrmOverviewAndText
         Dim data As Integer = 0
         Select Case SHOW_ITEM
             Case ObjectNr.SCENE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.SCENE.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.SCENE.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
                     ' Only names that differ from the store are written. A row whose name is
                     ' unchanged makes no save call.
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.SCENE(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_SCENE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.SCENE(data).TEXT Then DMXFACEconsole.DMXface.SAVE_SCENE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
                 ' Other windows showing scene names are refreshed after saving.
-                FrmVELVALIN.RELOAD_TEXTtoOBJECTS()
+                FrmDMXFACE.RELOAD_TEXTtoOBJECTS()
             Case ObjectNr.PROGRAM
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.PROGRAM.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.PROGRAM(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_PROGRAM_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.PROGRAM.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.PROGRAM(data).TEXT Then DMXFACEconsole.DMXface.SAVE_PROGRAM_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
                 ' If the program editor call throws, the save still finishes and the button text
                 ' is restored.
                 Try
-                    FrmVELVALIN.PROGRAMMEDITOR.RELOAD_PROGRAM_NAMES()
+                    FrmDMXFACE.PROGRAMMEDITOR.RELOAD_PROGRAM_NAMES()
                 Catch ex As Exception
                 End Try
             Case ObjectNr.TRIGGER
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.TRIGGER.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.TRIGGER(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_TRIGGER_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.TRIGGER.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.TRIGGER(data).TEXT Then DMXFACEconsole.DMXface.SAVE_TRIGGER_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
                 Try
-                    FrmVELVALIN.TRIGGEReditor.REFRESH_NAMES()
+                    FrmDMXFACE.TRIGGEReditor.REFRESH_NAMES()
                 Catch
                 End Try
             Case ObjectNr.SEQUENCE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.SEQUENCE.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.SEQUENCE(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_SEQUENCE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.SEQUENCE.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.SEQUENCE(data).TEXT Then DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
             Case ObjectNr.DMXOUT
                 ' The loop bound is DMX_LIMIT_TOTAL, matching the number of rows SHOWitems builds
                 ' for channels.
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.DMX_LIMIT_TOTAL - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.DMX_Channels(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_DMXOUT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.DMX_Channels(data).TEXT Then DMXFACEconsole.DMXface.SAVE_DMXOUT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
                 Try
-                    FrmVELVALIN.RELOAD_TEXTtoOBJECTS()
+                    FrmDMXFACE.RELOAD_TEXTtoOBJECTS()
                 Catch ex As Exception
                 End Try
             Case ObjectNr.OUTPORT
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.OUTPORT.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.OUTPORT(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_OUTPORT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.OUTPORT.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.OUTPORT(data).TEXT Then DMXFACEconsole.DMXface.SAVE_OUTPORT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
             Case ObjectNr.PORTS, ObjectNr.INPORT_AD
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.INPORT.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.INPORT(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_INPORT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.INPORT.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.INPORT(data).TEXT Then DMXFACEconsole.DMXface.SAVE_INPORT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
             Case ObjectNr.BUSPORT, ObjectNr.BUSPORT_AD
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.BUSPORT.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.BUSPORT(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_BUSPORT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.BUSPORT.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.BUSPORT(data).TEXT Then DMXFACEconsole.DMXface.SAVE_BUSPORT_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
             Case ObjectNr.TIMER
                 For rowNr As Integer = 0 To 7
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.TIMER(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_TIMER_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.TIMER(data).TEXT Then DMXFACEconsole.DMXface.SAVE_TIMER_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
             Case ObjectNr.BUFFERS
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.CHARbuffer.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.CHARbuffer(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_CHARBUFFER_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.CHARbuffer(data).TEXT Then DMXFACEconsole.DMXface.SAVE_CHARBUFFER_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
             Case ObjectNr.TIMELINE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.TIMELINE.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.TIMELINE(data).Text Then VELVALINconsole.VelvaLin.SAVE_TIMELINE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.TIMELINE.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.TIMELINE(data).Text Then DMXFACEconsole.DMXface.SAVE_TIMELINE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
                 Try
                     FrmTIMELINE.FillTimelineListe()
                 Catch
                 End Try
             Case ObjectNr.LCDPAGE
-                For rowNr As Integer = 0 To VELVALINconsole.VelvaLin.LCD_DATA.LCDpage.Count - 1
-                    data = VelvaLinLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True)
-                    If DG.Rows(rowNr).Cells(1).Value <> VELVALINconsole.VelvaLin.LCD_DATA.LCDpage(data).TEXT Then VELVALINconsole.VelvaLin.SAVE_LCDPAGE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.LCD_DATA.LCDpage.Count - 1
+                    data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True)
+                    If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.LCD_DATA.LCDpage(data).TEXT Then DMXFACEconsole.DMXface.SAVE_LCDPAGE_TEXT(data, DG.Rows(rowNr).Cells(1).Value)
                 Next
 
             Case Else
@@ -740,7 +740,7 @@ Public Class FrmOverviewAndText
                 End If
             Next
             If ACCEPTED Then
-                Dim nummer As Integer = VelvaLinLIB.ToInteger(DG.Rows(e.RowIndex).Cells(0).Value, 0, Integer.MaxValue, 0, True)
+                Dim nummer As Integer = DMXfaceLIB.ToInteger(DG.Rows(e.RowIndex).Cells(0).Value, 0, Integer.MaxValue, 0, True)
                 Select Case SHOW_ITEM
                     Case ObjectNr.SCENE
                         RaiseEvent SCENENwahl("S" & nummer.ToString, Me.ROW, Me.COL)
@@ -799,7 +799,7 @@ Public Class FrmOverviewAndText
                     If BUFFER.Count = 0 Then Exit Sub
                     Dim TEXT_LEN As Integer
                     Dim COMPARE_END As Integer
-                    VelvaLinLIB.CheckNUMERICend(BUFFER(0), COMPARE_END, TEXT_LEN)
+                    DMXfaceLIB.CheckNUMERICend(BUFFER(0), COMPARE_END, TEXT_LEN)
                     For i = 0 To DG.Rows.Count - 1
                         If DG.Rows(i).Cells(1).Selected Then
                             For BUF As Integer = 0 To BUFFER.Count - 1

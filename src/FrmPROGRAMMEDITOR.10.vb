@@ -132,7 +132,7 @@ Partial Public Class FrmPROGRAMMEDITOR
         If e.KeyCode = Keys.Delete Then
             CURSOR_IDX = lstPROGS.SelectedIndex
             If CURSOR_IDX < 0 Then Exit Sub
-            VELVALINconsole.VelvaLin.PROGRAM(CURSOR_IDX).Initialize(-1)
+            DMXFACEconsole.DMXface.PROGRAM(CURSOR_IDX).Initialize(-1)
             PROGRAMtoTEXT_BUFFER(CURSOR_IDX, Nothing)
             ' This is set after the buffer is rebuilt from the cleared program, so the entry is
             ' drawn orange.
@@ -155,7 +155,7 @@ Partial Public Class FrmPROGRAMMEDITOR
             ' 3839.
             If targetIDX >= 0 AndAlso targetIDX <> DragSourceIDX Then
                 'Move the source program to target place.
-                VelvaLinLIB.MoveObjects_Add(CType(CUShort((DragSourceIDX << 4) + 4096), ObjectNr), CType(CUShort((targetIDX << 4) + 4096), ObjectNr), "")
+                DMXfaceLIB.MoveObjects_Add(CType(CUShort((DragSourceIDX << 4) + 4096), ObjectNr), CType(CUShort((targetIDX << 4) + 4096), ObjectNr), "")
             End If
         End If
         ' The cursor and drag source are reset on every mouse up, including drops onto the same

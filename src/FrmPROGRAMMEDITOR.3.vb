@@ -37,7 +37,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
             ' PROG_POINTER is kept at or below PROGRAM.Count - 4, so the visible block never
             ' starts past that point.
-            If PROG_POINTER < VELVALINconsole.VelvaLin.PROGRAM.Count - 4 Then
+            If PROG_POINTER < DMXFACEconsole.DMXface.PROGRAM.Count - 4 Then
                 PROG_POINTER += 1
                 SCROLL_PGNR.Value = PROG_POINTER
                 SHOW_PROGRAM_BLOCK()
@@ -95,16 +95,16 @@ Partial Public Class FrmPROGRAMMEDITOR
 
 
     Private Sub DcmdTEST_Click(sender As Object, e As System.EventArgs, Optional NAMErequest As Boolean = True) Handles dcmdSAVE.Click
-        Dim PG As Integer = VelvaLinLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
+        Dim PG As Integer = DMXfaceLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
         ' Unsaved edits are saved first so the run uses the edited program. cmdSAVE(PG) is passed
         ' with the visible offset because the save handler adds PROG_POINTER itself.
         If TEXT_BUFFER(PG + PROG_POINTER).HasChanged = True Then DcmdSAVE_Click(cmdSAVE(PG), Nothing, False)
         ' CallPROGRAM takes a 1-based program number.
-        VELVALINconsole.VelvaLin.CallPROGRAM(PG + PROG_POINTER + 1)
+        DMXFACEconsole.DMXface.CallPROGRAM(PG + PROG_POINTER + 1)
     End Sub
 
     Private Sub DcmdCLEAR_Click(sender As Object, e As System.EventArgs)
-        Dim PG As Integer = VelvaLinLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True) + PROG_POINTER
+        Dim PG As Integer = DMXfaceLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True) + PROG_POINTER
 
 
         If MsgBox("Shure to clear input fields of program " & PG + 1, MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
@@ -175,7 +175,7 @@ Partial Public Class FrmPROGRAMMEDITOR
     Private Sub CmbPROGRAM_KeyDown(sender As Object, e As KeyEventArgs)
         ' Ctrl+Z is checked before the name test, so it works in any field.
         If e.KeyCode = Keys.Z And e.Control = True Then
-            FrmVELVALIN.UNDO_FORM_SHOW(Nothing, Nothing)
+            FrmDMXFACE.UNDO_FORM_SHOW(Nothing, Nothing)
             Exit Sub
         End If
         ' Only fields with a three-character name take part, and only column 0, the command field,
@@ -378,7 +378,7 @@ Partial Public Class FrmPROGRAMMEDITOR
         If LAST_ENTERED_PROGRAM < 0 Then Exit Sub
         ' The clipboard is cleared before the program setup string is written.
         Clipboard.Clear()
-        Clipboard.SetText(VELVALINconsole.VelvaLin.CreateSetupStringFromProgram(VELVALINconsole.VelvaLin.PROGRAM(LAST_ENTERED_PROGRAM), True))
+        Clipboard.SetText(DMXFACEconsole.DMXface.CreateSetupStringFromProgram(DMXFACEconsole.DMXface.PROGRAM(LAST_ENTERED_PROGRAM), True))
         mnuPASTE_PROGRAM.Text = "Paste P" & LAST_ENTERED_PROGRAM + 1 & " data"
     End Sub
 
@@ -388,9 +388,9 @@ Partial Public Class FrmPROGRAMMEDITOR
         If ClipBoardText = "" Then Exit Sub
         Dim TEXT As String = "-"
         Dim PGINDEX As Integer
-        Dim XPG As ClsPROGRAM = New ClsPROGRAM(VELVALINconsole.VelvaLin.PROGRAM_LINES, VELVALINconsole.VelvaLin.PROGRAM_BYTES)
+        Dim XPG As ClsPROGRAM = New ClsPROGRAM(DMXFACEconsole.DMXface.PROGRAM_LINES, DMXFACEconsole.DMXface.PROGRAM_BYTES)
         XPG.Initialize(65280)
-        VELVALINconsole.VelvaLin.CreateProgramfromSetupString(ClipBoardText, PGINDEX, XPG, TEXT)
+        DMXFACEconsole.DMXface.CreateProgramfromSetupString(ClipBoardText, PGINDEX, XPG, TEXT)
         XPG.TEXT = TEXT
         XPG.MyIndex = PGINDEX
         ' The pasted program always goes into the last entered program, whatever index the setup

@@ -50,10 +50,10 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' The port mask sets how many ports the picker offers. 255 covers 8 ports,
                     ' 65535 covers 16 and 16777215 covers 24. Before 5.15 only 8 ports are
                     ' offered, whatever the count.
-                    If VelvaLin.Version >= 5.15F Then
-                        If VelvaLin.INPORT.Count > 16 Then
+                    If DMXFACEconsole.DMXface.Version >= 5.15F Then
+                        If DMXFACEconsole.DMXface.INPORT.Count > 16 Then
                             PORTinput.SHOWmask = 16777215
-                        ElseIf VelvaLin.INPORT.Count > 8 Then
+                        ElseIf DMXFACEconsole.DMXface.INPORT.Count > 8 Then
                             PORTinput.SHOWmask = 65535
                         Else
                             PORTinput.SHOWmask = 255
@@ -71,10 +71,10 @@ Partial Public Class FrmPROGRAMMEDITOR
                 Case 9 'a internal OUT port to write
                     PORTinput = New frmOUTPORT()
                     PORTinput.showINPORTS = False
-                    If VelvaLin.Version >= 5.15F Then
-                        If VelvaLin.OUTPORT.Count > 16 Then
+                    If DMXFACEconsole.DMXface.Version >= 5.15F Then
+                        If DMXFACEconsole.DMXface.OUTPORT.Count > 16 Then
                             PORTinput.SHOWmask = 16777215
-                        ElseIf VelvaLin.OUTPORT.Count > 8 Then
+                        ElseIf DMXFACEconsole.DMXface.OUTPORT.Count > 8 Then
                             PORTinput.SHOWmask = 65535
                         Else
                             PORTinput.SHOWmask = 255
@@ -210,8 +210,8 @@ Partial Public Class FrmPROGRAMMEDITOR
                         lstSELECT.Items.Add("to LCD address" & i.ToString)
                     Next
                     ' Eight fixed addresses, plus entries that depend on the version.
-                    If VelvaLin.Version >= 5.27F Then lstSELECT.Items.Add("to sender")
-                    If VelvaLin.Version >= 5.5F Then lstSELECT.Items.Add("to changer of busstate")
+                    If DMXFACEconsole.DMXface.Version >= 5.27F Then lstSELECT.Items.Add("to sender")
+                    If DMXFACEconsole.DMXface.Version >= 5.5F Then lstSELECT.Items.Add("to changer of busstate")
                 Case 22 'bool
                     lstSELECT.Items.Add("ON (=1)")
                     lstSELECT.Items.Add("OFF (=0)")
@@ -232,7 +232,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 Case 39 'char length address
                     ' Entries run from 1 up to CHARBUFFER_LENGTH. A length of 0 or less gives an
                     ' empty list.
-                    For i = 1 To VelvaLin.CHARBUFFER_LENGTH
+                    For i = 1 To DMXFACEconsole.DMXface.CHARBUFFER_LENGTH
                         lstSELECT.Items.Add("Length:" & i.ToString)
                     Next
                 Case 40 ' value for Compare Value, write to charbuffer
@@ -256,7 +256,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' The number of conversion and backconvert entries depends on the version, so
                     ' an entry's index is not stable. The click handler stores the text, not the
                     ' index.
-                    If VelvaLin.Version >= 5.31F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.31F Then
                         lstSELECT.Items.Add(OPT85_sBYTEto)
                         lstSELECT.Items.Add(OPT85_sWORDto)
                         lstSELECT.Items.Add(OPT85_sINTto)
@@ -269,7 +269,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     lstSELECT.Items.Add("Backconvert with table 6")
                     lstSELECT.Items.Add("Backconvert with table 7")
                     lstSELECT.Items.Add("Backconvert with table 8")
-                    If VelvaLin.Version >= 5.31F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.31F Then
                         lstSELECT.Items.Add("Backconvert with table 9")
                         lstSELECT.Items.Add("Backconvert with table 10")
                         lstSELECT.Items.Add("Backconvert with table 11")
@@ -301,7 +301,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     lstSELECT.Items.Add(FX_LAYEROPTION(1))
                     lstSELECT.Items.Add(FX_LAYEROPTION(2))
                     lstSELECT.Items.Add(FX_LAYEROPTION(3))
-                    If VelvaLin.Version >= 5.22F Then lstSELECT.Items.Add(FX_LAYEROPTION(4))
+                    If DMXFACEconsole.DMXface.Version >= 5.22F Then lstSELECT.Items.Add(FX_LAYEROPTION(4))
                 Case 49 'DMXchannel add selector
                     lstSELECT.Items.Add("Enter DMX start channel")
                 Case 50 'DMXchannel add selector
@@ -315,7 +315,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     lstSELECT.Items.Add("Enter Scene or alternative fadetime 0 to 165 sec.")
                 Case 54
                     lstSELECT.Items.Add("Check channel by channel")
-                    If VelvaLin.Version >= 5.21F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.21F Then
                         lstSELECT.Items.Add("Move all at change")
                         lstSELECT.Items.Add("Clear DMX.IN change flags only")
                     End If
@@ -334,7 +334,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     Next
                 Case 59 'NTP Offsetcorrection
                     lstSELECT.Items.Add("Transfer Byte 1:1")
-                    If VelvaLin.Version >= 5.29F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.29F Then
                         lstSELECT.Items.Add("Convert via table when active")
                     End If
 
@@ -342,7 +342,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     READABLE = New ObjectNr() {ObjectNr.LAYER_STATE}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , "to ", )
                     ' From 5.31, charbuffers are appended after the layers in the same list.
-                    If VelvaLin.Version >= 5.31F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.31F Then
                         READABLE = New ObjectNr() {ObjectNr.CHARBUFFER}
                         OBJECTStoLISTBOX(lstSELECT, READABLE, , "to ", )
                     End If

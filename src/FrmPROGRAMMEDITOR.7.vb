@@ -25,7 +25,7 @@ Partial Public Class FrmPROGRAMMEDITOR
         CurrentLine = Nothing
         CurrentLine = New ClsPROGRAM.ClsPGline
         ' Option slots that a case does not write keep whatever Initialize left in them.
-        CurrentLine.Initialize(VelvaLin.PROGRAM_BYTES)
+        CurrentLine.Initialize(DMXFACEconsole.DMXface.PROGRAM_BYTES)
         [CHAR] = TEXT_BUFFER(PGNR).TEXT(LINENR, 0).Text
         ' Spaces are removed and the text is upper-cased only for matching. Once a command is
         ' found, the cell is replaced with the canonical COMMAND_LIST text.
@@ -80,7 +80,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' From firmware 5.15 on, the pattern covers 24 ports; older firmware gets 8. Each
                 ' byte of the on mask is followed by the matching byte of the off mask, so bits 8
                 ' to 15 land in options 2 and 3.
-                If VelvaLin.Version >= 5.15F Then
+                If DMXFACEconsole.DMXface.Version >= 5.15F Then
                     STRINGtoPORT(TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text, ONMASK, OFFMASK, &HFFFFFF)
                     CurrentLine.OPoption(0) = (ONMASK And &HFF)
                     CurrentLine.OPoption(1) = (OFFMASK And &HFF)
@@ -151,7 +151,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' This uses the same 24/8 port split as SET_OUTPORT_pattern. Option 2 is reserved
                 ' for the call target, so the upper mask bytes start at option 3 instead of option
                 ' 2.
-                If VelvaLin.Version >= 5.15F Then
+                If DMXFACEconsole.DMXface.Version >= 5.15F Then
                     STRINGtoPORT(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, ONMASK, OFFMASK, &HFFFFFF)
                     CurrentLine.OPoption(0) = (ONMASK And &HFF)
                     CurrentLine.OPoption(1) = (OFFMASK And &HFF)
@@ -183,7 +183,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 End If
                 Dim ONMASK As UInt32 = 0
                 Dim OFFMASK As UInt32 = 0
-                If VelvaLin.Version >= 5.15F Then
+                If DMXFACEconsole.DMXface.Version >= 5.15F Then
                     STRINGtoPORT(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, ONMASK, OFFMASK, &HFFFFFF)
                     CurrentLine.OPoption(0) = (ONMASK And &HFF)
                     CurrentLine.OPoption(1) = (OFFMASK And &HFF)
@@ -548,7 +548,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' This test is "<= 5.15", while the port cases use ">= 5.15". At exactly 5.15 this
                 ' command therefore has no fade column, and column 3 holds the exit flag. Newer
                 ' firmware takes the fade text in column 3 and the exit flag in column 4.
-                If VelvaLin.Version <= 5.15F Then
+                If DMXFACEconsole.DMXface.Version <= 5.15F Then
                     CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
                 Else
                     CurrentLine.OPoption(3) = 0
@@ -559,11 +559,11 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' rewritten from the stored byte.
                     If InStr(S2, "SCENE") Then S2 = ""
                     If S2 <> "" Then
-                        Call VelvaLin.GetFadeByte165ByString(S2, IDX)
+                        Call DMXFACEconsole.DMXface.GetFadeByte165ByString(S2, IDX)
                         ' Here 17 goes to option 3 and the fade byte to option 4.
                         CurrentLine.OPoption(3) = 17
                         CurrentLine.OPoption(4) = IDX And 255
-                        TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "Fadetime:" + VelvaLin.GetFadeStringFromByte165(IDX)
+                        TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "Fadetime:" + DMXFACEconsole.DMXface.GetFadeStringFromByte165(IDX)
                     End If
                     CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
                 End If
@@ -589,8 +589,8 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' The window is trimmed so that it ends within the DMX.OUT channel count and
                 ' within 512 DMX.IN channels. Example: INPORT 500 with a window of 20 gives 500 +
                 ' 19 = 519, which is more than 512, so the window becomes 512 - 500 + 1 = 13.
-                If (OUTPORT + WINSIZE - 1) > VelvaLin.DMX_Channels.Count Then
-                    WINSIZE = VelvaLin.DMX_Channels.Count - OUTPORT + 1
+                If (OUTPORT + WINSIZE - 1) > DMXFACEconsole.DMXface.DMX_Channels.Count Then
+                    WINSIZE = DMXFACEconsole.DMXface.DMX_Channels.Count - OUTPORT + 1
                 End If
                 If (INPORT + WINSIZE - 1) > 512 Then
                     WINSIZE = 512 - INPORT + 1
@@ -603,9 +603,9 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' Firmware before 5.12 gets no mode byte at all, and 5.12 up to 5.21 always gets
                 ' 0. Only from 5.21 on do "Move" and "Clear" select 170 or 187 in option 6. The
                 ' cell is always normalised to one of the three phrases.
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text = "Check channel by channel"
-                ElseIf VelvaLin.Version < 5.21F Then
+                ElseIf DMXFACEconsole.DMXface.Version < 5.21F Then
                     CurrentLine.OPoption(6) = 0
                     TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text = "Check channel by channel"
                 ElseIf InStr(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, "Move") Then
@@ -673,7 +673,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
 
             Case OPCODES.DIFFERENTIAL_control
-                If VelvaLin.Version < 5.4F Then
+                If DMXFACEconsole.DMXface.Version < 5.4F Then
                     ' Here x still holds the COMMAND_LIST index of the matched command, so the
                     ' message names the typed command. In every case the version check must stay
                     ' ahead of any loop that reuses x.
@@ -747,7 +747,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
 
             Case OPCODES.IF_DMXout_values_non_zero
-                If VelvaLin.Version < 4.94F Then
+                If DMXFACEconsole.DMXface.Version < 4.94F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.94 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -762,7 +762,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(2) = OBJECTtoCALLold(x2, 0)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
             Case OPCODES.COPY_DMXout_window
-                If VelvaLin.Version < 4.94F Then
+                If DMXFACEconsole.DMXface.Version < 4.94F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.94 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -778,7 +778,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
 
             Case OPCODES.FILL_DMXout_WINDOW
-                If VelvaLin.Version < 4.94F Then
+                If DMXFACEconsole.DMXface.Version < 4.94F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.94 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -793,7 +793,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
 
             Case OPCODES.IF_DMXin_changed
-                If VelvaLin.Version < 4.94F Then
+                If DMXFACEconsole.DMXface.Version < 4.94F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.94 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -805,21 +805,21 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(1) = OBJECTtoCALLold(x2, 0)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
             Case OPCODES.RESET_all_TRIGGERS
-                If VelvaLin.Version < 4.95F Then
+                If DMXFACEconsole.DMXface.Version < 4.95F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.95 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
 
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text, CurrentLine.AndExit)
             Case OPCODES.RESET_all_TIMERS
-                If VelvaLin.Version < 4.95F Then
+                If DMXFACEconsole.DMXface.Version < 4.95F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.95 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
 
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text, CurrentLine.AndExit)
             Case OPCODES.ADD_brightness_with_scene
-                If VelvaLin.Version < 4.98F Then
+                If DMXFACEconsole.DMXface.Version < 4.98F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.98 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -838,7 +838,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
 
             Case OPCODES.SUB_brightness_with_scene
-                If VelvaLin.Version < 4.98F Then
+                If DMXFACEconsole.DMXface.Version < 4.98F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.98 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -857,7 +857,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
             Case OPCODES.IF_DMXin_has_no_signal
 
-                If VelvaLin.Version < 4.98F Then
+                If DMXFACEconsole.DMXface.Version < 4.98F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.98 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -867,7 +867,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(0) = OBJECTtoCALLold(x2, 0)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, CurrentLine.AndExit)
             Case OPCODES.SET_TIMER, OPCODES.SET_TIMER6, OPCODES.SET_TIMER7, OPCODES.SET_TIMER8
-                If VelvaLin.Version < 4.98F Then
+                If DMXFACEconsole.DMXface.Version < 4.98F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.98 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -876,7 +876,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' Before 5.25, SET_TIMER has no timer column and always means timer 5.
                     ' SET_TIMER6 to SET_TIMER8 are fixed to timers 6 to 8 on every version, and on
                     ' newer firmware they are still rewritten to SET_TIMER below.
-                    If VelvaLin.Version < 5.25F Then
+                    If DMXFACEconsole.DMXface.Version < 5.25F Then
                         tiI = &H9004US
                     Else
 
@@ -896,7 +896,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' Object &H9000 is timer 1, so &H9004 gives timer 5 and &H9007 gives timer 8.
                 Dim timer As Integer = (tiI - &H9000US) + 1
                 Dim newTM As Boolean = True
-                If VelvaLin.Version < 5.25F Then
+                If DMXFACEconsole.DMXface.Version < 5.25F Then
                     newTM = False
                     If timer < 5 Or timer > 8 Then
                         CurrentLine.COMPILE_RESULT = "Interface Rev. <5.25 only support timer 5-8 " + COMMAND_LIST(x) + "'"
@@ -939,7 +939,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
 
             Case OPCODES.SET_TIMER_by_DMXout
-                If VelvaLin.Version < 4.98F Then
+                If DMXFACEconsole.DMXface.Version < 4.98F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <4.98 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -961,7 +961,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(2) = OBJECTtoCALLold(x2, 0)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
             Case OPCODES.SCENE_indexed_SUBMASTER
-                If VelvaLin.Version < 5 Then
+                If DMXFACEconsole.DMXface.Version < 5 Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.00 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -969,7 +969,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 If i = ObjectNr.NOTHNG Then CurrentLine.COMPILE_RESULT = "Illegal DMX.OUT index channel"
                 i = SETdmxCHANNELnew(CurrentLine, 2, 4, TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, SETdmxOPTIONS.DMXOUT_INDEX, "Submstr:")
                 If i = ObjectNr.NOTHNG Then CurrentLine.COMPILE_RESULT = "Illegal DMX.OUT submaster"
-                If VelvaLin.Version <= 5.15F Then
+                If DMXFACEconsole.DMXface.Version <= 5.15F Then
                     CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
                 Else
                     CurrentLine.OPoption(3) = 0
@@ -980,12 +980,12 @@ Partial Public Class FrmPROGRAMMEDITOR
                     If InStr(S2, "SCENE") Then S2 = ""
                     If S2 <> "" Then
 
-                        Call VelvaLin.GetFadeByte165ByString(S2, iI)
+                        Call DMXFACEconsole.DMXface.GetFadeByte165ByString(S2, iI)
                         ' Here 17 goes to option 4 and the fade byte to option 5, one slot later
                         ' than in SCENE_with_SUBMASTER.
                         CurrentLine.OPoption(4) = 17
                         CurrentLine.OPoption(5) = iI And 255
-                        TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "Fadetime: " + VelvaLin.GetFadeStringFromByte165(iI)
+                        TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "Fadetime: " + DMXFACEconsole.DMXface.GetFadeStringFromByte165(iI)
                     Else
                         TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "Scene fadetime"
                     End If
@@ -993,7 +993,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
                 End If
             Case OPCODES.IF_TIMER_is_active
-                If VelvaLin.Version < 5 Then
+                If DMXFACEconsole.DMXface.Version < 5 Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.00 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1012,7 +1012,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(1) = OBJECTtoCALLold(tcmd, 0)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
             Case OPCODES.IF_DMXout_values_are_zero
-                If VelvaLin.Version < 5 Then
+                If DMXFACEconsole.DMXface.Version < 5 Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.00 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1028,14 +1028,14 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
 
             Case OPCODES.TIMELINE_player
-                If VelvaLin.Version < 5.02F Then
+                If DMXFACEconsole.DMXface.Version < 5.02F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.02 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
                 Dim MAXTL As Integer = 4
                 ' Four timeline players are allowed, or eight with the PRO edition. The one-based
                 ' number is stored zero-based in option 0.
-                If VelvaLin.DMX_PRO_EDITION Then MAXTL = 8
+                If DMXFACEconsole.DMXface.DMX_PRO_EDITION Then MAXTL = 8
                 CurrentLine.OPoption(0) = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, 1, MAXTL, 1, True)
                 CurrentLine.OPoption(0) -= 1
                 Dim CMD As Integer = 0
@@ -1061,7 +1061,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(1) = CMD
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
             Case OPCODES.IF_DMXout_changed
-                If VelvaLin.Version < 5.03F Then
+                If DMXFACEconsole.DMXface.Version < 5.03F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.03 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1095,7 +1095,7 @@ Partial Public Class FrmPROGRAMMEDITOR
             Case OPCODES.SEND_LCDPAGE
                 i = TEXTtoOBJECT(TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text, TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text, "", ALLOW_LCDPAGE, "LCD", False)
                 If i = ObjectNr.NOTHNG Then CurrentLine.COMPILE_RESULT = "Illegal LCD page"
-                If VelvaLin.DMX_PRO_EDITION = False Then
+                If DMXFACEconsole.DMXface.DMX_PRO_EDITION = False Then
                     ' Without the PRO edition the page is capped at &HB00F, which leaves 16 pages
                     ' with indices 0 to 15. The cell is rewritten to show the capped page.
                     If i > &HB00FUS Then
@@ -1126,7 +1126,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
 
             Case OPCODES.SET_INPORT
-                If VelvaLin.Version < 5.1F Then
+                If DMXFACEconsole.DMXface.Version < 5.1F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.10 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1144,7 +1144,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 End If
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
             Case OPCODES.IF_INPORT
-                If VelvaLin.Version < 5.1F Then
+                If DMXFACEconsole.DMXface.Version < 5.1F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.10 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1165,7 +1165,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
 
             Case OPCODES.SUBSTRING
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.12 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1205,7 +1205,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
                 ' The cell shows the position one-based again, matching what was entered.
                 TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "Position:" + (ivali + 1).ToString
-                ivali = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, 1, VelvaLin.CHARBUFFER_LENGTH, 0, True)
+                ivali = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, 1, DMXFACEconsole.DMXface.CHARBUFFER_LENGTH, 0, True)
                 CurrentLine.OPoption(3) = ivali
                 TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text = "Length:" + ivali.ToString
 
@@ -1228,7 +1228,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(4) = ivali
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 6).Text, CurrentLine.AndExit)
             Case OPCODES.CUTSTRING
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.12 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1256,7 +1256,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, CurrentLine.AndExit)
 
             Case OPCODES.FILLSTRING
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.12 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1274,7 +1274,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 Dim ivali As Integer
 
                 ' FILLSTRING accepts a length of 0, while SUBSTRING needs at least 1.
-                ivali = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, 0, VelvaLin.CHARBUFFER_LENGTH, 0, True)
+                ivali = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, 0, DMXFACEconsole.DMXface.CHARBUFFER_LENGTH, 0, True)
                 CurrentLine.OPoption(2) = ivali
                 TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "Length:" + ivali.ToString
                 ivali = ASCIIofVISIBLE(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text)
@@ -1282,7 +1282,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text = "Fill Byte:" + VISIBLEofASCII(ivali, False)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 5).Text, CurrentLine.AndExit)
             Case OPCODES.IF_STRING_character
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.12 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1322,7 +1322,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(4) = OBJECTtoCALLold(scmd, 0)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 6).Text, CurrentLine.AndExit)
             Case OPCODES.IF_STRING_length
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.12 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1354,7 +1354,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(3) = OBJECTtoCALLold(scmd, 0)
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 5).Text, CurrentLine.AndExit)
             Case OPCODES.PLAY_SEQUENCE
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.12 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1369,7 +1369,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, CurrentLine.AndExit)
 
             Case OPCODES.SEQUENCE_to_CharBuffer
-                If VelvaLin.Version < 5.12F Then
+                If DMXFACEconsole.DMXface.Version < 5.12F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.12 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1382,7 +1382,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
                 ' The buffer is entered one-based and stored zero-based. The cell shows object
                 ' &HA000 + number - 1.
-                Dim bufs As Integer = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, 1, VelvaLin.CHARbuffer.Count, 0, True)
+                Dim bufs As Integer = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, 1, DMXFACEconsole.DMXface.CHARbuffer.Count, 0, True)
 
                 CurrentLine.OPoption(0) = bufs - 1
 
@@ -1390,7 +1390,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(2) = 0
                 ' Appending is accepted only from 5.31 on, and only for the exact text "append to
                 ' existing". Everything else is reset to "to buffer start".
-                If VelvaLin.Version >= 5.31F Then
+                If DMXFACEconsole.DMXface.Version >= 5.31F Then
                     If TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text = "append to existing" Then CurrentLine.OPoption(2) = &HAA
                 End If
                 If CurrentLine.OPoption(2) = &HAA Then
@@ -1403,7 +1403,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
 
             Case OPCODES.STRING_convert
-                If VelvaLin.Version < 5.14F Then
+                If DMXFACEconsole.DMXface.Version < 5.14F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.14 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1415,7 +1415,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 Else
                     ' Buffers are entered one-based and stored zero-based. The cell shows object
                     ' &HA000 plus the stored index.
-                    IC = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text, 1, VelvaLin.CHARbuffer.Count, 0, True)
+                    IC = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text, 1, DMXFACEconsole.DMXface.CHARbuffer.Count, 0, True)
                     IC -= 1
                     CurrentLine.OPoption(0) = IC
                     TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text = OBJECTtoTEXT(IC + &HA000US, False, "", False)
@@ -1428,7 +1428,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' A back-conversion stores its table number plus 7, so table 1 gives 8. The fixed
                 ' conversions use 1 to 4 and 32 to 34, and text that matches nothing gives 0.
                 If InStr(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, OPT85_BACKconvert) Then
-                    IC = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, 1, VelvaLin.DATA_TABLE_LAST_IDX + 1, 0, True)
+                    IC = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, 1, DMXFACEconsole.DMXface.DATA_TABLE_LAST_IDX + 1, 0, True)
                     CurrentLine.OPoption(2) = IC + 7
                 Else
                     Select Case TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text
@@ -1461,13 +1461,13 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(3) = CUShort(i) >> 8
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 5).Text, CurrentLine.AndExit)
             Case OPCODES.SCENE_FX_command
-                If VelvaLin.Version < 5.16F Then
+                If DMXFACEconsole.DMXface.Version < 5.16F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.16 does not support command" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
                 ' This check is made after the version check, so older firmware reports the
                 ' version message first.
-                If VelvaLin.DMX_PRO_EDITION = False Then
+                If DMXFACEconsole.DMXface.DMX_PRO_EDITION = False Then
                     CurrentLine.COMPILE_RESULT = "DMXface without PRO firmware option do not support '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1596,7 +1596,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
                 End Select
             Case OPCODES.RTC_correction
-                If VelvaLin.Version < 5.17F Then
+                If DMXFACEconsole.DMXface.Version < 5.17F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. < 5.17 does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1620,7 +1620,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' compiling.
                 TEXT_BUFFER(PGNR).TEXT(LINENR, 1).Text = rtcval.ToString + " Sec."
             Case OPCODES.Copy_DMX_indexed16
-                If VelvaLin.Version < 5.18F Then
+                If DMXFACEconsole.DMXface.Version < 5.18F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.18  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1632,7 +1632,7 @@ Partial Public Class FrmPROGRAMMEDITOR
             Case OPCODES.SAVE_DMXout_to_indexed_scene
                 CurrentLine.OPoption(1) = 0
                 CurrentLine.OPoption(2) = 0
-                If VelvaLin.Version < 5.18F Then
+                If DMXFACEconsole.DMXface.Version < 5.18F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.18  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1641,7 +1641,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 If i = ObjectNr.NOTHNG Then CurrentLine.COMPILE_RESULT = "Illegal DMX.OUT index"
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text, CurrentLine.AndExit)
             Case OPCODES.IF_TIMELINE_player
-                If VelvaLin.Version < 5.25F Then
+                If DMXFACEconsole.DMXface.Version < 5.25F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.25  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1660,7 +1660,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 If CurrentLine.OPoption(2) = 9 Then CurrentLine.OPoption(2) = 255
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
             Case OPCODES.SET_DMXout_changeflags
-                If VelvaLin.Version < 5.26F Then
+                If DMXFACEconsole.DMXface.Version < 5.26F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.26  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1670,7 +1670,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
 
             Case OPCODES.NTP_receive_to_RTC
-                If VelvaLin.Version < 5.28F Then
+                If DMXFACEconsole.DMXface.Version < 5.28F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.28  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1696,7 +1696,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
                 ' 0 means no CharBuffer output; any other n selects buffer n - 1, which is object
                 ' &HA000 + n - 1.
-                NTPL = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, 0, VelvaLin.CHARbuffer.Count, 0, True)
+                NTPL = ToInteger(TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text, 0, DMXFACEconsole.DMXface.CHARbuffer.Count, 0, True)
                 CurrentLine.OPoption(3) = NTPL
                 If NTPL = 0 Then
                     TEXT_BUFFER(PGNR).TEXT(LINENR, 4).Text = "No output to CharBuffer"
@@ -1705,7 +1705,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 End If
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 5).Text, CurrentLine.AndExit)
             Case OPCODES.MATH
-                If VelvaLin.Version < 5.31F Then
+                If DMXFACEconsole.DMXface.Version < 5.31F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.31  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1742,7 +1742,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(6) = Opts
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 5).Text, CurrentLine.AndExit)
             Case OPCODES.MOVE_OBJECT
-                If VelvaLin.Version < 5.31F Then
+                If DMXFACEconsole.DMXface.Version < 5.31F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.31  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1762,7 +1762,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 3).Text, CurrentLine.AndExit)
 
             Case OPCODES.IF_OBJECT
-                If VelvaLin.Version < 5.4F Then
+                If DMXFACEconsole.DMXface.Version < 5.4F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.40  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If
@@ -1792,7 +1792,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 CurrentLine.OPoption(6) = x2M And &HFF
                 CHECKexit(TEXT_BUFFER(PGNR).TEXT(LINENR, 5).Text, CurrentLine.AndExit)
             Case OPCODES.CALL_OBJECT
-                If VelvaLin.Version < 5.4F Then
+                If DMXFACEconsole.DMXface.Version < 5.4F Then
                     CurrentLine.COMPILE_RESULT = "Interface Rev. <5.40  does not support command '" + COMMAND_LIST(x) + "'"
                     GoTo L1
                 End If

@@ -19,7 +19,7 @@ Partial Public Class FrmPROGRAMMEDITOR
             mPROG.MyIndex = Index
         Else
             'VelvaLinCONSOLELIB.VelvaLin.PROGRAM[index] might have been used until now
-            mPROG = VELVALINconsole.VelvaLin.PROGRAM(Index)
+            mPROG = DMXFACEconsole.DMXface.PROGRAM(Index)
         End If
         ' The program's own text is copied once, before its lines are converted.
         TEXT_BUFFER(Index).PG_TEXT = mPROG.TEXT
@@ -42,7 +42,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' OPoption(4):OPoption(2):OPoption(0), high to low, so 1, 2, 3 gives &H010203
                     ' = 66051. s9b always ends with OPoption(1) as its low byte. Below 5.15 only
                     ' OPoption(0) and OPoption(1) count.
-                    If VELVALINconsole.VelvaLin.Version >= 5.15F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.15F Then
                         'INTERNAL PORTS UP TO 9216 for PCBv3 CPU  
                         s9a = mPROG.LINE(CNT).OPoption(4)
                         s9a = s9a << 8 'high byte
@@ -93,7 +93,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' OPoption(5):OPoption(3):OPoption(0) and s9a =
                     ' OPoption(6):OPoption(4):OPoption(1), and s9b is passed first to
                     ' PORTtoSTRING. For example, options 5=0, 3=1, 0=2 give s9b = &H000102 = 258.
-                    If VELVALINconsole.VelvaLin.Version >= 5.15F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.15F Then
                         'INTERNAL PORTS UP TO 9216 for PCBv3 CPU  
                         s9b = mPROG.LINE(CNT).OPoption(5)
                         s9b = s9b << 8 'high byte
@@ -119,7 +119,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     Dim s9a As UInt32 = 0
                     Dim s9b As UInt32 = 0
                     ' Same layout as the IF_INPORT case above; keep the two in step.
-                    If VELVALINconsole.VelvaLin.Version >= 5.15F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.15F Then
                         'INTERNAL PORTS UP TO 9216 for PCBv3 CPU  
                         s9b = mPROG.LINE(CNT).OPoption(5)
                         s9b = s9b << 8 'high byte
@@ -309,14 +309,14 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' of &H11 in OPoption(3) means the fade byte follows in OPoption(4); any other
                     ' marker shows the scene's own fade time. At 5.15 or below, column 3 is not
                     ' written here.
-                    If VELVALINconsole.VelvaLin.Version > 5.15F Then
+                    If DMXFACEconsole.DMXface.Version > 5.15F Then
                         If mPROG.LINE(CNT).OPoption(3) <> &H11 Then
                             TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Scene fadetime"
                         Else
                             'output Fadetime
                             Dim Speedtext As String = ""
                             Dim Mytime As Integer = mPROG.LINE(CNT).OPoption(4)
-                            Speedtext = VELVALINconsole.VelvaLin.GetFadeStringFromByte165(CType(Mytime, Byte))
+                            Speedtext = DMXFACEconsole.DMXface.GetFadeStringFromByte165(CType(Mytime, Byte))
                             TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Fadetime:" & Speedtext
 
                         End If
@@ -336,7 +336,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 2).Text = OBJECTtoTEXT(objNR, False, "to ", False)
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Window size: " & GETdmxCHANNEL(mPROG, CNT, 3, 6, True).ToString()
                     'option 7 may include option for no HSV2RGB
-                    If VELVALINconsole.VelvaLin.Version >= 5.21F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.21F Then
                         If mPROG.LINE(CNT).OPoption(6) = 170 Then
                             'option with NO HSV2RGB command
                             TEXT_BUFFER(Index).TEXT(CNT, 4).Text = "Move all at change"
@@ -442,7 +442,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_DMXout_values_non_zero
-                    If VELVALINconsole.VelvaLin.Version < 4.94F Then
+                    If DMXFACEconsole.DMXface.Version < 4.94F Then
                         MsgBox("Interface Rev. <4.94 does not support command '" & COMMAND_LIST(52) & "'")
                         Continue For
                     End If
@@ -453,7 +453,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.COPY_DMXout_window
-                    If VELVALINconsole.VelvaLin.Version < 4.94F Then
+                    If DMXFACEconsole.DMXface.Version < 4.94F Then
                         MsgBox("Interface Rev. <4.94 does not support command '" & COMMAND_LIST(mPROG.LINE(CNT).OPcode) & "'")
                         Continue For
                     End If
@@ -464,7 +464,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Window size:" & GETdmxCHANNEL(mPROG, CNT, 3, 6, True).ToString
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.FILL_DMXout_WINDOW
-                    If VELVALINconsole.VelvaLin.Version < 4.94F Then
+                    If DMXFACEconsole.DMXface.Version < 4.94F Then
                         MsgBox("Interface Rev. <4.94 does not support command '" & COMMAND_LIST(mPROG.LINE(CNT).OPcode) & "'")
                         Continue For
                     End If
@@ -474,7 +474,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Value:" & mPROG.LINE(CNT).OPoption(2)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_DMXin_changed
-                    If VELVALINconsole.VelvaLin.Version < 4.94F Then
+                    If DMXFACEconsole.DMXface.Version < 4.94F Then
                         MsgBox("Interface Rev. <4.94 does not support command '" & COMMAND_LIST(mPROG.LINE(CNT).OPcode) & "'")
                         Continue For
                     End If
@@ -484,13 +484,13 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 2).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.RESET_all_TRIGGERS
-                    If VELVALINconsole.VelvaLin.Version < 4.95F Then
+                    If DMXFACEconsole.DMXface.Version < 4.95F Then
                         MsgBox("Interface Rev. <4.95 does not support command '" & COMMAND_LIST(mPROG.LINE(CNT).OPcode) & "'")
                         Continue For
                     End If
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.RESET_all_TIMERS
-                    If VELVALINconsole.VelvaLin.Version < 4.95F Then
+                    If DMXFACEconsole.DMXface.Version < 4.95F Then
                         MsgBox("Interface Rev. <4.95 does not support command '" & COMMAND_LIST(mPROG.LINE(CNT).OPcode) & "'")
                         Continue For
                     End If
@@ -542,14 +542,14 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 2).Text = OBJECTtoTEXT(objNR, False, "Submstr ", False)
                     ' Same rule as SCENE_with_SUBMASTER, shifted one option along: the marker is
                     ' in OPoption(4) and the fade byte in OPoption(5).
-                    If VELVALINconsole.VelvaLin.Version > 5.15F Then
+                    If DMXFACEconsole.DMXface.Version > 5.15F Then
                         If mPROG.LINE(CNT).OPoption(4) <> &H11 Then
                             TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Scene fadetime"
                         Else
                             'output Fadetime
                             Dim Speedtext As String = ""
                             Dim Mytime As Integer = mPROG.LINE(CNT).OPoption(5)
-                            Speedtext = VELVALINconsole.VelvaLin.GetFadeStringFromByte165(CType(Mytime, Byte))
+                            Speedtext = DMXFACEconsole.DMXface.GetFadeStringFromByte165(CType(Mytime, Byte))
                             TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Fadetime: " & Speedtext
                         End If
                     End If
@@ -560,7 +560,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 2).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_DMXout_values_are_zero
-                    If VELVALINconsole.VelvaLin.Version < 5 Then
+                    If DMXFACEconsole.DMXface.Version < 5 Then
                         MsgBox("Interface Rev. <5.00 does not support command '" & COMMAND_LIST(OPCODES.IF_DMXout_values_are_zero) & "'")
                         Continue For
                     End If
@@ -571,7 +571,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.TIMELINE_player
-                    If VELVALINconsole.VelvaLin.Version < 5.02F Then
+                    If DMXFACEconsole.DMXface.Version < 5.02F Then
                         MsgBox("Interface Rev. <5.02 does not support command '" & COMMAND_LIST(OPCODES.TIMELINE_player) & "'")
                         Continue For
                     End If
@@ -588,7 +588,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End Select
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_DMXout_changed
-                    If VELVALINconsole.VelvaLin.Version < 5.03F Then
+                    If DMXFACEconsole.DMXface.Version < 5.03F Then
                         MsgBox("Interface Rev. < 5.04 does not support command '" & COMMAND_LIST(OPCODES.IF_DMXout_changed) & "'")
                         Continue For
                     End If
@@ -608,7 +608,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End If
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.DMXin_to_scene_submaster
-                    If VELVALINconsole.VelvaLin.Version < 5.03F Then
+                    If DMXFACEconsole.DMXface.Version < 5.03F Then
                         MsgBox("Interface Rev. < 5.04 does not support command '" & COMMAND_LIST(OPCODES.DMXin_to_scene_submaster) & "'")
                         Continue For
                     End If
@@ -619,7 +619,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_EXIT(mPROG, CNT)
 
                 Case OPCODES.SEND_LCDPAGE
-                    If VELVALINconsole.VelvaLin.Version < 5.05F Then
+                    If DMXFACEconsole.DMXface.Version < 5.05F Then
                         MsgBox("Interface Rev. < 5.05 does not support command '" & COMMAND_LIST(OPCODES.SEND_LCDPAGE) & "'")
                         Continue For
                     End If
@@ -637,7 +637,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End If
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.SET_INPORT
-                    If VELVALINconsole.VelvaLin.Version < 5.1F Then
+                    If DMXFACEconsole.DMXface.Version < 5.1F Then
                         MsgBox("Interface Rev. < 5.10 does not support command '" & COMMAND_LIST(OPCODES.SET_INPORT) & "'")
                         Continue For
                     End If
@@ -652,7 +652,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End If
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_INPORT
-                    If VELVALINconsole.VelvaLin.Version < 5.1F Then
+                    If DMXFACEconsole.DMXface.Version < 5.1F Then
                         MsgBox("Interface Rev. < 5.10 does not support command '" & COMMAND_LIST(OPCODES.IF_INPORT) & "'")
                         Continue For
                     End If
@@ -669,7 +669,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.SUBSTRING
-                    If VELVALINconsole.VelvaLin.Version < 5.12F Then
+                    If DMXFACEconsole.DMXface.Version < 5.12F Then
                         MsgBox("Interface Rev. <5.12 does not support command '" & COMMAND_LIST(OPCODES.SUBSTRING) & "'")
                         Continue For
                     End If
@@ -688,7 +688,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     ' The position is stored 0-based and shown 1-based, so 0 shows "Position:1".
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Position:" & (mPROG.LINE(CNT).OPoption(2) + 1).ToString()
                     TEXT_BUFFER(Index).TEXT(CNT, 4).Text = "Length:" & mPROG.LINE(CNT).OPoption(3).ToString()
-                    If VELVALINconsole.VelvaLin.Version >= 5.12F Then
+                    If DMXFACEconsole.DMXface.Version >= 5.12F Then
                         ' &HFF means no terminator; any other byte is shown through
                         ' VISIBLEofASCII.
                         If mPROG.LINE(CNT).OPoption(4) = &HFF Then
@@ -701,7 +701,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End If
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.CUTSTRING
-                    If VELVALINconsole.VelvaLin.Version < 5.12F Then
+                    If DMXFACEconsole.DMXface.Version < 5.12F Then
                         MsgBox("Interface Rev. <5.12 does not support command '" & COMMAND_LIST(OPCODES.CUTSTRING) & "'")
                         Continue For
                     End If
@@ -714,7 +714,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Length:" & mPROG.LINE(CNT).OPoption(2).ToString
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.FILLSTRING
-                    If VELVALINconsole.VelvaLin.Version < 5.12F Then
+                    If DMXFACEconsole.DMXface.Version < 5.12F Then
                         MsgBox("Interface Rev. <5.12 does not support command '" & COMMAND_LIST(OPCODES.FILLSTRING) & "'")
                         Continue For
                     End If
@@ -728,7 +728,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 4).Text = "Fill Byte:" & VISIBLEofASCII(mPROG.LINE(CNT).OPoption(3), False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_STRING_character
-                    If VELVALINconsole.VelvaLin.Version < 5.12F Then
+                    If DMXFACEconsole.DMXface.Version < 5.12F Then
                         MsgBox("Interface Rev. <5.12 does not support command '" & COMMAND_LIST(OPCODES.IF_STRING_character) & "'")
                         Continue For
                     End If
@@ -756,7 +756,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_STRING_length
                     'detect character in CharBuffer/LastObject and return length of string
-                    If VELVALINconsole.VelvaLin.Version < 5.12F Then
+                    If DMXFACEconsole.DMXface.Version < 5.12F Then
                         MsgBox("Interface Rev. <5.12 does not support command '" & COMMAND_LIST(OPCODES.IF_STRING_length) & "'")
                         Continue For
                     End If
@@ -781,7 +781,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 4).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.PLAY_SEQUENCE
-                    If VELVALINconsole.VelvaLin.Version < 5.12F Then
+                    If DMXFACEconsole.DMXface.Version < 5.12F Then
                         MsgBox("Interface Rev. <5.12 does not support command '" & COMMAND_LIST(OPCODES.PLAY_SEQUENCE) & "'")
                         Continue For
                     End If
@@ -790,7 +790,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 1).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.SEQUENCE_to_CharBuffer
-                    If VELVALINconsole.VelvaLin.Version < 5.12F Then
+                    If DMXFACEconsole.DMXface.Version < 5.12F Then
                         MsgBox("Interface Rev. <5.12 does not support command '" & COMMAND_LIST(OPCODES.SEQUENCE_to_CharBuffer) & "'")
                         Continue For
                     End If
@@ -930,7 +930,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 1).Text = myTime.ToString() & " Sec."
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.Copy_DMX_indexed16
-                    If VELVALINconsole.VelvaLin.Version < 5.18F Then
+                    If DMXFACEconsole.DMXface.Version < 5.18F Then
                         MsgBox("Interface Rev. <5.18 does not support command '" & COMMAND_LIST(OPCODES.Copy_DMX_indexed16) & "'")
                         Continue For
                     End If
@@ -944,7 +944,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_BUFFER(Index).TEXT(CNT, 1).Text = OBJECTtoTEXT(objNR, False, "IDX from ", False)
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.IF_TIMELINE_player
-                    If VELVALINconsole.VelvaLin.Version < 5.25F Then
+                    If DMXFACEconsole.DMXface.Version < 5.25F Then
                         MsgBox("Interface Rev. <5.25 does not support command '" & COMMAND_LIST(OPCODES.IF_TIMELINE_player) & "'")
                         Continue For
                     End If
@@ -958,7 +958,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_EXIT(mPROG, CNT)
 
                 Case OPCODES.SET_DMXout_changeflags
-                    If VELVALINconsole.VelvaLin.Version < 5.26F Then
+                    If DMXFACEconsole.DMXface.Version < 5.26F Then
                         MsgBox("Interface Rev. <5.26 does not support command '" & COMMAND_LIST(OPCODES.SET_DMXout_changeflags) & "'")
                         Continue For
                     End If
@@ -971,7 +971,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_EXIT(mPROG, CNT)
 
                 Case OPCODES.NTP_receive_to_RTC
-                    If VELVALINconsole.VelvaLin.Version < 5.28F Then
+                    If DMXFACEconsole.DMXface.Version < 5.28F Then
                         MsgBox("Interface Rev. <5.28 does not support command '" & COMMAND_LIST(OPCODES.NTP_receive_to_RTC) & "'")
                         Continue For
                     End If
@@ -997,7 +997,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End If
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.MATH
-                    If VELVALINconsole.VelvaLin.Version < 5.31F Then
+                    If DMXFACEconsole.DMXface.Version < 5.31F Then
                         MsgBox("Interface Rev. <5.31 does not support command '" & COMMAND_LIST(OPCODES.MATH) & "'")
                         Continue For
                     End If
@@ -1032,7 +1032,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.MOVE_OBJECT
-                    If VELVALINconsole.VelvaLin.Version < 5.31F Then
+                    If DMXFACEconsole.DMXface.Version < 5.31F Then
                         MsgBox("Interface Rev. <5.31 does not support command '" & COMMAND_LIST(OPCODES.MOVE_OBJECT) & "'")
                         Continue For
                     End If
@@ -1049,7 +1049,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_EXIT(mPROG, CNT)
 
                 Case OPCODES.IF_OBJECT
-                    If VELVALINconsole.VelvaLin.Version < 5.4F Then
+                    If DMXFACEconsole.DMXface.Version < 5.4F Then
                         MsgBox("Interface Rev. <5.40 does not support command '" & COMMAND_LIST(OPCODES.IF_OBJECT) & "'")
                         Continue For
                     End If
@@ -1078,7 +1078,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     TEXT_EXIT(mPROG, CNT)
 
                 Case OPCODES.CALL_OBJECT
-                    If VELVALINconsole.VelvaLin.Version < 5.4F Then
+                    If DMXFACEconsole.DMXface.Version < 5.4F Then
                         MsgBox("Interface Rev. <5.40 does not support command '" & COMMAND_LIST(OPCODES.CALL_OBJECT) & "'")
                         Continue For
                     End If

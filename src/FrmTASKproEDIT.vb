@@ -1,6 +1,6 @@
 Option Explicit On
 Imports System.Windows.Forms
-Imports DMXFACEconsole
+Imports VelvaLin.DMXFACEconsole
 
 Public Class FrmTASKproEDIT
     Const OFFSET = 30

@@ -1,4 +1,4 @@
-Imports DMXfaceLIB
+Imports VelvaLin.DMXfaceLIB
 
 
 Partial Public Class FrmTRIGGERnew

@@ -1,5 +1,5 @@
-Imports DMXFACEconsole
-Imports DMXfaceLIB
+Imports VelvaLin.DMXFACEconsole
+Imports VelvaLin.DMXfaceLIB
 
 Partial Public Class FrmTRIGGERnew
     Inherits System.Windows.Forms.Form

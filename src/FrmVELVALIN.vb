@@ -1,46 +1,27 @@
-Partial Public Class FrmVELVALIN
+Partial Public Class FrmDMXFACE
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents pnlBUTTON As System.Windows.Forms.Panel
-    Friend WithEvents gpPROGRAM As System.Windows.Forms.GroupBox
-    Friend WithEvents txtINFO As System.Windows.Forms.Label
-    Friend WithEvents txtFADEtime As System.Windows.Forms.TextBox
-    Friend WithEvents chkALLOFFport As System.Windows.Forms.CheckBox
-    Friend WithEvents chkALLOFFdmx As System.Windows.Forms.CheckBox
-    Friend WithEvents ChkSupressFade As System.Windows.Forms.CheckBox
 
     ''' <summary>
     ''' Button indices are 0-based and match SCENE indices. Scene numbers shown or passed on
     ''' elsewhere are index + 1.
     ''' </summary>
-    Private CHB() As SCENEbutton
 
-    Private TEXTmode As Boolean
-    Private ADDszeneMODE As Boolean
     ''' <summary>
     ''' This holds a 1-based scene number, and 0 means no button is highlighted yet.
     ''' </summary>
-    Private LastSceneNrClicked As Integer
 
-    Private AKTION As AKTIONEN
 
-    Private BLINDmode As Boolean
 
 
 #Region "definition of system colors"
 
 
-    Public BTNnormal As Color 'buttons in normal state 
-    Private BTNhigh As Color 'selected button, to high light
-    Private BTNsaveSZ As Color 'button prepared to save
-    Private BTNselect As Color ' selected by other 
 #End Region
 
 
   
 #Region "Edit PROGRAM"
-    Public PROGRAMMEDITOR As FrmPROGRAMMEDITOR       'program editor
-    Public TRIGGEReditor As FrmTRIGGERnew            'trigger editor
 
 #End Region
 
@@ -103,14 +84,14 @@ Partial Public Class FrmVELVALIN
 
                 ' The timer stops here and restarts after the scene is handled. Any early exit
                 ' added in between would leave it stopped.
-                VELVALINconsole.EndTIMER()
+                DMXFACEconsole.EndTIMER()
 
                 'LOAD SCENE WITH ID BTNNR
                 If BLINDmode = False Then
                     If ChkSupressFade.Checked = False Then
-                        VELVALINconsole.VelvaLin.CallSCENE(BTNNR + 1)
+                        DMXFACEconsole.DMXface.CallSCENE(BTNNR + 1)
                     Else
-                        VELVALINconsole.VelvaLin.CallSceneWithSubmaster(BTNNR + 1, 255, 0)
+                        DMXFACEconsole.DMXface.CallSceneWithSubmaster(BTNNR + 1, 255, 0)
                     End If
                 End If
 
@@ -125,7 +106,7 @@ Partial Public Class FrmVELVALIN
 
                 CHB(BTNNR).SetFixColor = BTNhigh
 
-                VELVALINconsole.StartTIMER()
+                DMXFACEconsole.StartTIMER()
 
 
                 'Remove the focus from text box !!!!
@@ -135,19 +116,19 @@ Partial Public Class FrmVELVALIN
                 frmDMXpatch.SHOWFaders()
 
                 ' Loading a scene drops any pending link list.
-                ReDim VELVALINconsole.LINKSCENES(-1)
+                ReDim DMXFACEconsole.LINKSCENES(-1)
             Case AKTIONEN.SAVE_SCENE
 
-                VELVALINconsole.EndTIMER()
+                DMXFACEconsole.EndTIMER()
 
                 ' The undo entry is recorded before the scene is overwritten.
                 UNDO_Add(0 + BTNNR, "") 'mark a undo search
 
                 ' The target's existing text is copied into the current scene first, so the copy
                 ' below keeps the target scene's name.
-                VELVALINconsole.VelvaLin.currentSCENE.TEXT = VELVALINconsole.VelvaLin.SCENE(BTNNR).TEXT
-                VELVALINconsole.VelvaLin.COPY_SCENE(VELVALINconsole.VelvaLin.currentSCENE, VELVALINconsole.VelvaLin.SCENE(BTNNR))
-                VELVALINconsole.VelvaLin.SAVE_SCENE(BTNNR)
+                DMXFACEconsole.DMXface.currentSCENE.TEXT = DMXFACEconsole.DMXface.SCENE(BTNNR).TEXT
+                DMXFACEconsole.DMXface.COPY_SCENE(DMXFACEconsole.DMXface.currentSCENE, DMXFACEconsole.DMXface.SCENE(BTNNR))
+                DMXFACEconsole.DMXface.SAVE_SCENE(BTNNR)
                 LbVALUES_SHOW()
 
                 'update Buttons
@@ -157,12 +138,12 @@ Partial Public Class FrmVELVALIN
 
 
                 ' An unnamed scene prompts for text right after saving.
-                If VELVALINconsole.VelvaLin.SCENE(BTNNR).TEXT = "" Then
+                If DMXFACEconsole.DMXface.SCENE(BTNNR).TEXT = "" Then
                     INSERTtext(BTNNR + 0)
                 End If
 
-                VELVALINconsole.StartTIMER()
-                ReDim VELVALINconsole.LINKSCENES(-1)
+                DMXFACEconsole.StartTIMER()
+                ReDim DMXFACEconsole.LINKSCENES(-1)
 
             Case AKTIONEN.LINK_SCENE
 
@@ -170,8 +151,8 @@ Partial Public Class FrmVELVALIN
 
                 ' LINKSCENES(-1) is an empty array. This grows it by one and appends the 1-based
                 ' scene number, and a button clicked twice is appended twice.
-                ReDim Preserve VELVALINconsole.LINKSCENES(VELVALINconsole.LINKSCENES.Count())
-                VELVALINconsole.LINKSCENES(VELVALINconsole.LINKSCENES.Count - 1) = BTNNR + 1
+                ReDim Preserve DMXFACEconsole.LINKSCENES(DMXFACEconsole.LINKSCENES.Count())
+                DMXFACEconsole.LINKSCENES(DMXFACEconsole.LINKSCENES.Count - 1) = BTNNR + 1
         End Select
 
         gpPROGRAM.Text = "Selected SCENE: " & (BTNNR + 1).ToString
@@ -227,19 +208,19 @@ Partial Public Class FrmVELVALIN
 #Region "Color Show"
     Private Sub CmdtoZERO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdtoZERO.Click
         Dim CHANNEL As Integer
-        For CHANNEL = 0 To VELVALINconsole.VelvaLin.currentSCENE.CHANNELflag.Count - 1
+        For CHANNEL = 0 To DMXFACEconsole.DMXface.currentSCENE.CHANNELflag.Count - 1
             ' Only flagged channels are zeroed, and DMX output channels are numbered from 1.
-            If VELVALINconsole.VelvaLin.currentSCENE.CHANNELflag(CHANNEL) > 0 Then
-                VELVALINconsole.VelvaLin.currentSCENE.CHANNELvalue(CHANNEL) = 0
+            If DMXFACEconsole.DMXface.currentSCENE.CHANNELflag(CHANNEL) > 0 Then
+                DMXFACEconsole.DMXface.currentSCENE.CHANNELvalue(CHANNEL) = 0
                 If BLINDmode = False Then
-                    VELVALINconsole.VelvaLin.SENDstack.AddDMXOUTchannel(CHANNEL + 1, 0)
+                    DMXFACEconsole.DMXface.SENDstack.AddDMXOUTchannel(CHANNEL + 1, 0)
                 End If
             End If
         Next CHANNEL
         SHOW_DMX_Channel_Data()
 
         'change bar
-        txtFADEtime.Text = VELVALINconsole.VelvaLin.GetFadeStringFrom10tel(VELVALINconsole.VelvaLin.currentSCENE.FADEtime)
+        txtFADEtime.Text = DMXFACEconsole.DMXface.GetFadeStringFrom10tel(DMXFACEconsole.DMXface.currentSCENE.FADEtime)
 
     End Sub
 
@@ -249,7 +230,7 @@ Partial Public Class FrmVELVALIN
 
     Private Sub CmdALLOFF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdALLOFF.Click
         Dim I As Integer 'BUTTONNR
-        VELVALINconsole.VelvaLin.currentSCENE.Clear()
+        DMXFACEconsole.DMXface.currentSCENE.Clear()
 
         For I = 0 To CHB.Count - 1
             CHB(I).SetFixColor = BTNnormal
@@ -261,16 +242,16 @@ Partial Public Class FrmVELVALIN
             ' With both boxes checked, a single CALL_OLD(0) clears everything. With only DMX
             ' checked, a zero is queued only for channels currently above 0.
             If chkALLOFFdmx.Checked = True And chkALLOFFport.Checked = True Then
-                VELVALINconsole.VelvaLin.CALL_OLD(0)
+                DMXFACEconsole.DMXface.CALL_OLD(0)
             ElseIf chkALLOFFdmx.Checked = True Then
-                For I = 0 To VELVALINconsole.VelvaLin.DMX_Channels.Count - 1
-                    If VELVALINconsole.VelvaLin.DMX_Channels(I).VALUE > 0 Then
-                        VELVALINconsole.VelvaLin.SENDstack.AddDMXOUTchannel(I + 1, 0)
+                For I = 0 To DMXFACEconsole.DMXface.DMX_Channels.Count - 1
+                    If DMXFACEconsole.DMXface.DMX_Channels(I).VALUE > 0 Then
+                        DMXFACEconsole.DMXface.SENDstack.AddDMXOUTchannel(I + 1, 0)
                     End If
                 Next
             ElseIf chkALLOFFport.Checked = True Then
                 ' This passes value 0 with all 16 low mask bits set.
-                VELVALINconsole.VelvaLin.SET_OUTPORTbyBITMASK(0, 65535UI)
+                DMXFACEconsole.DMXface.SET_OUTPORTbyBITMASK(0, 65535UI)
             End If
         End If
 
@@ -294,7 +275,7 @@ Partial Public Class FrmVELVALIN
         'Update Port values  - set to zero - discover controlling program
         SHOW_DMX_Channel_Data()
         'change bar
-        txtFADEtime.Text = VELVALINconsole.VelvaLin.GetFadeStringFrom10tel(VELVALINconsole.VelvaLin.currentSCENE.FADEtime)
+        txtFADEtime.Text = DMXFACEconsole.DMXface.GetFadeStringFrom10tel(DMXFACEconsole.DMXface.currentSCENE.FADEtime)
 
         'show PUSH buttons
         SHOWport()
@@ -315,14 +296,14 @@ Partial Public Class FrmVELVALIN
             Case AKTIONEN.LOAD_SCENE
                 'start LINK Example - set focus to source
                 AKTION = AKTIONEN.LINK_SCENE
-                ReDim VELVALINconsole.LINKSCENES(-1)
+                ReDim DMXFACEconsole.LINKSCENES(-1)
 
             Case AKTIONEN.LINK_SCENE
                 'end link example - set focus to dest
                 AKTION = AKTIONEN.LOAD_SCENE
                 ' Ending a link with no scenes collected only restores the button colours and
                 ' opens no dialog.
-                If VELVALINconsole.LINKSCENES.Count() < 1 Then
+                If DMXFACEconsole.LINKSCENES.Count() < 1 Then
 
                     SHOW_SceneButtons(BTNnormal)
 
@@ -341,7 +322,7 @@ Partial Public Class FrmVELVALIN
 
     Private Sub CmdSAVEchanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSAVEchanges.Click
 
-        VELVALINconsole.EndTIMER()
+        DMXFACEconsole.EndTIMER()
         Select Case AKTION
             Case AKTIONEN.SAVE_SCENE
                 SHOW_SceneButtons(BTNnormal)
@@ -353,7 +334,7 @@ Partial Public Class FrmVELVALIN
                 End If
 
                 Dim SZ As Integer
-                For SZ = 0 To VELVALINconsole.VelvaLin.SCENE.Length - 1
+                For SZ = 0 To DMXFACEconsole.DMXface.SCENE.Length - 1
                     ' The highlighted (loaded) button keeps its colour while all others are marked
                     ' as save targets. CHB must have at least as many entries as SCENE.
                     If CHB(SZ).BackColor <> BTNhigh Then CHB(SZ).SetLockedColor = BTNsaveSZ
@@ -363,10 +344,10 @@ Partial Public Class FrmVELVALIN
                 ' in save mode cancels it.
                 AKTION = AKTIONEN.SAVE_SCENE
                 'change bar
-                VELVALINconsole.VelvaLin.GetFade10telByString(txtFADEtime.Text, VELVALINconsole.VelvaLin.currentSCENE.FADEtime)
+                DMXFACEconsole.DMXface.GetFade10telByString(txtFADEtime.Text, DMXFACEconsole.DMXface.currentSCENE.FADEtime)
 
         End Select
-        VELVALINconsole.StartTIMER()
+        DMXFACEconsole.StartTIMER()
 DROPOUT:
     End Sub
 
@@ -382,19 +363,19 @@ DROPOUT:
             Case 0
                 'release all
                 Dim CH As Integer
-                For CH = 0 To VELVALINconsole.VelvaLin.DMX_Channels.Length - 1
-                    VELVALINconsole.VelvaLin.currentSCENE.CHANNELflag(CH) = 0
+                For CH = 0 To DMXFACEconsole.DMXface.DMX_Channels.Length - 1
+                    DMXFACEconsole.DMXface.currentSCENE.CHANNELflag(CH) = 0
                 Next
                 frmDMXpatch.SHOWFaders()
                 txtINFO.Text = "All channels released"
             Case 3
                 'activate all
                 Dim CH As Integer
-                For CH = 0 To VELVALINconsole.VelvaLin.DMX_Channels.Length - 1
+                For CH = 0 To DMXFACEconsole.DMXface.DMX_Channels.Length - 1
                     ' Activating takes each channel's current output value into the scene, so the
                     ' output does not jump.
-                    VELVALINconsole.VelvaLin.currentSCENE.CHANNELflag(CH) = 1
-                    VELVALINconsole.VelvaLin.currentSCENE.CHANNELvalue(CH) = VELVALINconsole.VelvaLin.DMX_Channels(CH).VALUE
+                    DMXFACEconsole.DMXface.currentSCENE.CHANNELflag(CH) = 1
+                    DMXFACEconsole.DMXface.currentSCENE.CHANNELvalue(CH) = DMXFACEconsole.DMXface.DMX_Channels(CH).VALUE
                 Next
                 txtINFO.Text = "All channels activated"
         End Select
@@ -410,10 +391,10 @@ DROPOUT:
     End Sub
 
     Private Sub CmdBLOCKNEXT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBLOCKNEXT.Click
-        If VELVALINconsole.VelvaLin.STATUS.TIMERblock = False Then
-            VELVALINconsole.VelvaLin.SET_TIMERblock_ON()
+        If DMXFACEconsole.DMXface.STATUS.TIMERblock = False Then
+            DMXFACEconsole.DMXface.SET_TIMERblock_ON()
         Else
-            VELVALINconsole.VelvaLin.SET_TIMERblock_OFF()
+            DMXFACEconsole.DMXface.SET_TIMERblock_OFF()
         End If
     End Sub
 #End Region
@@ -427,10 +408,10 @@ DROPOUT:
     End Sub
 
     Private Sub CmdDMXreadMODE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDMXreadMODE.Click
-        If VELVALINconsole.VelvaLin.STATUS.DMXreadMODE = False Then
-            VELVALINconsole.VelvaLin.SET_DMXreadmode_ON()
+        If DMXFACEconsole.DMXface.STATUS.DMXreadMODE = False Then
+            DMXFACEconsole.DMXface.SET_DMXreadmode_ON()
         Else
-            VELVALINconsole.VelvaLin.SET_DMXreadmode_OFF()
+            DMXFACEconsole.DMXface.SET_DMXreadmode_OFF()
         End If
 
     End Sub
@@ -482,7 +463,6 @@ DROPOUT:
     End Sub
 
 
-    Private MoveObjectFromIDX As Integer
 
     Sub SHOW_PROGRESS(ByVal TEXT As String)
         'set new info

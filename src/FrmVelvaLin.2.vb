@@ -11,7 +11,7 @@ Imports Microsoft
 Imports System.Windows
 
 
-Partial Public Class FrmVELVALIN
+Partial Public Class FrmDMXFACE
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -27,9 +27,7 @@ Partial Public Class FrmVELVALIN
     End Sub
 
     'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
 
-    Public WithEvents FRM_OBJECTMOVE As FrmObjectMove
 
     Sub MoveObjects_SHOW()
         If Not IsNothing(FRM_OBJECTMOVE) Then

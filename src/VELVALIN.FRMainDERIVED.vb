@@ -101,9 +101,9 @@ Public Class FrmDMXINtoSCENE
             .Rows.Clear()
         End With
         ' The channel limit is 512 when DMX_LIMIT_TOTAL reaches 512, and 224 otherwise.
-        If VelvaLin.DMX_LIMIT_TOTAL >= 512 Then LIMITchannels = 512
+        If DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL >= 512 Then LIMITchannels = 512
         LBchannelLIMIT.Text = "max." & LIMITchannels.ToString & " channels"
-        If VelvaLin.DMX_PRO_EDITION Then LASTtimeline = 8
+        If DMXFACEconsole.DMXface.DMX_PRO_EDITION Then LASTtimeline = 8
     End Sub
     Private Sub CmdSTART_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSTART.Click
         maxDECAYS = CInt(txtDECAYS.Text)
@@ -152,7 +152,7 @@ Public Class FrmDMXINtoSCENE
 
         tmrREAD.Enabled = False
         ' Stopping and closing both turn the main form's tmrABFRAGEN back on.
-        FrmVELVALIN.tmrABFRAGEN.Enabled = True
+        FrmDMXFACE.tmrABFRAGEN.Enabled = True
         DATACHECKER()
         GRIDtoBUFFER()
         BUFFERsorting()
@@ -169,7 +169,7 @@ Public Class FrmDMXINtoSCENE
     End Sub
     Private Sub TmrREAD_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrREAD.Tick
         Dim BLOCKBUFFER As String = ""
-        Dim blockERROR As COMM_ERRORS = VelvaLin.SAY(DATAreadCOMMAND, BLOCKBUFFER, 100)
+        Dim blockERROR As COMM_ERRORS = DMXFACEconsole.DMXface.SAY(DATAreadCOMMAND, BLOCKBUFFER, 100)
         timeCURRENT = Now.TimeOfDay.TotalMilliseconds
         ' A failed read stores nothing, so the recording has a time gap there.
         If blockERROR = COMM_ERRORS.NO_COMM_ERROR Then
@@ -330,7 +330,7 @@ Public Class FrmDMXINtoSCENE
     End Sub
     Private Sub FrmDMXINtoSCENE_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         tmrREAD.Enabled = False
-        FrmVELVALIN.tmrABFRAGEN.Enabled = True
+        FrmDMXFACE.tmrABFRAGEN.Enabled = True
     End Sub
     Private Sub CmdSORTING_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSORTING.Click
         GRIDtoBUFFER()
@@ -451,11 +451,11 @@ Public Class FrmDMXINtoSCENE
         Dim U As Integer
         Dim SAME As Boolean
         Dim ZIEL As Integer
-        firstSCENEnr = VelvaLinLIB.ToInteger(txtFIRSTscene.Text, 0, Integer.MaxValue, 0, True)
+        firstSCENEnr = DMXfaceLIB.ToInteger(txtFIRSTscene.Text, 0, Integer.MaxValue, 0, True)
         If firstSCENEnr < 1 Then firstSCENEnr = 1
-        If firstSCENEnr > VelvaLin.SCENE.Count Then firstSCENEnr = VelvaLin.SCENE.Count
+        If firstSCENEnr > DMXFACEconsole.DMXface.SCENE.Count Then firstSCENEnr = DMXFACEconsole.DMXface.SCENE.Count
         txtFIRSTscene.Text = firstSCENEnr
-        TIMELINEnr = VelvaLinLIB.ToInteger(txtTIMELINE.Text, 0, Integer.MaxValue, 0, True)
+        TIMELINEnr = DMXfaceLIB.ToInteger(txtTIMELINE.Text, 0, Integer.MaxValue, 0, True)
         If TIMELINEnr > LASTtimeline Then TIMELINEnr = LASTtimeline
         If TIMELINEnr < 1 Then TIMELINEnr = 1
         txtTIMELINE.Text = TIMELINEnr.ToString
@@ -468,7 +468,7 @@ Public Class FrmDMXINtoSCENE
         Dim zeit As Double = -1
         Dim fade As Double = -1
         Dim BufferScene As New ClsSCENE
-        BufferScene.Initialize(VelvaLin.DMX_LIMIT_TOTAL, -1)
+        BufferScene.Initialize(DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL, -1)
         ' Integer assignment rounds, e.g. 1600 gives 1.6, which becomes 2. With the default 0,
         ' channel values must match exactly.
         Dim channelABWEICHUNG As Integer = CDbl(txtCHANNELvalue.Text) / 1000
@@ -489,7 +489,7 @@ Public Class FrmDMXINtoSCENE
             SAME = False
 zaehlen:
             If zeit = OUTPUT(U).STARTtime And fade = OUTPUT(U).FADEtime Then
-                VelvaLin.GetFade10telByString(OUTPUT(U).FADEtime.ToString, BufferScene.FADEtime)
+                DMXFACEconsole.DMXface.GetFade10telByString(OUTPUT(U).FADEtime.ToString, BufferScene.FADEtime)
                 BufferScene.CHANNELflag(OUTPUT(U).CHANNEL) = 1
                 BufferScene.CHANNELvalue(OUTPUT(U).CHANNEL) = OUTPUT(U).endVALUE
                 ' -1 marks the rows of the scene being built until ReplaceOUTPUTscene gives them
@@ -506,18 +506,18 @@ zaehlen:
             If SAME Then U -= 1
 nachzaehlen:
             ZIEL = -1
-            If S > 0 And S < VelvaLin.SCENE.Count Then
+            If S > 0 And S < DMXFACEconsole.DMXface.SCENE.Count Then
                 ' An earlier scene of this run that lies within the deviations is reused. S is
                 ' then stepped back so that SCENE(S) is free for the next group.
                 For J = firstSCENEnr To S - 1
-                    If CHECKsimilarSCENE(BufferScene, VelvaLin.SCENE(J), channelABWEICHUNG, fadeABWEICHUNG) Then
+                    If CHECKsimilarSCENE(BufferScene, DMXFACEconsole.DMXface.SCENE(J), channelABWEICHUNG, fadeABWEICHUNG) Then
                         ZIEL = J
                         Exit For
                     End If
                 Next
             End If
             If ZIEL = -1 Then
-                VelvaLin.COPY_SCENE(BufferScene, VelvaLin.SCENE(S))
+                DMXFACEconsole.DMXface.COPY_SCENE(BufferScene, DMXFACEconsole.DMXface.SCENE(S))
                 ReplaceOUTPUTscene(S + 1)
             Else
                 ReplaceOUTPUTscene(ZIEL + 1)
@@ -527,16 +527,16 @@ nachzaehlen:
             U += 1
         End While
         lastCREATEDscene = S
-        If IsNothing(VelvaLin.TIMELINE(TIMELINEnr - 1)) Then
-            VelvaLin.TIMELINE(TIMELINEnr - 1) = New ClsTIMELINE
+        If IsNothing(DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1)) Then
+            DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1) = New ClsTIMELINE
         End If
-        VelvaLin.TIMELINE(TIMELINEnr - 1).Initialize(-1)
+        DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).Initialize(-1)
 
         Dim timepoint As Integer = 0
         Dim objects As Integer = 0
         ' EVENT_TIME counts 50 ms steps, e.g. 1.25 s gives 25.
-        VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).EVENT_TIME = CInt(OUTPUT(0).STARTtime * 20)
-        VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS0 = VelvaLinLIB.CallOldToObject(OUTPUT(0).SZENEout, ObjectNr.NOTHNG)
+        DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).EVENT_TIME = CInt(OUTPUT(0).STARTtime * 20)
+        DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS0 = DMXfaceLIB.CallOldToObject(OUTPUT(0).SZENEout, ObjectNr.NOTHNG)
         OUTPUT(0).TLentry = timepoint.ToString & "." & objects.ToString
         objects += 1
 
@@ -552,25 +552,25 @@ nachzaehlen:
                         timepoint += 1
                         objects = 0
                     End If
-                    If timepoint < VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY.Count Then
+                    If timepoint < DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY.Count Then
                         If objects = 0 Then
-                            VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS0 = VelvaLinLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
+                            DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS0 = DMXfaceLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
                         Else
-                            VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS1 = VelvaLinLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
+                            DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS1 = DMXfaceLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
                         End If
-                        VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).EVENT_TIME = CInt(OUTPUT(U).STARTtime * 20)
+                        DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).EVENT_TIME = CInt(OUTPUT(U).STARTtime * 20)
                     End If
                     OUTPUT(U).TLentry = timepoint.ToString & "." & objects.ToString
                     objects += 1
                 Else
                     timepoint += 1
                     objects = 0
-                    If timepoint < VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY.Count Then
-                        VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).EVENT_TIME = CInt(OUTPUT(U).STARTtime * 20)
+                    If timepoint < DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY.Count Then
+                        DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).EVENT_TIME = CInt(OUTPUT(U).STARTtime * 20)
                         If objects = 0 Then
-                            VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS0 = VelvaLinLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
+                            DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS0 = DMXfaceLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
                         Else
-                            VelvaLin.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS1 = VelvaLinLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
+                            DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1).ENTRY(timepoint).CALL_OBJECTS1 = DMXfaceLIB.CallOldToObject(OUTPUT(U).SZENEout, ObjectNr.NOTHNG)
 
                         End If
 
@@ -616,8 +616,8 @@ nachzaehlen:
         Dim timeGRENZE As Double
         Dim fadeGRENZE As Double
         ' The text boxes hold ms, while OUTPUT times are in seconds.
-        timeGRENZE = VelvaLinLIB.ToSingle(txtEGtime.Text, False) / 1000
-        fadeGRENZE = VelvaLinLIB.ToSingle(txtEGfade.Text, False) / 1000
+        timeGRENZE = DMXfaceLIB.ToSingle(txtEGtime.Text, False) / 1000
+        fadeGRENZE = DMXfaceLIB.ToSingle(txtEGfade.Text, False) / 1000
         Dim timeBUFFER As Double = OUTPUT(0).STARTtime
         Dim fadeBUFFER As Double = OUTPUT(0).FADEtime
         Dim DIFFtime As Double
@@ -662,27 +662,27 @@ nachzaehlen:
         lbSTATUS.Text = "Write scenes"
         ' SCENE indexes are 0-based, and lastCREATEDscene is inclusive.
         For SNR = firstSCENEnr - 1 To lastCREATEDscene
-            VelvaLin.SCENE(SNR).TEXT = "Scene " & CStr(SNR + 1)
+            DMXFACEconsole.DMXface.SCENE(SNR).TEXT = "Scene " & CStr(SNR + 1)
             lbSTATUS.Text = "Write scene " & CStr(SNR + 1)
             Application.DoEvents()
             ' Errors are counted and writing carries on; the label reports only whether any error
             ' occurred.
-            If VelvaLin.SAVE_SCENE(SNR) <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
+            If DMXFACEconsole.DMXface.SAVE_SCENE(SNR) <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
         Next
         lbSTATUS.Text = "Write text "
         Application.DoEvents()
-        If VelvaLin.SAVE_SCENE_TEXTS() <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
+        If DMXFACEconsole.DMXface.SAVE_SCENE_TEXTS() <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
 
         lbSTATUS.Text = "Write timeline "
         Application.DoEvents()
-        If VelvaLin.SAVE_TIMELINE(TIMELINEnr - 1) <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
+        If DMXFACEconsole.DMXface.SAVE_TIMELINE(TIMELINEnr - 1) <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
 
         If errCOUNT Then
             lbSTATUS.Text = "Write errors"
         Else
             lbSTATUS.Text = "Data written"
         End If
-        FrmVELVALIN.RELOAD_TEXTtoOBJECTS()
+        FrmDMXFACE.RELOAD_TEXTtoOBJECTS()
     End Sub
     Private Sub Label5_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label5.Click
     End Sub

@@ -1,12 +1,7 @@
-Partial Module VelvaLinLIB
+Partial Module DMXfaceLIB
 
 #Region "Undo-System"
 
-    Public Const pfDMXOUT As String = "DMX"
-    Public Const pfSEQUENCE As String = "SEQ"
-    Public Const pfLCDPAGE As String = "LCD"
-    Public UNDO() As _UNDO
-    Public UNDO_ID As Integer
     ''' <summary>
     ''' Empty TEXT clears the selection. With WITH_INSTR, an item matches when its text occurs
     ''' inside TEXT, not the reverse. The first match wins, and the result is the index or -1.
@@ -143,7 +138,7 @@ Partial Module VelvaLinLIB
         If SEQUENCE_OBJECT = ObjectNr.NOTHNG Then Return 0
         SEQUENCE_OBJECT -= ObjectNr.SEQUENCE
         If SEQUENCE_OBJECT < 0 Then Return 0
-        If SEQUENCE_OBJECT > VELVALINconsole.VelvaLin.SEQUENCE.Count Then Return 0
+        If SEQUENCE_OBJECT > DMXFACEconsole.DMXface.SEQUENCE.Count Then Return 0
         SEQUENCE_OBJECT += 1
         Return SEQUENCE_OBJECT
     End Function
@@ -294,56 +289,56 @@ Partial Module VelvaLinLIB
                 Dim X As Integer = OBJNR - ObjectNr.SCENE
                 ' For a changed scene, the edited instance is not serialized. A fresh scene with
                 ' the same number and text is loaded and serialized instead.
-                If VELVALINconsole.VelvaLin.SCENE(X).HasChanged Then
+                If DMXFACEconsole.DMXface.SCENE(X).HasChanged Then
                     Dim loadScene As New ClsSCENE
-                    loadScene.Initialize(VELVALINconsole.VelvaLin.DMX_LIMIT_TOTAL, X)
-                    loadScene.TEXT = VELVALINconsole.VelvaLin.SCENE(X).TEXT
-                    VELVALINconsole.VelvaLin.LOAD_SCENE(loadScene, False)
-                    setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromScene(loadScene, True)
+                    loadScene.Initialize(DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL, X)
+                    loadScene.TEXT = DMXFACEconsole.DMXface.SCENE(X).TEXT
+                    DMXFACEconsole.DMXface.LOAD_SCENE(loadScene, False)
+                    setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromScene(loadScene, True)
                 Else
-                    setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromScene(VELVALINconsole.VelvaLin.SCENE(X), True)
+                    setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromScene(DMXFACEconsole.DMXface.SCENE(X), True)
                 End If
             Case ObjectNr.PROGRAM
                 ' Programs step by 16, so the array index is the offset shifted right by 4.
                 Dim Y As Integer = ((OBJNR - ObjectNr.PROGRAM) >> 4)
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromProgram(VELVALINconsole.VelvaLin.PROGRAM(Y), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromProgram(DMXFACEconsole.DMXface.PROGRAM(Y), True)
             Case ObjectNr.SEQUENCE
                 Dim X As Integer = OBJNR - ObjectNr.SEQUENCE
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromSequence(VELVALINconsole.VelvaLin.SEQUENCE(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromSequence(DMXFACEconsole.DMXface.SEQUENCE(X), True)
             Case ObjectNr.TRIGGER
                 Dim X As Integer = OBJNR - ObjectNr.TRIGGER
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromTrigger(VELVALINconsole.VelvaLin.TRIGGER(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromTrigger(DMXFACEconsole.DMXface.TRIGGER(X), True)
             Case ObjectNr.DATATABLE
                 Dim X As Integer = OBJNR - ObjectNr.DATATABLE
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromTable(VELVALINconsole.VelvaLin.DATA_TABLE(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromTable(DMXFACEconsole.DMXface.DATA_TABLE(X), True)
             Case ObjectNr.LCDPAGE
                 Dim X As Integer = OBJNR - ObjectNr.LCDPAGE
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromLcdPage(VELVALINconsole.VelvaLin.LCD_DATA.LCDpage(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromLcdPage(DMXFACEconsole.DMXface.LCD_DATA.LCDpage(X), True)
             Case ObjectNr.TIMELINE
                 Dim X As Integer = OBJNR - ObjectNr.TIMELINE
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromTimeline(VELVALINconsole.VelvaLin.TIMELINE(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromTimeline(DMXFACEconsole.DMXface.TIMELINE(X), True)
             Case ObjectNr.SETUP, ObjectNr.TASKS
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromSetup(VELVALINconsole.VelvaLin.SETUP, True, False)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromSetup(DMXFACEconsole.DMXface.SETUP, True, False)
             Case ObjectNr.DMXOUT
                 Dim X As Integer = OBJNR - ObjectNr.DMXOUT
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromDMXOUT(VELVALINconsole.VelvaLin.DMX_Channels(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromDMXOUT(DMXFACEconsole.DMXface.DMX_Channels(X), True)
             Case ObjectNr.OUTPORT
                 Dim X As Integer = OBJNR - ObjectNr.OUTPORT
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromOUTPORT(VELVALINconsole.VelvaLin.OUTPORT(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromOUTPORT(DMXFACEconsole.DMXface.OUTPORT(X), True)
             Case ObjectNr.PORTS
                 Dim X As Integer = OBJNR - ObjectNr.PORTS
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromINPORT(VELVALINconsole.VelvaLin.INPORT(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromINPORT(DMXFACEconsole.DMXface.INPORT(X), True)
             ' AD ports share the INPORT array with normal in-ports, and only the type base
             ' subtracted differs.
             Case ObjectNr.INPORT_AD
                 Dim X As Integer = OBJNR - ObjectNr.INPORT_AD
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromINPORT(VELVALINconsole.VelvaLin.INPORT(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromINPORT(DMXFACEconsole.DMXface.INPORT(X), True)
             Case ObjectNr.BUSPORT
                 Dim X As Integer = OBJNR - ObjectNr.BUSPORT
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromBUSPORT(VELVALINconsole.VelvaLin.BUSPORT(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromBUSPORT(DMXFACEconsole.DMXface.BUSPORT(X), True)
             Case ObjectNr.BUSPORT_AD
                 Dim X As Integer = OBJNR - ObjectNr.BUSPORT_AD
-                setupstring = VELVALINconsole.VelvaLin.CreateSetupStringFromBUSPORT(VELVALINconsole.VelvaLin.BUSPORT(X), True)
+                setupstring = DMXFACEconsole.DMXface.CreateSetupStringFromBUSPORT(DMXFACEconsole.DMXface.BUSPORT(X), True)
         End Select
         ' Unknown types give "". UNDO_AddData drops that, so no undo step is recorded.
         Return setupstring
@@ -356,7 +351,7 @@ Partial Module VelvaLinLIB
         InfoText = Format(Now, "HH:mm:ss") + "  " + InfoText + "  " + OBJECTtoTEXT(OBJNR, False, "", False)
         UNDO_AddData(data, OBJNR, InfoText)
         ' The undo window is refreshed only if it has been created.
-        If Not IsNothing(My.Forms.FrmVELVALIN.FRM_UNDO) Then My.Forms.FrmVELVALIN.FRM_UNDO.SHOW_UNDO()
+        If Not IsNothing(My.Forms.FrmDMXFACE.FRM_UNDO) Then My.Forms.FrmDMXFACE.FRM_UNDO.SHOW_UNDO()
     End Sub
     Public Sub UNDO_AddData(ByVal SetupString As String, ByVal OBJNR As ObjectNr, Optional ByVal InfoText As String = "")
         If OBJNR = ObjectNr.NOTHNG Then Exit Sub

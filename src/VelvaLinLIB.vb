@@ -8,7 +8,7 @@ Imports System.Data
 Imports System.Xml.XPath
 Imports System.Runtime.Serialization.Formatters.Binary
 
-Partial Module VelvaLinLIB
+Partial Module DMXfaceLIB
 
 #Region "frmMAIN LIBRARY"
 
@@ -47,11 +47,11 @@ Partial Module VelvaLinLIB
                 ' ObjectNr.CHANNEL plus the row index, so row 3 gives CHANNEL + 3.
                 Dim MYROW As ClsSCENE
                 COUNTER = 0
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.SCENE.Count - 1
-                    MYROW = VELVALINconsole.VelvaLin.SCENE(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.SCENE.Count - 1
+                    MYROW = DMXFACEconsole.DMXface.SCENE(Y)
 
                     If txtFILTER = "" Then
-                        If VELVALINconsole.VelvaLin.SCENE(Y).TEXT <> "" Then
+                        If DMXFACEconsole.DMXface.SCENE(Y).TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.CHANNEL, False, "", False))
                             ' CType to UShort throws an OverflowException if base plus index
                             ' exceeds 65535. This holds for every AddObjectToArray call in this
@@ -94,11 +94,11 @@ Partial Module VelvaLinLIB
             If OBJselected(X) = ObjectNr.TIMER Then
                 ' Below version 5.55 the TIMER list is not read and only the generic placeholder
                 ' is shown, without the addTEXT prefix.
-                If VELVALINconsole.VelvaLin.Version < 5.55F Then
+                If DMXFACEconsole.DMXface.Version < 5.55F Then
                     theLISTBOX.Items.Add("Timer:[NR]")
                 Else
-                    For Y As Integer = 0 To VELVALINconsole.VelvaLin.TIMER.Count - 1
-                        Dim MYROW As clsTIMER = VELVALINconsole.VelvaLin.TIMER(Y)
+                    For Y As Integer = 0 To DMXFACEconsole.DMXface.TIMER.Count - 1
+                        Dim MYROW As clsTIMER = DMXFACEconsole.DMXface.TIMER(Y)
 
                         If txtFILTER = "" Then
                             If MYROW.TEXT <> "" Then
@@ -131,9 +131,9 @@ Partial Module VelvaLinLIB
                 ' COUNTER is reset per kind so that an earlier kind's count does not hide this
                 ' placeholder.
                 COUNTER = 0
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.DATA_TABLE.Count - 1
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.DATA_TABLE.Count - 1
                     If txtFILTER = "" Then
-                        If VELVALINconsole.VelvaLin.DATA_TABLE(Y).TEXT <> "" Then
+                        If DMXFACEconsole.DMXface.DATA_TABLE(Y).TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.DATATABLE, False, "", False))
                             AddObjectToArray(CType(Y + ObjectNr.DATATABLE, UShort), ObjectList)
 
@@ -143,7 +143,7 @@ Partial Module VelvaLinLIB
 
                         ' Unlike the other kinds, COUNTER is set only on a match here. A filter
                         ' with no hits therefore still shows the Table:[NR] placeholder.
-                        If InStr(VELVALINconsole.VelvaLin.DATA_TABLE(Y).TEXT.ToUpper, txtFILTER) = 0 Then
+                        If InStr(DMXFACEconsole.DMXface.DATA_TABLE(Y).TEXT.ToUpper, txtFILTER) = 0 Then
                         Else
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.DATATABLE, False, "", False))
                             AddObjectToArray(CType(Y + ObjectNr.DATATABLE, UShort), ObjectList)
@@ -161,8 +161,8 @@ Partial Module VelvaLinLIB
             If OBJselected(X) = ObjectNr.PROGRAM Then
                 Dim MYROW As ClsPROGRAM
                 COUNTER = 0
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.PROGRAM.Count - 1
-                    MYROW = VELVALINconsole.VelvaLin.PROGRAM(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.PROGRAM.Count - 1
+                    MYROW = DMXFACEconsole.DMXface.PROGRAM(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             ' Each program takes 16 object numbers, so row Y maps to
@@ -193,8 +193,8 @@ Partial Module VelvaLinLIB
                 COUNTER = 0
                 ' Digital and analog inputs both read the INPORT rows and differ only in the base
                 ' number. A named port is listed under both kinds if both are selected.
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.INPORT.Count - 1
-                    Dim MYROW As ClsPort = VELVALINconsole.VelvaLin.INPORT(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.INPORT.Count - 1
+                    Dim MYROW As ClsPort = DMXFACEconsole.DMXface.INPORT(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.PORTS, False, "", False))
@@ -220,8 +220,8 @@ Partial Module VelvaLinLIB
             'PORTS IN ANALOG ----------------------------------------------------------
             If OBJselected(X) = ObjectNr.INPORT_AD Then
                 COUNTER = 0
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.INPORT.Count - 1
-                    Dim MYROW As ClsPort = VELVALINconsole.VelvaLin.INPORT(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.INPORT.Count - 1
+                    Dim MYROW As ClsPort = DMXFACEconsole.DMXface.INPORT(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.INPORT_AD, False, "", False))
@@ -249,8 +249,8 @@ Partial Module VelvaLinLIB
                 COUNTER = 0
                 ' Digital and analog bus ports both read the BUSPORT rows and differ only in the
                 ' base number. A named bus port is listed under both kinds if both are selected.
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.BUSPORT.Count - 1
-                    Dim MYROW As ClsPort = VELVALINconsole.VelvaLin.BUSPORT(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.BUSPORT.Count - 1
+                    Dim MYROW As ClsPort = DMXFACEconsole.DMXface.BUSPORT(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.BUSPORT, False, "", False))
@@ -276,8 +276,8 @@ Partial Module VelvaLinLIB
             'BUS PORTS IN ANALOG ----------------------------------------------------------
             If OBJselected(X) = ObjectNr.BUSPORT_AD Then
                 COUNTER = 0
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.BUSPORT.Count - 1
-                    Dim MYROW As ClsPort = VELVALINconsole.VelvaLin.BUSPORT(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.BUSPORT.Count - 1
+                    Dim MYROW As ClsPort = DMXFACEconsole.DMXface.BUSPORT(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.BUSPORT_AD, False, "", False))
@@ -304,8 +304,8 @@ Partial Module VelvaLinLIB
             If OBJselected(X) = ObjectNr.OUTPORT Then
                 COUNTER = 0
 
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.OUTPORT.Count - 1
-                    Dim MYROW As ClsPort = VELVALINconsole.VelvaLin.OUTPORT(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.OUTPORT.Count - 1
+                    Dim MYROW As ClsPort = DMXFACEconsole.DMXface.OUTPORT(Y)
 
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
@@ -332,8 +332,8 @@ Partial Module VelvaLinLIB
             If OBJselected(X) = ObjectNr.DMXOUT Then
                 COUNTER = 0
 
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.DMX_Channels.Count - 1
-                    Dim MYROW As ClsDMXchannel = VELVALINconsole.VelvaLin.DMX_Channels(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.DMX_Channels.Count - 1
+                    Dim MYROW As ClsDMXchannel = DMXFACEconsole.DMXface.DMX_Channels(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.DMXOUT, False, "", False))
@@ -358,8 +358,8 @@ Partial Module VelvaLinLIB
             If OBJselected(X) = ObjectNr.TRIGGER Then
                 COUNTER = 0
 
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.TRIGGER.Count - 1
-                    Dim MYROW As ClsTRIGGER = VELVALINconsole.VelvaLin.TRIGGER(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.TRIGGER.Count - 1
+                    Dim MYROW As ClsTRIGGER = DMXFACEconsole.DMXface.TRIGGER(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.TRIGGER, False, "", False))
@@ -386,8 +386,8 @@ Partial Module VelvaLinLIB
             If OBJselected(X) = ObjectNr.SEQUENCE Then
                 COUNTER = 0
 
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.SEQUENCE.Count - 1
-                    Dim MYROW As ClsSEQUENZ = VELVALINconsole.VelvaLin.SEQUENCE(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.SEQUENCE.Count - 1
+                    Dim MYROW As ClsSEQUENZ = DMXFACEconsole.DMXface.SEQUENCE(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.SEQUENCE, False, "", False))
@@ -424,8 +424,8 @@ Partial Module VelvaLinLIB
             If OBJselected(X) = ObjectNr.LCDPAGE Then
                 ' Pages are walked up to LCD_MAX_PAGES, not up to a list count, so LCDpage must
                 ' hold at least that many entries.
-                For Y As Integer = 0 To VELVALINconsole.VelvaLin.LCD_MAX_PAGES - 1
-                    Dim MYROW As ClsLCD_DATA.ClsLCDpage = VELVALINconsole.VelvaLin.LCD_DATA.LCDpage(Y)
+                For Y As Integer = 0 To DMXFACEconsole.DMXface.LCD_MAX_PAGES - 1
+                    Dim MYROW As ClsLCD_DATA.ClsLCDpage = DMXFACEconsole.DMXface.LCD_DATA.LCDpage(Y)
                     If txtFILTER = "" Then
                         If MYROW.TEXT <> "" Then
                             theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.LCDPAGE, False, "", False))
@@ -451,18 +451,18 @@ Partial Module VelvaLinLIB
 
                 ' Below version 5.55 no timeline is read and only a generic placeholder without
                 ' the addTEXT prefix is shown.
-                If VELVALINconsole.VelvaLin.Version < 5.55F Then
+                If DMXFACEconsole.DMXface.Version < 5.55F Then
                     theLISTBOX.Items.Add("TimeLine:[NR]")
 
                 Else
 
-                    Dim NR As Integer = VELVALINconsole.VelvaLin.TIMELINE.Count
+                    Dim NR As Integer = DMXFACEconsole.DMXface.TIMELINE.Count
                     ' Without DMX_PRO_EDITION only the first four timelines are listed, whatever
                     ' TIMELINE.Count is.
-                    If Not VELVALINconsole.VelvaLin.DMX_PRO_EDITION Then NR = 4
+                    If Not DMXFACEconsole.DMXface.DMX_PRO_EDITION Then NR = 4
 
                     For Y As Integer = 0 To NR - 1
-                        Dim MYROW As ClsTIMELINE = VELVALINconsole.VelvaLin.TIMELINE(Y)
+                        Dim MYROW As ClsTIMELINE = DMXFACEconsole.DMXface.TIMELINE(Y)
 
                         If txtFILTER = "" Then
                             If MYROW.Text <> "" Then
@@ -486,11 +486,11 @@ Partial Module VelvaLinLIB
 
             'STR.CHARBUFFER ----------------------------------------------------
             If OBJselected(X) = ObjectNr.BUFFERS Then
-                If VELVALINconsole.VelvaLin.Version < 5.55F Then
+                If DMXFACEconsole.DMXface.Version < 5.55F Then
                     ' Below version 5.55 every buffer is listed by position, using psCHARBUFFER
                     ' plus a 1-based number, so the first line ends in 1. These lines ignore the
                     ' filter and the TEXT, and add nothing to ObjectList.
-                    For Y As Integer = 1 To VELVALINconsole.VelvaLin.CHARbuffer.Count
+                    For Y As Integer = 1 To DMXFACEconsole.DMXface.CHARbuffer.Count
                         theLISTBOX.Items.Add(addTEXT & psCHARBUFFER & Y)
                     Next
                 Else
@@ -498,8 +498,8 @@ Partial Module VelvaLinLIB
 
                     ' From version 5.55 buffers behave like the other named objects, with the
                     ' zero-based row added to ObjectNr.BUFFERS.
-                    For Y As Integer = 0 To VELVALINconsole.VelvaLin.CHARbuffer.Count - 1
-                        Dim MYROW As clsCHARBUFFER = VELVALINconsole.VelvaLin.CHARbuffer(Y)
+                    For Y As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
+                        Dim MYROW As clsCHARBUFFER = DMXFACEconsole.DMXface.CHARbuffer(Y)
 
                         If (txtFILTER = "") Then
                             If MYROW.TEXT <> "" Then

@@ -1,4 +1,4 @@
-Imports DMXface.DMXfaceLIB
+Imports VelvaLin.DMXfaceLIB
 
 
 Partial Public Class ClsDMXface

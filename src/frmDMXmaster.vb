@@ -4,7 +4,7 @@ Public Class frmDMXmaster
   Dim FORM_SHOWN As Boolean = False
 
   Private Sub FdrDMXmaster_Load(sender As Object, e As EventArgs) Handles fdrDMXmaster.Load
-    DMX_MASTER_VALUE = VelvaLin.STATUS.DMX_MASTER
+    DMX_MASTER_VALUE = DMXFACEconsole.DMXface.STATUS.DMX_MASTER
     NEW_VALUE = False
     ' Sets the fader without raising ValueChanged, so loading does not mark a pending change.
     fdrDMXmaster.SET_VALUE_NOEVENT(CInt(DMX_MASTER_VALUE))   'NO EVENT
@@ -30,13 +30,13 @@ Public Class frmDMXmaster
     ' A pending fader change wins over the status value. Drags are sent at most once per 100 ms
     ' tick.
     If Not NEW_VALUE Then
-      If DMX_MASTER_VALUE <> VelvaLin.STATUS.DMX_MASTER Then
-        DMX_MASTER_VALUE = VelvaLin.STATUS.DMX_MASTER
-        fdrDMXmaster.SET_VALUE_NOEVENT(VelvaLin.STATUS.DMX_MASTER)
-        Call SHOWvalue(VelvaLin.STATUS.DMX_MASTER)
+      If DMX_MASTER_VALUE <> DMXFACEconsole.DMXface.STATUS.DMX_MASTER Then
+        DMX_MASTER_VALUE = DMXFACEconsole.DMXface.STATUS.DMX_MASTER
+        fdrDMXmaster.SET_VALUE_NOEVENT(DMXFACEconsole.DMXface.STATUS.DMX_MASTER)
+        Call SHOWvalue(DMXFACEconsole.DMXface.STATUS.DMX_MASTER)
       End If
     Else
-      Call VelvaLin.SET_DMXMASTER(DMX_MASTER_VALUE)
+      Call DMXFACEconsole.DMXface.SET_DMXMASTER(DMX_MASTER_VALUE)
       NEW_VALUE = False
     End If
   End Sub
@@ -57,7 +57,7 @@ Public Class frmDMXmaster
   Private Sub CmdHIDE_Click(sender As Object, e As EventArgs) Handles cmdHIDE.Click
     ' Stopped first so a pending tick cannot resend a lower value after the reset.
     Timer1.Enabled = False
-    Call VelvaLin.SET_DMXMASTER(255)
+    Call DMXFACEconsole.DMXface.SET_DMXMASTER(255)
     Me.Dispose()
   End Sub
 

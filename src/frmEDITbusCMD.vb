@@ -29,7 +29,7 @@ Public Class frmEDITbusCMD
         cmbPAR1.Text = ""
         cmbCOMMAND.Text = ""
 
-        With VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX)
+        With DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX)
             ' Steps with fewer than three values leave all fields empty.
             If .Data.Length >= 3 Then
                 If .Data(0) = 255 Then
@@ -58,7 +58,7 @@ Public Class frmEDITbusCMD
         Dim PAR1 As UShort = UShort.MaxValue
         ' An empty parameter clears the step and reports it changed, without checking the address.
         If cmbPAR1.Text = "" Then
-            VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).CLEAR()
+            DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).CLEAR()
             RaiseEvent BUS_CMD_OK(SEQ_IDX, True)
         Else
             ADR = ToInteger(cmbADR.Text, 0, Integer.MaxValue, 0, True)
@@ -68,10 +68,10 @@ Public Class frmEDITbusCMD
             Select Case ADR
                 ' Select Case takes the first matching case, so the own address is rejected even
                 ' when it lies inside the valid range below.
-                Case VELVALINconsole.VelvaLin.MyBUSADDRESS
+                Case DMXFACEconsole.DMXface.MyBUSADDRESS
                     MsgBox("You can not select your own adress")
                     Exit Sub
-                Case 0 To VELVALINconsole.LASTBUSaddress, 255
+                Case 0 To DMXFACEconsole.LASTBUSaddress, 255
                     'RIGHT ADDRES
                 Case Else
                     MsgBox("Illegal Bus Adress", vbCritical)
@@ -90,13 +90,13 @@ Public Class frmEDITbusCMD
             BUS_CMD(1) = CMD_CALL
             BUS_CMD(2) = PAR1
             ' Same type and equal data count as unchanged, so callers get False.
-            If VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.BUS_COMMAND AndAlso
-                Compare_Array(BUS_CMD, VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).Data) Then
+            If DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.BUS_COMMAND AndAlso
+                Compare_Array(BUS_CMD, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data) Then
                 RaiseEvent BUS_CMD_OK(SEQ_IDX, False)
             Else
-                VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).CLEAR()
-                VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.BUS_COMMAND
-                Copy_Array(BUS_CMD, VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).Data)
+                DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).CLEAR()
+                DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.BUS_COMMAND
+                Copy_Array(BUS_CMD, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data)
                 RaiseEvent BUS_CMD_OK(SEQ_IDX, True)
             End If
         End If

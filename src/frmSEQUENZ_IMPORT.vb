@@ -1,5 +1,5 @@
 Imports System.IO
-Imports DMXface.DMXfaceLIB
+Imports VelvaLin.DMXfaceLIB
 
 Public Class frmSEQUENZ_IMPORT
     Private SEQ_TEXTE(47) As String

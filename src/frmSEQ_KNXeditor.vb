@@ -60,15 +60,15 @@ Public Class frmSEQ_KNXeditor
         End If
 
         '-----------------------------------------------------
-        If VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.KNX_COMMAND Then
+        If DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.KNX_COMMAND Then
             ' Only an existing KNX step can be reported unchanged; other step types always count
             ' as changed.
-            If Compare_Array(SEQ_DATA, VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).Data) Then
+            If Compare_Array(SEQ_DATA, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data) Then
                 RaiseEvent Edit_DONE(SEQ_IDX, False) 'KEINE Änderungen vorgenommen
                 Exit Sub
             End If
         End If
-        Copy_Array(SEQ_DATA, VELVALINconsole.VelvaLin.SEQUENCE(SEQ_IDX).Data)
+        Copy_Array(SEQ_DATA, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data)
         RaiseEvent Edit_DONE(SEQ_IDX, True) 'Änderungen vorgenommen
     End Sub
 	'~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~
