@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("StubControls"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+eb56c93080681f160e636e30099a26f90eaef837"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+dc7c11e6cfb79708b2a950d82eb99fc520589ff2"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("StubControls"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("StubControls"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
