@@ -96,7 +96,7 @@ Public Class FrmSEQUENZ
 
         ' Char buffer types are offered only when Version is at least 5.4. Stored ones are still
         ' named by GetSEQtypeTXT below that.
-        If (Version >= 5.4F) Then
+        If (DMXFACEconsole.DMXface.Version >= 5.4F) Then
             For I = 13 To SEQcode.Count - 1
                 If (SEQtext(I) <> "") Then
                     dcmbTYPE.Items.Add(SEQtext(I))
@@ -106,7 +106,7 @@ Public Class FrmSEQUENZ
 
         ' The row arrays hold MAXSEQ + 1 = 64 entries, so SEQUENCE must not have more. Handlers
         ' read the row index back from sender.Name, so each copy needs its index as its name.
-        For I = 0 To SEQUENCE.Length - 1
+        For I = 0 To DMXFACEconsole.DMXface.SEQUENCE.Length - 1
             lbNAME(I) = New Label
             CopyLABEL(dlbNAME, lbNAME(I), pnl, I.ToString, "empty")
             ' Rows are OFFSET = 27 pixels apart, e.g. row 3 sits 81 pixels below the template.
@@ -166,7 +166,7 @@ Public Class FrmSEQUENZ
         ' This must follow the loop, since showing a row writes into its controls.
         LOAD_SEQ_DATA()
 
-        If (OfflineMode) Then Me.Text = "Sequence editor - offline mode, test function not avilable"
+        If (DMXFACEconsole.DMXface.OfflineMode) Then Me.Text = "Sequence editor - offline mode, test function not avilable"
     End Sub
 
     Private Sub FrmSEQUENZ_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
@@ -191,7 +191,7 @@ Public Class FrmSEQUENZ
         If My.Computer.Keyboard.CtrlKeyDown Then
             If e.KeyCode = Keys.C Then
                 Clipboard.Clear()
-                Clipboard.SetText(CreateSetupStringFromSequence(SEQUENCE(IDX), True))
+                Clipboard.SetText(DMXFACEconsole.DMXface.CreateSetupStringFromSequence(DMXFACEconsole.DMXface.SEQUENCE(IDX), True))
                 e.SuppressKeyPress = True
             End If
             If e.KeyCode = Keys.V Then
@@ -204,9 +204,9 @@ Public Class FrmSEQUENZ
                 ' Text without "SEQ" is ignored. RETURN_TEXT stays "-" unless the setup string
                 ' carries a name, so otherwise the existing name is kept.
                 If InStr(DATA, "SEQ") Then
-                    CreateSequenceFromSetupString(DATA, SIP, SEQUENCE(IDX), RETURN_TEXT)
+                    DMXFACEconsole.DMXface.CreateSequenceFromSetupString(DATA, SIP, DMXFACEconsole.DMXface.SEQUENCE(IDX), RETURN_TEXT)
                     If RETURN_TEXT <> "-" Then
-                        SEQUENCE(IDX).TEXT = RETURN_TEXT
+                        DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT = RETURN_TEXT
                     End If
                 End If
                 SHOW_SEQUENCE(IDX)
@@ -232,7 +232,7 @@ Public Class FrmSEQUENZ
             STATUS_CHANGED(IDX)
             Exit Sub
         End If
-        Select Case SEQUENCE(IDX).SequenceType
+        Select Case DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType
             ' An unused row takes no type here; its type is picked up from the combo text when an
             ' editor is opened.
             Case SEQtype.NOT_USED
@@ -243,22 +243,22 @@ Public Class FrmSEQUENZ
             Case SEQtype.SERIAL_PORT1, SEQtype.SERIAL_PORT2
                 Select Case NEWtype
                     Case SEQtype.SERIAL_PORT1, SEQtype.SERIAL_PORT2
-                        SEQUENCE(IDX).SequenceType = NEWtype
+                        DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType = NEWtype
                         STATUS_CHANGED(IDX)
                         ALLOWCHANGE = True
                     Case SEQtype.LAN_SOCKET1 To SEQtype.LAN_SOCKET6, SEQtype.CharBuffer1 To SEQtype.CharBuffer12
-                        SEQUENCE(IDX).SequenceType = NEWtype
+                        DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType = NEWtype
                         STATUS_CHANGED(IDX)
                         ALLOWCHANGE = True
                 End Select
             Case SEQtype.LAN_SOCKET1 To SEQtype.LAN_SOCKET6, SEQtype.CharBuffer1 To SEQtype.CharBuffer12
                 Select Case NEWtype
                     Case SEQtype.SERIAL_PORT1, SEQtype.SERIAL_PORT2
-                        SEQUENCE(IDX).SequenceType = NEWtype
+                        DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType = NEWtype
                         STATUS_CHANGED(IDX)
                         ALLOWCHANGE = True
                     Case SEQtype.LAN_SOCKET1 To SEQtype.LAN_SOCKET6, SEQtype.CharBuffer1 To SEQtype.CharBuffer12
-                        SEQUENCE(IDX).SequenceType = NEWtype
+                        DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType = NEWtype
                         STATUS_CHANGED(IDX)
                         ALLOWCHANGE = True
                 End Select
@@ -266,7 +266,7 @@ Public Class FrmSEQUENZ
         'Change NOT allowed, set field text back to current setting
         If (Not ALLOWCHANGE) Then
             MsgBox("You can not change the current sequence type into the selected one, delete the current sequence first to create a new one", vbInformation)
-            cmbTYPE(IDX).Text = GetSEQtypeTXT(SEQUENCE(IDX).SequenceType)
+            cmbTYPE(IDX).Text = GetSEQtypeTXT(DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType)
         End If
     End Sub
 
@@ -285,11 +285,11 @@ Public Class FrmSEQUENZ
         Dim IDX As Integer
         IDX = ToInteger(sender.Name, 0, Integer.MaxValue, 0, True)
         ' Pending edits are saved before playing, so the test plays what the row shows.
-        If SEQUENCE(IDX).HasChanged Then
-            SAVE_SEQUENCE(IDX)
+        If DMXFACEconsole.DMXface.SEQUENCE(IDX).HasChanged Then
+            DMXFACEconsole.DMXface.SAVE_SEQUENCE(IDX)
             STATUS_SAVED(IDX)
         End If
-        PLAY_SEQUENCE(IDX)
+        DMXFACEconsole.DMXface.PLAY_SEQUENCE(IDX)
     End Sub
     Private Sub DcmdEDIT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dcmdEDIT.Click
         OPEN_EDITOR_WHEN_CLICKED(ToInteger(sender.name, 0, Integer.MaxValue, 0, True))
@@ -300,10 +300,10 @@ Public Class FrmSEQUENZ
 
     Private Sub LOAD_SEQ_DATA()
         'Show saved sequences
-        For I As Integer = 0 To SEQUENCE.Length - 1
+        For I As Integer = 0 To DMXFACEconsole.DMXface.SEQUENCE.Length - 1
             ' Rows still flagged as changed are reloaded, then every row is shown as saved.
-            If SEQUENCE(I).HasChanged Then
-                LOAD_SEQUENCE(I)
+            If DMXFACEconsole.DMXface.SEQUENCE(I).HasChanged Then
+                DMXFACEconsole.DMXface.LOAD_SEQUENCE(I)
             End If
             SHOW_SEQUENCE(I)
             STATUS_SAVED(I)
@@ -320,19 +320,19 @@ Public Class FrmSEQUENZ
 
         ' A nonzero result means the save failed; the row then keeps its changed status and its
         ' name is not stored.
-        If (SAVE_SEQUENCE(SEQ_IDX) <> 0) Then
+        If (DMXFACEconsole.DMXface.SAVE_SEQUENCE(SEQ_IDX) <> 0) Then
             MsgBox("Could not save data")
         Else
             STATUS_SAVED(SEQ_IDX)
             ' An unused row gets its stored name cleared. A row without a name opens the name
             ' dialog, which stores the name only when it reports back.
-            If (SEQUENCE(SEQ_IDX).SequenceType = SEQtype.NOT_USED) Then
-                SAVE_SEQUENCE_TEXT(SEQ_IDX, "")
+            If (DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.NOT_USED) Then
+                DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXT(SEQ_IDX, "")
             Else
-                If (SEQUENCE(SEQ_IDX).TEXT = "") Then
+                If (DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).TEXT = "") Then
                     SEQUENCE_NAME_CHANGE(SEQ_IDX)
                 Else
-                    SAVE_SEQUENCE_TEXT(SEQ_IDX, SEQUENCE(SEQ_IDX).TEXT)
+                    DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXT(SEQ_IDX, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).TEXT)
                 End If
             End If
         End If
@@ -351,13 +351,13 @@ Public Class FrmSEQUENZ
         Dim I As Integer = 0
         ' Unlike a single save, no undo entry is made and an empty name does not open the dialog.
         ' The name is written even when the data save failed.
-        For I = 0 To SEQUENCE.Length - 1
-            If SEQUENCE(I).HasChanged Then
-                If SAVE_SEQUENCE(I) = 0 Then
+        For I = 0 To DMXFACEconsole.DMXface.SEQUENCE.Length - 1
+            If DMXFACEconsole.DMXface.SEQUENCE(I).HasChanged Then
+                If DMXFACEconsole.DMXface.SAVE_SEQUENCE(I) = 0 Then
                     STATUS_SAVED(I)
-                    If SEQUENCE(I).SequenceType = SEQtype.NOT_USED Then SEQUENCE(I).TEXT = ""
+                    If DMXFACEconsole.DMXface.SEQUENCE(I).SequenceType = SEQtype.NOT_USED Then DMXFACEconsole.DMXface.SEQUENCE(I).TEXT = ""
                 End If
-                SAVE_SEQUENCE_TEXT(I, SEQUENCE(I).TEXT)
+                DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXT(I, DMXFACEconsole.DMXface.SEQUENCE(I).TEXT)
             End If
         Next
         FrmDMXFACE.SEQUENCEStoCOMBO()
@@ -366,7 +366,7 @@ Public Class FrmSEQUENZ
     Private Sub SHOW_SEQUENCE(ByVal SEQUENCEnumber As Integer)
         'Show of sequence
         txtDATA(SEQUENCEnumber).Text = ""
-        Select Case SEQUENCE(SEQUENCEnumber).SequenceType
+        Select Case DMXFACEconsole.DMXface.SEQUENCE(SEQUENCEnumber).SequenceType
             Case SEQtype.IR_CODE
                 SHOWirDATA(SEQUENCEnumber)
             Case SEQtype.SERIAL_PORT1, SEQtype.SERIAL_PORT2
@@ -394,7 +394,7 @@ Public Class FrmSEQUENZ
         Dim IDX As Integer
         IDX = OBJNR - &H5000
         ' Object numbers outside this form's rows are ignored, e.g. &H5002 refreshes row 2.
-        If IDX >= 0 And IDX < SEQUENCE.Count Then
+        If IDX >= 0 And IDX < DMXFACEconsole.DMXface.SEQUENCE.Count Then
             SHOW_SEQUENCE(IDX)
             STATUS_SAVED(IDX)
         End If
@@ -432,8 +432,8 @@ Public Class FrmSEQUENZ
         ' Rows are numbered from 1 for display, e.g. row 0 shows "SEQ1". Nothing is stored until
         ' the row is saved.
         lbNAME(IDX).Text = "SEQ" & (IDX + 1)
-        SEQUENCE(IDX).CLEAR()
-        SEQUENCE(IDX).TEXT = ""
+        DMXFACEconsole.DMXface.SEQUENCE(IDX).CLEAR()
+        DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT = ""
         STATUS_CHANGED(IDX)
     End Sub
 
@@ -442,7 +442,7 @@ Public Class FrmSEQUENZ
         cmdSAVE(INDEX).BackgroundImage = My.Resources.Button_Grün
     End Sub
     Public Sub STATUS_CHANGED(ByVal INDEX As Integer)
-        SEQUENCE(INDEX).HasChanged = True
+        DMXFACEconsole.DMXface.SEQUENCE(INDEX).HasChanged = True
         cmdSAVE(INDEX).BackgroundImage = My.Resources.Button_Gelb
     End Sub
 
@@ -450,13 +450,13 @@ Public Class FrmSEQUENZ
         ' Only one name dialog exists at a time. It is modeless and answers through INPUTBOX_DONE
         ' with the row index.
         If Not IsNothing(INPUTboxIXDATIA) Then INPUTboxIXDATIA.Dispose()
-        INPUTboxIXDATIA = New frmTEXTinput("Change sequence name", "Enter new name", IDX, SEQUENCE(IDX).TEXT)
+        INPUTboxIXDATIA = New frmTEXTinput("Change sequence name", "Enter new name", IDX, DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT)
         INPUTboxIXDATIA.Show()
     End Sub
     Private Sub INPUTBOX_DONE(ByVal newTEXT As String, ByVal IDX As Integer, ByVal Cancelled As Boolean) Handles INPUTboxIXDATIA.INPUT_DONE
         'Input done
-        If newTEXT <> SEQUENCE(IDX).TEXT Then
-            SAVE_SEQUENCE_TEXT(IDX, newTEXT)
+        If newTEXT <> DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT Then
+            DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXT(IDX, newTEXT)
             lbNAME(IDX).Text = OBJECTtoTEXT(IDX + &H5000, False, "", False)
             FrmDMXFACE.SEQUENCEStoCOMBO()
         End If
@@ -485,8 +485,8 @@ Public Class FrmSEQUENZ
             If Not IsNothing(EDITserial) Then EDITserial.Dispose()
             EDITserial = New FrmEDITserial(0, 0)
             EDITserial.SEQ_IDX = IDX
-            EDITserial.Text = "Edit serial data: " & SEQUENCE(IDX).TEXT
-            Copy_Array(SEQUENCE(IDX).Data, EDITserial.SEQ_DATA)
+            EDITserial.Text = "Edit serial data: " & DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT
+            Copy_Array(DMXFACEconsole.DMXface.SEQUENCE(IDX).Data, EDITserial.SEQ_DATA)
             Select Case NAMEBTN
                 Case "CHARBUFFER1" : EDITserial.SequenzType = SEQtype.CharBuffer1
                 Case "CHARBUFFER2" : EDITserial.SequenzType = SEQtype.CharBuffer2
@@ -517,7 +517,7 @@ Public Class FrmSEQUENZ
         'Open infrared command capture
         If InStr(NAMEBTN, "INFRA") Then
             ' Version 5.13 or lower uses the older capture form.
-            If Version <= 5.13F Then
+            If DMXFACEconsole.DMXface.Version <= 5.13F Then
                 IRCAPTUREold = New frmIR_CMD(0, 0)
                 IRCAPTUREold.TO_IDX = IDX
                 IRCAPTUREold.SEQ_MODE = True
@@ -559,7 +559,7 @@ Public Class FrmSEQUENZ
             End Try
             KNXedit = New frmSEQ_KNXeditor
             KNXedit.SEQ_IDX = IDX
-            Copy_Array(SEQUENCE(IDX).Data, KNXedit.SEQ_DATA)
+            Copy_Array(DMXFACEconsole.DMXface.SEQUENCE(IDX).Data, KNXedit.SEQ_DATA)
             KNXedit.Show()
             Exit Sub
         End If
@@ -567,7 +567,7 @@ Public Class FrmSEQUENZ
 
 
     Private Sub MIDIedit_EDITdone(ByVal SEQ_IDX As Integer, ByVal HasChanged As Boolean) Handles MIDIedit.MIDIedit_DONE
-        If HasChanged Or SEQUENCE(SEQ_IDX).HasChanged Then
+        If HasChanged Or DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).HasChanged Then
             SaveSequence(SEQ_IDX)
         End If
         MIDIedit.Dispose()
@@ -579,7 +579,7 @@ Public Class FrmSEQUENZ
         Dim COMMAND As FrmMIDIOUT._MIDI_COMMAND
         Dim TEXT As String = ""
         Dim IDX As Integer = 0
-        With SEQUENCE(SEQ_IDX)
+        With DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX)
             While (IDX < .Data.Length)
                 ' Entries above 127 are status bytes: the high nibble is the command and the low
                 ' nibble the channel, shown from 1. For example, &H93 gives command value 9 on
@@ -614,16 +614,16 @@ Public Class FrmSEQUENZ
     Private Sub SHOWbuscmdDATA(ByVal IDX As Integer)
         Dim DATA As String
         'Bus command data editor
-        cmbTYPE(IDX).Text = GetSEQtypeTXT(SEQUENCE(IDX).SequenceType)
+        cmbTYPE(IDX).Text = GetSEQtypeTXT(DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType)
         DATA = ""
-        If SEQUENCE(IDX).Data.Length = 0 Then
+        If DMXFACEconsole.DMXface.SEQUENCE(IDX).Data.Length = 0 Then
             DATA = "No data"
         Else
             ' The layout is bus address, command, object number, so non-empty data must have at
             ' least three entries. Only command 1 adds text, and bus address &HFF means all.
-            Dim Busadr As Byte = SEQUENCE(IDX).Data(0)
-            Dim CMD As Byte = SEQUENCE(IDX).Data(1)
-            Dim OBJnr As UShort = SEQUENCE(IDX).Data(2)
+            Dim Busadr As Byte = DMXFACEconsole.DMXface.SEQUENCE(IDX).Data(0)
+            Dim CMD As Byte = DMXFACEconsole.DMXface.SEQUENCE(IDX).Data(1)
+            Dim OBJnr As UShort = DMXFACEconsole.DMXface.SEQUENCE(IDX).Data(2)
             If CMD = 1 Then
                 DATA &= OBJECTtoTEXT(OBJnr, True, "Send call ", False)
             End If
@@ -638,7 +638,7 @@ Public Class FrmSEQUENZ
     End Sub
 
     Private Sub EDIT_BUSCMD_DONE(ByVal SEQ_IDX As Integer, ByVal Haschanged As Boolean) Handles EDITbusCMD.BUS_CMD_OK
-        If Haschanged Or SEQUENCE(SEQ_IDX).HasChanged Then
+        If Haschanged Or DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).HasChanged Then
             SaveSequence(SEQ_IDX)
         End If
         EDITbusCMD.Dispose()
@@ -646,15 +646,15 @@ Public Class FrmSEQUENZ
     End Sub
     Private Sub SHOWserialDATA(ByVal IDX As Integer)
         'serial data editor
-        cmbTYPE(IDX).Text = GetSEQtypeTXT(SEQUENCE(IDX).SequenceType)
+        cmbTYPE(IDX).Text = GetSEQtypeTXT(DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType)
         ' The "/" operator divides as Double, so an odd length shows a fraction, e.g. 5 entries
         ' give "2.5".
-        txtDATA(IDX).Text = "Creation commands / Min. Bytes: " & (SEQUENCE(IDX).Data.Length / 2).ToString
+        txtDATA(IDX).Text = "Creation commands / Min. Bytes: " & (DMXFACEconsole.DMXface.SEQUENCE(IDX).Data.Length / 2).ToString
         txtDATA(IDX).BackColor = Color.MediumTurquoise
     End Sub
 
     Private Sub SERIAL_EDIT_DONE(ByVal SEQ_IDX As Integer, ByVal HasChanged As Boolean) Handles EDITserial.EDIT_OKDONE
-        If HasChanged Or SEQUENCE(SEQ_IDX).HasChanged Then
+        If HasChanged Or DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).HasChanged Then
             SaveSequence(SEQ_IDX)
         End If
         EDITserial.Dispose()
@@ -663,17 +663,17 @@ Public Class FrmSEQUENZ
 
     Private Sub SHOWirDATA(ByVal IDX As Integer)
         'Infrared code data editor
-        cmbTYPE(IDX).Text = GetSEQtypeTXT(SEQUENCE(IDX).SequenceType)
+        cmbTYPE(IDX).Text = GetSEQtypeTXT(DMXFACEconsole.DMXface.SEQUENCE(IDX).SequenceType)
         Dim CODElen1 As Integer = 0
         Dim CODElen2 As Integer = 0
         ' Data holds up to two codes. The length of code 1 is at Data(1), and the length of code 2
         ' sits 256 entries later at Data(257). For example, 300 entries with Data(257) = 40 report
         ' a second code of 40 bytes.
-        If SEQUENCE(IDX).Data.Length > 256 Then
-            CODElen1 = SEQUENCE(IDX).Data(1)
-            CODElen2 = SEQUENCE(IDX).Data(257)
-        ElseIf SEQUENCE(IDX).Data.Length > 0 Then
-            CODElen1 = SEQUENCE(IDX).Data(1)
+        If DMXFACEconsole.DMXface.SEQUENCE(IDX).Data.Length > 256 Then
+            CODElen1 = DMXFACEconsole.DMXface.SEQUENCE(IDX).Data(1)
+            CODElen2 = DMXFACEconsole.DMXface.SEQUENCE(IDX).Data(257)
+        ElseIf DMXFACEconsole.DMXface.SEQUENCE(IDX).Data.Length > 0 Then
+            CODElen1 = DMXFACEconsole.DMXface.SEQUENCE(IDX).Data(1)
         End If
         If CODElen2 = 0 Then
             txtDATA(IDX).Text = "IR code (" & CODElen1 & " bytes)"
@@ -690,11 +690,11 @@ Public Class FrmSEQUENZ
         ' is not copied into the sequence.
         If (Asc(IR_DATA(0)) = 1) And (Asc(IR_DATA(1)) > 0) Then
             'Clear existing data
-            SEQUENCE(SEQ_IDX).CLEAR()
-            SEQUENCE(SEQ_IDX).SequenceType = SEQtype.IR_CODE
+            DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).CLEAR()
+            DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.IR_CODE
             'add command bytes
             For I As Integer = 1 To IR_DATA.Length - 1
-                SEQUENCE(SEQ_IDX).AddByte(Asc(IR_DATA(I)))
+                DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).AddByte(Asc(IR_DATA(I)))
             Next
         Else 'FUNKTION IS EMPTY, DELETE EXISTING
             DELETE_ENTRY(SEQ_IDX)
@@ -705,7 +705,7 @@ Public Class FrmSEQUENZ
     End Sub
 
     Private Sub IRCAPTURE_READY(ByVal SEQ_IDX As Integer, ByVal HasChanged As Boolean) Handles IRCAPTURE.IR_DATA_DONE
-        If HasChanged Or SEQUENCE(SEQ_IDX).HasChanged Then
+        If HasChanged Or DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).HasChanged Then
             SaveSequence(SEQ_IDX)
         End If
         IRCAPTURE.Dispose()
@@ -724,7 +724,7 @@ Public Class FrmSEQUENZ
     Private Sub SHOW_KNXDATA(ByVal INDEX As Integer)
         'KNX data editor
         cmbTYPE(INDEX).Text = GetSEQtypeTXT(SEQtype.KNX_COMMAND)
-        txtDATA(INDEX).Text = KNXdataTOtext(SEQUENCE(INDEX).Data)
+        txtDATA(INDEX).Text = KNXdataTOtext(DMXFACEconsole.DMXface.SEQUENCE(INDEX).Data)
     End Sub
 
     Public Function KNXdataTOtext(ByVal SEQdata() As UShort) As String
@@ -770,8 +770,8 @@ Public Class FrmSEQUENZ
 
     Private WithEvents SEQUENZ_IMPORT As frmSEQUENZ_IMPORT
     Private Sub FrmSEQ_EVENT(ByVal TEXT As String, ByVal DATA As String, ByVal IDX As Integer) Handles SEQUENZ_IMPORT.SEQEUENCE_SELECTED
-        SEQUENCE(IDX).TEXT = TEXT
-        SEQUENCE(IDX).CREATEfromOLDstring(DATA)
+        DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT = TEXT
+        DMXFACEconsole.DMXface.SEQUENCE(IDX).CREATEfromOLDstring(DATA)
         SHOW_SEQUENCE(IDX)
     End Sub
 

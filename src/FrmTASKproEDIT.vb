@@ -13,20 +13,20 @@ Public Class FrmTASKproEDIT
 
     Private Sub FrmTASKproEDIT_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' The fields are filled only when loading returns 0.
-        If LOAD_TASKS(SETUP) = 0 Then SHOW_TASKS()
+        If DMXFACEconsole.DMXface.LOAD_TASKS(DMXFACEconsole.DMXface.SETUP) = 0 Then SHOW_TASKS()
     End Sub
 
     Public Sub SHOW_TASKS()
         For i As Int32 = 0 To 3
-            If SETUP.TASK_OBJECT(i) = &HFFFF Then
+            If DMXFACEconsole.DMXface.SETUP.TASK_OBJECT(i) = &HFFFF Then
                 txtPROG(i).Text = "OFF"
                 txtTIME(i).Text = ""
             Else
-                txtPROG(i).Text = OBJECTtoTEXT(SETUP.TASK_OBJECT(i), False, "", False)
-                If SETUP.TASK_TIME(i) < 1000 Then
-                    txtTIME(i).Text = SETUP.TASK_TIME(i) & " msec."
+                txtPROG(i).Text = OBJECTtoTEXT(DMXFACEconsole.DMXface.SETUP.TASK_OBJECT(i), False, "", False)
+                If DMXFACEconsole.DMXface.SETUP.TASK_TIME(i) < 1000 Then
+                    txtTIME(i).Text = DMXFACEconsole.DMXface.SETUP.TASK_TIME(i) & " msec."
                 Else
-                    txtTIME(i).Text = SETUP.TASK_TIME(i) / 1000 & " Sec."
+                    txtTIME(i).Text = DMXFACEconsole.DMXface.SETUP.TASK_TIME(i) / 1000 & " Sec."
                 End If
             End If
         Next
@@ -39,15 +39,15 @@ Public Class FrmTASKproEDIT
     Private Sub CmdSAVE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSAVE.Click
         Dim bits As ClsSETUP.SetupBits
         ' Save Undo information:
-        bits = SETUP.ChangeBits
-        SETUP.ChangeBits = ClsSETUP.SetupBits.Tasks
+        bits = DMXFACEconsole.DMXface.SETUP.ChangeBits
+        DMXFACEconsole.DMXface.SETUP.ChangeBits = ClsSETUP.SetupBits.Tasks
         UNDO_Add(ObjectNr.TASKS, " Change of ")
-        SETUP.ChangeBits = bits
+        DMXFACEconsole.DMXface.SETUP.ChangeBits = bits
 
         Dim iTime As Integer
         Dim oObject As UShort
         Dim uTime As Integer = 50 ' unit at firmwares before V5.14 = time (50 ms)
-        If Version >= 5.14F Then uTime = 25 ' unit at firmwares with V5.14 = time (25 ms)
+        If DMXFACEconsole.DMXface.Version >= 5.14F Then uTime = 25 ' unit at firmwares with V5.14 = time (25 ms)
 
         For i As Integer = 0 To 3
             iTime = ToInteger(txtTIME(i).Text.Trim.ToUpper, 0, Integer.MaxValue, 0, True)
@@ -62,11 +62,11 @@ Public Class FrmTASKproEDIT
             ' A zero time, a zero object or OFF (&HFFFF) disables the slot. It is stored as &HFFFF
             ' with time 0.
             If iTime = 0 Or oObject = 0 Then
-                SETUP.TASK_OBJECT(i) = &HFFFF
-                SETUP.TASK_TIME(i) = 0
+                DMXFACEconsole.DMXface.SETUP.TASK_OBJECT(i) = &HFFFF
+                DMXFACEconsole.DMXface.SETUP.TASK_TIME(i) = 0
             Else
                 If iTime = 0 Then iTime = 1
-                If Version >= 5.14F Then
+                If DMXFACEconsole.DMXface.Version >= 5.14F Then
                     ' V5.14++ unit 25 ms, max. value = 1600000 ms.
                     If iTime > 1600000 Then iTime = 1600000
                     If iTime < 25 Then iTime = 25
@@ -77,13 +77,13 @@ Public Class FrmTASKproEDIT
                 ' Assigning the Double quotient to an Integer rounds it to whole firmware units.
                 ' With 25 ms units, 1010 ms gives 40.4, so 40 units and 1000 ms are stored.
                 iTime = iTime / uTime
-                SETUP.TASK_TIME(i) = iTime * uTime
-                SETUP.TASK_OBJECT(i) = oObject ' Definition of TASKS (PROGRAM 1...  AKTION  AKTION-event))
+                DMXFACEconsole.DMXface.SETUP.TASK_TIME(i) = iTime * uTime
+                DMXFACEconsole.DMXface.SETUP.TASK_OBJECT(i) = oObject ' Definition of TASKS (PROGRAM 1...  AKTION  AKTION-event))
             End If
         Next
 
         ' The event is raised and the form closes even if saving failed.
-        If SAVE_TASKS(SETUP) <> 0 Then MsgBox("Problem to save data!")
+        If DMXFACEconsole.DMXface.SAVE_TASKS(DMXFACEconsole.DMXface.SETUP) <> 0 Then MsgBox("Problem to save data!")
         'Close form *****
         RaiseEvent TASKsetupSAVED()
         Me.Dispose()

@@ -21,7 +21,7 @@ Partial Public Class FrmTRIGGERnew
 
 		' The IR repetition option only exists from Version 5.03 on; below that it is hidden and
 		' kept unchecked.
-		If Version < 5.03F Then
+		If DMXFACEconsole.DMXface.Version < 5.03F Then
 			chkIRrepitition.Visible = False
 			chkIRrepitition.Checked = False
 		Else
@@ -30,7 +30,7 @@ Partial Public Class FrmTRIGGERnew
 		End If
 
 
-		If Version >= 5.12F Then MaxBYTES = 15
+		If DMXFACEconsole.DMXface.Version >= 5.12F Then MaxBYTES = 15
 		' ReDim takes the upper bound, so this gives 10 entries (0..9) or 16 entries (0..15) from
 		' Version 5.12 on.
 		ReDim txtRS232byte(MaxBYTES)
@@ -81,10 +81,10 @@ Partial Public Class FrmTRIGGERnew
 		cmbMIDIchannel.Items.Add("ALL channels")
 
 		' The setup must be loaded before SerialPort2_MODE decides which panel is shown.
-		If Not SETUP.setupLOADED Then Call LOAD_SETUP(SETUP)
+		If Not DMXFACEconsole.DMXface.SETUP.setupLOADED Then Call DMXFACEconsole.DMXface.LOAD_SETUP(DMXFACEconsole.DMXface.SETUP)
 
 
-		Select Case SETUP.SerialPort2_MODE
+		Select Case DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE
 
 			Case eMODE.DMX_DALIusb
 
@@ -114,7 +114,7 @@ Partial Public Class FrmTRIGGERnew
 
 
 		' Cases are tested in order, so the second one covers 5.12 up to below 5.22.
-		Select Case Version
+		Select Case DMXFACEconsole.DMXface.Version
 			Case Is < 5.12F
 
 				chkWILDCARD.Checked = False
@@ -173,7 +173,7 @@ Partial Public Class FrmTRIGGERnew
 
 
 		' Without integrated LAN the socket options are only grayed, not disabled.
-		If LANintegrated = False Then
+		If DMXFACEconsole.DMXface.LANintegrated = False Then
 			chkSOCKET2.ForeColor = Color.Gray
 			chkSOCKET3.ForeColor = Color.Gray
 			chkSOCKET4.ForeColor = Color.Gray
@@ -194,19 +194,19 @@ Partial Public Class FrmTRIGGERnew
 		Dim i As Integer
 		Dim ErrorWHILEload As Boolean = False
 
-		If Not SETUP.setupLOADED Then Call LOAD_SETUP(SETUP)
+		If Not DMXFACEconsole.DMXface.SETUP.setupLOADED Then Call DMXFACEconsole.DMXface.LOAD_SETUP(DMXFACEconsole.DMXface.SETUP)
 
-		ReDim WorkBuff(0 To TRIGGER.Length - 1)
-		For i = 0 To TRIGGER.Length - 1
+		ReDim WorkBuff(0 To DMXFACEconsole.DMXface.TRIGGER.Length - 1)
+		For i = 0 To DMXFACEconsole.DMXface.TRIGGER.Length - 1
 
 			WorkBuff(i) = New ClsTRIGGER
 			WorkBuff(i).Initialize(i)
 
-			If NeuVomInterface Or TRIGGER(i).HasChanged Then
+			If NeuVomInterface Or DMXFACEconsole.DMXface.TRIGGER(i).HasChanged Then
 				' A load failure does not stop the loop; all failures lead to one message.
-				If Not (LOAD_TRIGGER(TRIGGER(i)) = 0) Then ErrorWHILEload = True
+				If Not (DMXFACEconsole.DMXface.LOAD_TRIGGER(DMXFACEconsole.DMXface.TRIGGER(i)) = 0) Then ErrorWHILEload = True
 			End If
-			COPY_TRIGGER(TRIGGER(i), WorkBuff(i))
+			DMXFACEconsole.DMXface.COPY_TRIGGER(DMXFACEconsole.DMXface.TRIGGER(i), WorkBuff(i))
 			WorkBuff(i).HasChanged = False
 		Next i
 
@@ -237,7 +237,7 @@ Partial Public Class FrmTRIGGERnew
 
 		LOAD_DATA(True)
 
-		LOAD_TRIGGER_TEXTS()
+		DMXFACEconsole.DMXface.LOAD_TRIGGER_TEXTS()
 		SHOW_TRIGGER_LIST()
 		SHOW_TRIGGER_DATA(currINDEX)
 
@@ -273,7 +273,7 @@ Partial Public Class FrmTRIGGERnew
 
 			' Yellow marks a trigger edited here or whose name differs from the stored one; green
 			' means it matches.
-			If WorkBuff(index).HasChanged Or (WorkBuff(index).TEXT <> TRIGGER(index).TEXT) Then
+			If WorkBuff(index).HasChanged Or (WorkBuff(index).TEXT <> DMXFACEconsole.DMXface.TRIGGER(index).TEXT) Then
 				' Specify color used to draw the rectangle bullet.
 				yellowBrush = Color.Yellow
 			Else
@@ -328,7 +328,7 @@ Partial Public Class FrmTRIGGERnew
 	Private Sub CmdCOPY_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCOPY.Click
 		Dim TRIGGERtext As String
 
-		TRIGGERtext = CreateSetupStringFromTrigger(WorkBuff(currINDEX), True)
+		TRIGGERtext = DMXFACEconsole.DMXface.CreateSetupStringFromTrigger(WorkBuff(currINDEX), True)
 
 		Clipboard.Clear()
 		Clipboard.SetText(TRIGGERtext)
@@ -349,7 +349,7 @@ Partial Public Class FrmTRIGGERnew
 			If BufferIstring = "TRG" Then
 
 				' The current name is passed in so the pasted trigger keeps its own name.
-				CreateTriggerfromSetupString(TRIGGERtext, currINDEX, WorkBuff(currINDEX), WorkBuff(currINDEX).TEXT)
+				DMXFACEconsole.DMXface.CreateTriggerfromSetupString(TRIGGERtext, currINDEX, WorkBuff(currINDEX), WorkBuff(currINDEX).TEXT)
 				' Marking it changed makes it show yellow in the list.
 				WorkBuff(currINDEX).HasChanged = True
 
@@ -369,7 +369,7 @@ Partial Public Class FrmTRIGGERnew
 
 		If TYPEofOBJECT(OBJNR, 0) = ObjectNr.TRIGGER Then
 			trgIX = OBJNR - ObjectNr.TRIGGER
-			COPY_TRIGGER(TRIGGER(trgIX), WorkBuff(trgIX))
+			DMXFACEconsole.DMXface.COPY_TRIGGER(DMXFACEconsole.DMXface.TRIGGER(trgIX), WorkBuff(trgIX))
 			WorkBuff(trgIX).HasChanged = False
 			SHOW_TRIGGER_LIST()
 
@@ -384,9 +384,9 @@ Partial Public Class FrmTRIGGERnew
 	Public Sub REFRESH_NAMES()
 		Dim i As Integer
 
-		For i = 0 To TRIGGER.Count - 1
+		For i = 0 To DMXFACEconsole.DMXface.TRIGGER.Count - 1
 			' Only names are copied; WorkBuff and TRIGGER must have the same length.
-			WorkBuff(i).TEXT = TRIGGER(i).TEXT
+			WorkBuff(i).TEXT = DMXFACEconsole.DMXface.TRIGGER(i).TEXT
 		Next i
 
 		SHOW_TRIGGER_LIST()

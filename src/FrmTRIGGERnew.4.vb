@@ -12,9 +12,9 @@ Partial Public Class FrmTRIGGERnew
 
         Dim found As Boolean = False
         Dim buf As String = ""
-        Call GET_RS232lastRX(buf, 0)
+        Call DMXFACEconsole.DMXface.GET_RS232lastRX(buf, 0)
         Dim max As Integer = 10
-        If Version >= 5.12F Then max = 16 'ab 5.12 sind 16 bytes im SERIAL möglich
+        If DMXFACEconsole.DMXface.Version >= 5.12F Then max = 16 'ab 5.12 sind 16 bytes im SERIAL möglich
 
         If buf.Length > max Then
             MsgBox("The length received is: " & buf.Length & " bytes. The maximum length that can be processed by a trigger is " & max & " bytes. The received length and the length of string defined in the trigger have to match!", MsgBoxStyle.Information)
@@ -29,8 +29,8 @@ Partial Public Class FrmTRIGGERnew
         'COM2
         If found = False Then
             ' Port 2 is read only when port 1 returned nothing and port 2 is in mode 1.
-            If SETUP.SerialPort2_MODE = 1 Then
-                Call GET_RS232lastRX(buf, 1)
+            If DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = 1 Then
+                Call DMXFACEconsole.DMXface.GET_RS232lastRX(buf, 1)
                 If buf <> "" Then
                     chkSERIALPORT2.Checked = True
                     chkSERIALPORT1.Checked = False
@@ -136,7 +136,7 @@ Partial Public Class FrmTRIGGERnew
 
         Dim BUF As String
         BUF = ""
-        If GET_DALIlastRX(BUF) = COMM_ERRORS.OK Then
+        If DMXFACEconsole.DMXface.GET_DALIlastRX(BUF) = COMM_ERRORS.OK Then
             If Len(BUF) >= 2 Then
                 txtDALIadr.Text = Asc(BUF(0)).ToString
                 txtDALIbyte.Text = Asc(BUF(1)).ToString
@@ -305,7 +305,7 @@ Partial Public Class FrmTRIGGERnew
 
     Private Sub CmdTEST_Click(sender As System.Object, e As System.EventArgs) Handles cmdTEST.Click
         If CheckMSG() = True Then Return
-        CALL_TRIGGER(currINDEX)
+        DMXFACEconsole.DMXface.CALL_TRIGGER(currINDEX)
     End Sub
 
     Private Sub CmdCLEARszenes_Click(sender As System.Object, e As System.EventArgs) Handles cmdCLEARszenes.Click
@@ -485,7 +485,7 @@ Partial Public Class FrmTRIGGERnew
 
         ' Saving stops at the first failure. Triggers before it stay saved, and triggers with no
         ' changes and no rename send nothing.
-        For i As Integer = 0 To TRIGGER.Count - 1 Step 1
+        For i As Integer = 0 To DMXFACEconsole.DMXface.TRIGGER.Count - 1 Step 1
             If SaveTrigger(i) <> COMM_ERRORS.OK Then
                 MsgBox("Problem to save Triggerdata") : SHOW_TRIGGER_LIST()
                 Exit Sub
@@ -497,7 +497,7 @@ Partial Public Class FrmTRIGGERnew
     'save trigger
     Private Function SaveTrigger(TriggerIDX As Integer) As COMM_ERRORS
 
-        If TriggerIDX < 0 Or TriggerIDX >= TRIGGER.Length Then Return COMM_ERRORS.INVALID_ARGS
+        If TriggerIDX < 0 Or TriggerIDX >= DMXFACEconsole.DMXface.TRIGGER.Length Then Return COMM_ERRORS.INVALID_ARGS
 
         Dim D2, D1 As COMM_ERRORS
         Dim DELFLG, NAMEFLG As Boolean
@@ -517,8 +517,8 @@ Partial Public Class FrmTRIGGERnew
             ' The undo entry uses object number 24576 plus the index. It is recorded before the
             ' live copy is overwritten.
             UNDO_Add(TriggerIDX + 24576, "")
-            Call COPY_TRIGGER(WorkBuff(TriggerIDX), TRIGGER(TriggerIDX))
-            D1 = SAVE_TRIGGER(TriggerIDX)
+            Call DMXFACEconsole.DMXface.COPY_TRIGGER(WorkBuff(TriggerIDX), DMXFACEconsole.DMXface.TRIGGER(TriggerIDX))
+            D1 = DMXFACEconsole.DMXface.SAVE_TRIGGER(TriggerIDX)
             ' HasChanged is cleared only after a successful send, so a failed trigger is sent
             ' again on the next save.
             If D1 = COMM_ERRORS.OK Then WorkBuff(TriggerIDX).HasChanged = False
@@ -527,8 +527,8 @@ Partial Public Class FrmTRIGGERnew
         ' The name is sent on its own whenever the live name differs from the working name.
         ' Renaming alone does not set HasChanged, so a rename reaches the device only along this
         ' path.
-        If TRIGGER(TriggerIDX).TEXT <> WorkBuff(TriggerIDX).TEXT Then NAMEFLG = True
-        If NAMEFLG = True Then D2 = SAVE_TRIGGER_TEXT(TriggerIDX, WorkBuff(TriggerIDX).TEXT)
+        If DMXFACEconsole.DMXface.TRIGGER(TriggerIDX).TEXT <> WorkBuff(TriggerIDX).TEXT Then NAMEFLG = True
+        If NAMEFLG = True Then D2 = DMXFACEconsole.DMXface.SAVE_TRIGGER_TEXT(TriggerIDX, WorkBuff(TriggerIDX).TEXT)
 
 
         ' An error from the data save takes precedence over an error from the name save.
@@ -727,7 +727,7 @@ Partial Public Class FrmTRIGGERnew
 
             ' Paste is skipped when no trigger has been copied.
             If TRIGNRtoCOPYPASTE <> -1 Then
-                COPY_TRIGGER(WorkBuff(TRIGNRtoCOPYPASTE), WorkBuff(ID))
+                DMXFACEconsole.DMXface.COPY_TRIGGER(WorkBuff(TRIGNRtoCOPYPASTE), WorkBuff(ID))
 
                 SHOW_TRIGGER_DATA(ID)
 
