@@ -38,7 +38,7 @@ Partial Public Class ClsDMXface
         Dim max As Integer = 0
         Dim tp As UInt16
         tp = TYPEofOBJECT(oldOBJ, max)
-        If tp = ObjectNr.undefined Or tp = ObjectNr.DIRECT Then
+        If tp = ObjectNr.SCENE Or tp = ObjectNr.PROGRAM Then
             If PGLINE.OPoption(IDXoption) = OBJECTtoCALLold(oldOBJECT, 0) Then
                 PGLINE.OPoption(IDXoption) = OBJECTtoCALLold(newOBJECT, 0)
                 Return True
@@ -110,13 +110,13 @@ Partial Public Class ClsDMXface
         Dim oldOBJ As UInt16 = oldOBJECT
         tp = TYPEofOBJECT(oldOBJ, maxi)
         If ADPORT Then
-            If tp = ObjectNr.ADDI Or tp = ObjectNr.AD_IN_ONCE Then
+            If tp = ObjectNr.INPORT_AD Or tp = ObjectNr.BUSPORT_AD Then
                 port = ObjectToPortOld(oldOBJECT)
             Else
                 Return False
             End If
         Else
-            If tp = ObjectNr.PORTNR Or tp = ObjectNr.DigiOUT_ONCE Then
+            If tp = ObjectNr.INPORT Or tp = ObjectNr.BUSPORT Then
                 port = ObjectToPortOld(oldOBJECT)
             Else
                 Return False

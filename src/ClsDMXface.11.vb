@@ -214,7 +214,7 @@ Partial Public Class ClsDMXface
         If OfflineMode Then Return 0
 
         If IsNothing(MyCOMM) Then
-            Return COMM_ERRORS.NO_SAVE_COMM
+            Return COMM_ERRORS.Invalid_Index
         End If
 
         Dim READV As UInt16
@@ -473,7 +473,7 @@ Partial Public Class ClsDMXface
 
         If OfflineMode Then Return 0
 
-        If IsNothing(Me.MyCOMM) Then Return COMM_ERRORS.NO_SAVE_COMM
+        If IsNothing(Me.MyCOMM) Then Return COMM_ERRORS.Invalid_Index
 
 
         ERROR_MASK = 0

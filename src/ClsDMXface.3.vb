@@ -437,7 +437,7 @@ Partial Public Class ClsDMXface
         Dim R As Integer = 0 'response
         If Version >= 5.5 Then Return LOAD_ALL_OBJECT_TEXTS(0, SCENE)
 
-        If Version >= 5.4 Then Return LOAD_TEXTPAGE_OBJECT(ObjectNr.SCENE_TEXTPAGE1, SCENE)
+        If Version >= 5.4 Then Return LOAD_TEXTPAGE_OBJECT(&HB808US, SCENE)
 
         Dim RESULT As String = ""
         Dim OFFSET As Integer = 64 '0x40;
@@ -476,7 +476,7 @@ Partial Public Class ClsDMXface
         Dim Page As String = ""
         If Version >= 5.5 Then Return SAVE_ALL_OBJECT_TEXTS(0, SCENE)
 
-        If Version >= 5.4 Then Return SAVE_TEXTPAGE_OBJECT(ObjectNr.SCENE_TEXTPAGE1, SCENE)
+        If Version >= 5.4 Then Return SAVE_TEXTPAGE_OBJECT(&HB808US, SCENE)
 
         'next for version < 5.4
 

@@ -348,7 +348,7 @@ Partial Public Class ClsDMXface
             Return Me.LOAD_ALL_OBJECT_TEXTS(&H1000, Me.PROGRAM)
 
         ElseIf Me.Version >= 5.4 Then
-            Return Me.LOAD_TEXTPAGE_OBJECT(ObjectNr.FirstProgram, Me.PROGRAM, 0, -1, Nothing)
+            Return Me.LOAD_TEXTPAGE_OBJECT(&HB819US, Me.PROGRAM, 0, -1, Nothing)
 
         Else 'only for version < 5.4 -> deprecated
             LCMIndex = 200 'this is where the SPaL program texts reside
@@ -377,7 +377,7 @@ Partial Public Class ClsDMXface
             Return Me.SAVE_ALL_OBJECT_TEXTS(&H1000, Me.PROGRAM)
 
         ElseIf Me.Version >= 5.4 Then
-            Return Me.SAVE_TEXTPAGE_OBJECT(ObjectNr.FirstProgram, Me.PROGRAM, 0, -1, Nothing)
+            Return Me.SAVE_TEXTPAGE_OBJECT(&HB819US, Me.PROGRAM, 0, -1, Nothing)
 
         Else 'only for version < 5.4 -> deprecated
             Dim I As Integer = 0

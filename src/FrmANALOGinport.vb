@@ -56,7 +56,7 @@ Public Class FrmANALOGinport
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         Dim Nr As Integer = 0
         ' If the read fails, every box keeps its last value.
-        If DMXFACEconsole.DMXface.GET_INPORT_AD = Ohne_Fehler Then
+        If DMXFACEconsole.DMXface.GET_INPORT_AD = COMM_ERRORS.OK Then
             For i = 0 To lbNAME.Count - 1
                 Nr = ToInteger(lbNAME(i).Name, 0, Integer.MaxValue, 0, True)
                 ' Control names encode the port: names below offset are inports, names from offset

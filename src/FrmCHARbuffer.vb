@@ -67,7 +67,7 @@ Public Class FrmCHARbuffer
             Dim g_style As TEXTofDATAFormat
             For I As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
                 ' A row that fails to load keeps its previous length and text.
-                If DMXFACEconsole.DMXface.GET_CHARBUFFER(I, chkSHOWall.Checked) = G_ERROR.NONE Then
+                If DMXFACEconsole.DMXface.GET_CHARBUFFER(I, chkSHOWall.Checked) = COMM_ERRORS.OK Then
                     lbLEN(I).Text = "Bytes:" & DMXFACEconsole.DMXface.CHARbuffer(I).DATA.Length
                     g_style = TEXTofDATAFormat.MIXED
                     If chkSHOWall.Checked = True Then g_style = TEXTofDATAFormat.HEX

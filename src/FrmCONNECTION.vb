@@ -273,13 +273,13 @@ Public Class FrmCONNECTION
         BusCount = DMXfaceconsole.COMM.CHANNEL(IDX).DevOPEN()
         ' Waits for the open to finish before its result is checked.
         DMXfaceconsole.COMM.CHANNEL(IDX).ThWAIT_COMPLETE()
-        If BusCount <> COMM_ERRORS.NO_ERROR Then
+        If BusCount <> COMM_ERRORS.OK Then
             PARENTnode.Nodes.Add("Error:" & DMXfaceconsole.COMM.CHANNEL(IDX).STATUStoTEXT(BusCount))
             Return
         End If
 
         Dim myERROR As COMM_ERRORS = DMXfaceconsole.COMM.CHANNEL(IDX).SCANBUS(20, BUS_DEVICES_AVAILABLE)
-        If myERROR <> COMM_ERRORS.NO_ERROR Then
+        If myERROR <> COMM_ERRORS.OK Then
             PARENTnode.Nodes.Add(DMXfaceconsole.COMM.CHANNEL(IDX).STATUStoTEXT(myERROR))
         Else
             For BusCount = 0 To BUS_DEVICES_AVAILABLE.COUNT - 1
@@ -328,7 +328,7 @@ Public Class FrmCONNECTION
         'We close all connections and wait to receive nothing for 20ms!
         DMXfaceconsole.DMXface.LCD_SEND_SHUTUP(20)
         DMXfaceconsole.DMXface.LCD_SEND_SHUTUP(20)
-        If myERROR <> COMM_ERRORS.NO_ERROR Then
+        If myERROR <> COMM_ERRORS.OK Then
             MsgBox("Connect:" & DMXfaceconsole.COMM.CHANNEL(IDX).STATUStoTEXT(myERROR))
             Return
         End If

@@ -81,49 +81,49 @@ Partial Public Class FrmDMXFACE
         Application.DoEvents()
         ' The Integer is read as a Boolean, so the loop runs while cnt is not 0.
         While cnt
-            If DMXFACEconsole.DMXface.LOAD_DMX_TEXTS = DMXFACEconsole.DMXface.DATA_ERRORS.NO_ERROR Then Exit While
+            If DMXFACEconsole.DMXface.LOAD_DMX_TEXTS = COMM_ERRORS.OK Then Exit While
             cnt -= 1
         End While
 
         txtINFO.Text = "Loading SCENE texts "
         Application.DoEvents()
         While cnt
-            If DMXFACEconsole.DMXface.LOAD_SCENE_TEXTS = DMXFACEconsole.DMXface.DATA_ERRORS.NO_ERROR Then Exit While
+            If DMXFACEconsole.DMXface.LOAD_SCENE_TEXTS = COMM_ERRORS.OK Then Exit While
             cnt -= 1
         End While
 
         txtINFO.Text = "Loading TRIGGER texts "
         Application.DoEvents()
         While cnt
-            If DMXFACEconsole.DMXface.LOAD_TRIGGER_TEXTS = DMXFACEconsole.DMXface.DATA_ERRORS.NO_ERROR Then Exit While
+            If DMXFACEconsole.DMXface.LOAD_TRIGGER_TEXTS = COMM_ERRORS.OK Then Exit While
             cnt -= 1
         End While
 
         txtINFO.Text = "Loading INPORT texts "
         Application.DoEvents()
         While cnt
-            If DMXFACEconsole.DMXface.LOAD_PORT_TEXTS = DMXFACEconsole.DMXface.DATA_ERRORS.NO_ERROR Then Exit While
+            If DMXFACEconsole.DMXface.LOAD_PORT_TEXTS = COMM_ERRORS.OK Then Exit While
             cnt -= 1
         End While
 
         txtINFO.Text = "Loading OUTPORT texts "
         Application.DoEvents()
         While cnt
-            If DMXFACEconsole.DMXface.LOAD_OUTPORT_TEXTS = DMXFACEconsole.DMXface.DATA_ERRORS.NO_ERROR Then Exit While
+            If DMXFACEconsole.DMXface.LOAD_OUTPORT_TEXTS = COMM_ERRORS.OK Then Exit While
             cnt -= 1
         End While
 
         txtINFO.Text = "Loading PROGRAM texts "
         Application.DoEvents()
         While cnt
-            If DMXFACEconsole.DMXface.LOAD_PROGRAM_TEXTS = DMXFACEconsole.DMXface.DATA_ERRORS.NO_ERROR Then Exit While
+            If DMXFACEconsole.DMXface.LOAD_PROGRAM_TEXTS = COMM_ERRORS.OK Then Exit While
             cnt -= 1
         End While
 
         txtINFO.Text = "Loading SEQUENCE texts "
         Application.DoEvents()
         While cnt
-            If DMXFACEconsole.DMXface.LOAD_SEQUENCE_TEXTS = DMXFACEconsole.DMXface.DATA_ERRORS.NO_ERROR Then Exit While
+            If DMXFACEconsole.DMXface.LOAD_SEQUENCE_TEXTS = COMM_ERRORS.OK Then Exit While
             cnt -= 1
         End While
 
@@ -243,7 +243,7 @@ Partial Public Class FrmDMXFACE
                         For ct As Integer = 0 To DMXFACEconsole.LINKSCENES.Count - 1
                             ' LINKSCENES holds 1-based scene numbers. Subtracting 1 and adding
                             ' SCENE_SAMERREF gives the object reference for that scene.
-                            tmp = tmp & OBJECTtoTEXT(DMXFACEconsole.LINKSCENES(ct) - 1 + ObjectREF.SCENE_SAMERREF, False, "", False) & vbCrLf
+                            tmp = tmp & OBJECTtoTEXT(DMXFACEconsole.LINKSCENES(ct) - 1 + ObjectNr.SCENE, False, "", False) & vbCrLf
                         Next
 
                         If MsgBox(tmp, MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then Exit Sub
@@ -253,7 +253,7 @@ Partial Public Class FrmDMXFACE
                             ' UNDO_Add runs before Clear, so at that point the scene still holds
                             ' its old content. Each scene is then cleared, saved to the interface,
                             ' and given an empty text.
-                            UNDO_Add(DMXFACEconsole.LINKSCENES(ct) - 1 + ObjectREF.SCENE_SAMERREF, "Scene deleted")
+                            UNDO_Add(DMXFACEconsole.LINKSCENES(ct) - 1 + ObjectNr.SCENE, "Scene deleted")
                             DMXFACEconsole.DMXface.SCENE(DMXFACEconsole.LINKSCENES(ct) - 1).Clear()
                             DMXFACEconsole.DMXface.SAVE_SCENE(DMXFACEconsole.LINKSCENES(ct) - 1)
                             DMXFACEconsole.DMXface.SAVE_SCENE_TEXT(DMXFACEconsole.LINKSCENES(ct) - 1, "")
@@ -269,7 +269,7 @@ Partial Public Class FrmDMXFACE
 
                         If MsgBox("Delete Scene " & LastSceneNrClicked.ToString & "?", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then Exit Sub
 
-                        UNDO_Add(LastSceneNrClicked - 1 + ObjectREF.SCENE_SAMERREF, "Scene deleted")
+                        UNDO_Add(LastSceneNrClicked - 1 + ObjectNr.SCENE, "Scene deleted")
                         DMXFACEconsole.DMXface.SCENE(LastSceneNrClicked - 1).Clear()
                         DMXFACEconsole.DMXface.SAVE_SCENE(LastSceneNrClicked - 1)
                         DMXFACEconsole.DMXface.SAVE_SCENE_TEXT(LastSceneNrClicked - 1, "")
@@ -330,7 +330,7 @@ Partial Public Class FrmDMXFACE
                             DMXFACEconsole.DMXface.CreateSceneFromSetupString(dmxSTR, VERSION, DMXFACEconsole.DMXface.SCENE(LastSceneNrClicked - 1), SCENEtext)
 
 
-                            UNDO_Add(LastSceneNrClicked - 1 + ObjectREF.SCENE_SAMERREF, " Paste scene ")
+                            UNDO_Add(LastSceneNrClicked - 1 + ObjectNr.SCENE, " Paste scene ")
                             DMXFACEconsole.DMXface.SAVE_SCENE(LastSceneNrClicked - 1)
                             If SCENEtext <> "-" Then DMXFACEconsole.DMXface.SAVE_SCENE_TEXT(LastSceneNrClicked - 1, SCENEtext)
                             SHOW_SceneButtons(BTNnormal)
@@ -384,7 +384,7 @@ Partial Public Class FrmDMXFACE
 
         If TEXTmode Then
             Dim CHindex As Integer = GetChannelIndex(FADERnr)
-            INSERTtext(CHindex + ObjectREF.DMX_CHANNEL)
+            INSERTtext(CHindex + ObjectNr.DMXOUT)
         Else 'normal mode
             ' In normal mode a typed value is accepted only while Ctrl is held during the click.
             If My.Computer.Keyboard.CtrlKeyDown = False Then Exit Sub
@@ -437,7 +437,7 @@ Partial Public Class FrmDMXFACE
         Dim FADERnr As Integer = ToInteger(ptr, 0, Integer.MaxValue, 0, True)
         Try
             Dim CHindex As Integer = GetChannelIndex(FADERnr)
-            txtINFO.Text = OBJECTtoTEXT(CHindex + ObjectREF.DMX_CHANNEL, False, "", False)
+            txtINFO.Text = OBJECTtoTEXT(CHindex + ObjectNr.DMXOUT, False, "", False)
 
         Catch
 

@@ -130,12 +130,12 @@ Partial Public Class FrmDMXFACE
                         ' The counter advances even on DMXFACE_PRO_REQUIRED, so later scenes keep
                         ' the index they had in the file.
                         Dim ERRCODE As COMM_ERRORS = DMXFACEconsole.DMXface.CreateSZENEfromFILEstringOld(line, SCENE_NO, SCENEMODEL_COUNTER, FileVersion)
-                        If ERRCODE = COMM_ERRORS.NO_ERROR Then ' we got a complete valid scene string
+                        If ERRCODE = COMM_ERRORS.OK Then ' we got a complete valid scene string
                             txtINFO.Text = "Uploading SCENE " & (SCENEMODEL_COUNTER + 1).ToString
                             Application.DoEvents()
                             DMXFACEconsole.DMXface.CONVERT_TIMER(SCENEMODEL_COUNTER, FileVersion, DMXFACEconsole.DMXface.Version)
                             ERRCODE = DMXFACEconsole.DMXface.SAVE_SCENE(SCENEMODEL_COUNTER)
-                            If ERRCODE <> COMM_ERRORS.NO_ERROR Then
+                            If ERRCODE <> COMM_ERRORS.OK Then
                                 MsgBox("Problem to upload SCENE:" & (SCENEMODEL_COUNTER + 1).ToString, MsgBoxStyle.Critical)
                                 GoTo LOAD_END
                             End If
@@ -159,18 +159,18 @@ Partial Public Class FrmDMXFACE
                         RES = DMXFACEconsole.DMXface.SAVE_SCENE(SCENEMODEL_COUNTER)
                         txtINFO.Text = "Uploading upper SCENE " & (SCENEMODEL_COUNTER + 1).ToString
                         Application.DoEvents()
-                        If RES <> COMM_ERRORS.NO_ERROR Then
+                        If RES <> COMM_ERRORS.OK Then
                             MsgBox("Error decoding szenedata from file", MsgBoxStyle.Critical)
                             GoTo LOAD_END
                         End If
                     Case "SZD" 'The down scene itself !
                         ' SZD lines use the setup string parser, which takes no file version.
                         RESULT = DMXFACEconsole.DMXface.CreateSceneFromSetupString(line, SCENEMODEL_COUNTER, Nothing, Nothing)
-                        If RESULT = COMM_ERRORS.NO_ERROR Then
+                        If RESULT = COMM_ERRORS.OK Then
                             txtINFO.Text = "Uploading SCENE " & (SCENEMODEL_COUNTER + 1).ToString
                             Application.DoEvents()
                             RESULT = DMXFACEconsole.DMXface.SAVE_SCENE(SCENEMODEL_COUNTER)
-                            If RESULT <> COMM_ERRORS.NO_ERROR Then
+                            If RESULT <> COMM_ERRORS.OK Then
                                 MsgBox("Problem to upload SCENE:" & (SCENEMODEL_COUNTER + 1).ToString, MsgBoxStyle.Critical)
                                 GoTo LOAD_END
                             End If
@@ -198,7 +198,7 @@ Partial Public Class FrmDMXFACE
                         If ERRCODE = COMM_ERRORS.DMXFACE_PRO_REQUIRED Then
                             DOnotUPLOAD = True
                             If D3 = "" Then D3 = "File contains more than " & DMXFACEconsole.DMXface.TRIGGER.Count & " triggers."
-                        ElseIf ERRCODE <> COMM_ERRORS.NO_ERROR Then
+                        ElseIf ERRCODE <> COMM_ERRORS.OK Then
                             MsgBox("Problem to upload Trigger", MsgBoxStyle.Critical)
                             GoTo LOAD_END
                         End If
@@ -213,7 +213,7 @@ Partial Public Class FrmDMXFACE
                         If ERRCODE = COMM_ERRORS.DMXFACE_PRO_REQUIRED Then
                             If D2 = "" Then D2 = "File contains more than " & DMXFACEconsole.DMXface.PROGRAM.Count & " programs."
                             DOnotUPLOAD = True
-                        ElseIf ERRCODE <> COMM_ERRORS.NO_ERROR Then
+                        ElseIf ERRCODE <> COMM_ERRORS.OK Then
                             MsgBox("Problem to upload Program", MsgBoxStyle.Critical)
                             GoTo LOAD_END
                         End If
@@ -229,7 +229,7 @@ Partial Public Class FrmDMXFACE
                             If ERRCODE = COMM_ERRORS.DMXFACE_PRO_REQUIRED Then
                                 If D4 = "" Then D4 = "File contains more than " & DMXFACEconsole.DMXface.SEQUENCE.Count & " sequences."
                                 DOnotUPLOAD = True
-                            ElseIf ERRCODE = COMM_ERRORS.NO_ERROR Then
+                            ElseIf ERRCODE = COMM_ERRORS.OK Then
                                 txtINFO.Text = "Uploading Sequence: " & (SeqTMP + 1)
                                 Application.DoEvents()
                             Else
@@ -278,7 +278,7 @@ Partial Public Class FrmDMXFACE
                             DOnotUPLOAD = True
                             Continue While ' this only happens at std/Pro transfer
                         End If
-                        If RES = COMM_ERRORS.NO_ERROR Then
+                        If RES = COMM_ERRORS.OK Then
                             txtINFO.Text = "Upload LCD data " & LCDCOUNTER.ToString
                             Application.DoEvents()
                         Else
@@ -366,14 +366,14 @@ Partial Public Class FrmDMXFACE
             ' Texts go up in a fixed order. The first failure jumps to LOAD_END, which skips the
             ' network settings and the capacity message, and the status line keeps the problem
             ' text.
-            If DMXFACEconsole.DMXface.SAVE_DMXOUT_TEXTS <> COMM_ERRORS.NO_ERROR Then
+            If DMXFACEconsole.DMXface.SAVE_DMXOUT_TEXTS <> COMM_ERRORS.OK Then
                 txtINFO.Text = "Problem to upload DMX texts "
                 Application.DoEvents()
                 GoTo LOAD_END
             End If
             txtINFO.Text = "Upload Scene texts "
             Application.DoEvents()
-            If DMXFACEconsole.DMXface.SAVE_SCENE_TEXTS <> COMM_ERRORS.NO_ERROR Then
+            If DMXFACEconsole.DMXface.SAVE_SCENE_TEXTS <> COMM_ERRORS.OK Then
                 txtINFO.Text = "Problem to upload scene texts"
                 Application.DoEvents()
                 GoTo LOAD_END
@@ -381,35 +381,35 @@ Partial Public Class FrmDMXFACE
             txtINFO.Text = "Upload Trigger texts "
             Application.DoEvents()
 
-            If DMXFACEconsole.DMXface.SAVE_TRIGGER_TEXTS <> COMM_ERRORS.NO_ERROR Then
+            If DMXFACEconsole.DMXface.SAVE_TRIGGER_TEXTS <> COMM_ERRORS.OK Then
                 txtINFO.Text = "Problem to upload Trigger texts "
                 Application.DoEvents()
                 GoTo LOAD_END
             End If
             txtINFO.Text = "Upload Bus / Inport texts "
             Application.DoEvents()
-            If DMXFACEconsole.DMXface.SAVE_PORT_TEXTS <> COMM_ERRORS.NO_ERROR Then
+            If DMXFACEconsole.DMXface.SAVE_PORT_TEXTS <> COMM_ERRORS.OK Then
                 txtINFO.Text = "Problem to upload BUS / INPORT texts "
                 Application.DoEvents()
                 GoTo LOAD_END
             End If
             txtINFO.Text = "Upload OUTPORT texts "
             Application.DoEvents()
-            If DMXFACEconsole.DMXface.SAVE_OUTPORT_TEXTS <> COMM_ERRORS.NO_ERROR Then
+            If DMXFACEconsole.DMXface.SAVE_OUTPORT_TEXTS <> COMM_ERRORS.OK Then
                 txtINFO.Text = "Problem to upload OUTPORT texts "
                 Application.DoEvents()
                 GoTo LOAD_END
             End If
             txtINFO.Text = "Upload Program texts "
             Application.DoEvents()
-            If DMXFACEconsole.DMXface.SAVE_PROGRAM_TEXTS <> COMM_ERRORS.NO_ERROR Then
+            If DMXFACEconsole.DMXface.SAVE_PROGRAM_TEXTS <> COMM_ERRORS.OK Then
                 txtINFO.Text = "Problem to upload Program texts "
                 Application.DoEvents()
                 GoTo LOAD_END
             End If
             txtINFO.Text = "Upload Sequence texts "
             Application.DoEvents()
-            If DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXTS <> COMM_ERRORS.NO_ERROR Then
+            If DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXTS <> COMM_ERRORS.OK Then
                 txtINFO.Text = "Problem to upload Sequence texts "
                 Application.DoEvents()
                 GoTo LOAD_END
@@ -418,7 +418,7 @@ Partial Public Class FrmDMXFACE
             If DMXFACEconsole.DMXface.Version > 5.14F Then
                 txtINFO.Text = "Upload LCD PAGE texts "
                 Application.DoEvents()
-                If DMXFACEconsole.DMXface.SAVE_LCDPAGE_TEXTS <> COMM_ERRORS.NO_ERROR Then
+                If DMXFACEconsole.DMXface.SAVE_LCDPAGE_TEXTS <> COMM_ERRORS.OK Then
                     txtINFO.Text = "Problem to upload LCD PAGE texts "
                     Application.DoEvents()
                     GoTo LOAD_END
@@ -452,7 +452,7 @@ Partial Public Class FrmDMXFACE
                 Catch
 
                 End Try
-                If DMXFACEconsole.DMXface.CreateNetworkSetupFromSetupString(LCD_DATA, DMXFACEconsole.DMXface.NETWORK_SETUP) <> COMM_ERRORS.NO_ERROR Then
+                If DMXFACEconsole.DMXface.CreateNetworkSetupFromSetupString(LCD_DATA, DMXFACEconsole.DMXface.NETWORK_SETUP) <> COMM_ERRORS.OK Then
                     MsgBox("Networksettings can not be read!")
                 Else
                     ' we pass the Networksettings to the device
@@ -471,7 +471,7 @@ Partial Public Class FrmDMXFACE
                     ' Sockets are uploaded from 6 down to 0, so socket 0 goes last. Its port is
                     ' the one copied into MyCOMM.PORT. A failed socket is skipped silently.
                     For SCKNUM As Integer = 6 To 0 Step -1
-                        If DMXFACEconsole.DMXface.SAVE_NETWORK_SOCKET(SCKNUM) = COMM_ERRORS.NO_ERROR Then
+                        If DMXFACEconsole.DMXface.SAVE_NETWORK_SOCKET(SCKNUM) = COMM_ERRORS.OK Then
                             txtINFO.Text = "Upload socket " & (SCKNUM + 1) & " settings"
                         End If
                     Next
@@ -505,7 +505,7 @@ Partial Public Class FrmDMXFACE
                     If Not DONOTSENDip Then
                         ' A failed network save sets TerminateCommunication, so after cleanup the
                         ' user is sent to the communication menu and the timer is not restarted.
-                        If DMXFACEconsole.DMXface.SAVE_NETWORK_SETUP() <> COMM_ERRORS.NO_ERROR Then TerminateCommunication = True
+                        If DMXFACEconsole.DMXface.SAVE_NETWORK_SETUP() <> COMM_ERRORS.OK Then TerminateCommunication = True
                     End If
                 End If
             End If

@@ -303,7 +303,7 @@ Public Class FrmNETWORKsetup
         SockERR = DMXFACEconsole.DMXface.SAVE_NETWORK_SOCKET(SockNr)
         Select Case SockERR
 
-            Case COMM_ERRORS.ERR_NO_ERR
+            Case COMM_ERRORS.OK
                 ' Green marks a socket as saved. Any edit to that row turns its button yellow
                 ' again.
                 cmdAPPLY(SockNr).BackgroundImage = My.Resources.Button_Grün
@@ -349,7 +349,7 @@ Public Class FrmNETWORKsetup
         SaveERR = DMXFACEconsole.DMXface.SAVE_NETWORK_SETUP()
         Select Case SaveERR
 
-            Case COMM_ERRORS.ERR_NO_ERR
+            Case COMM_ERRORS.OK
                 cmdAPPLYnetwork.BackgroundImage = My.Resources.Button_Grün
             Case Else
                 MsgBox(SaveERR.ToString)

@@ -172,7 +172,7 @@ Public Class FrmTIMELINE
 		'make a copy from the editors line number when PLAYER_STATUS = no editor number is selected
 		RESULT = DMXFACEconsole.DMXface.LOAD_TIMELINE(IDX_SELECTED)
 
-		If RESULT = COMM_ERRORS.NO_ERROR Then
+		If RESULT = COMM_ERRORS.OK Then
 			SHOWtimelineDATA(DMXFACEconsole.DMXface.TIMELINE(IDX_SELECTED))
 		Else
 			MsgBox("Problem to load timeline data", MsgBoxStyle.OkOnly)
@@ -250,7 +250,7 @@ Public Class FrmTIMELINE
 		SHOWtimelineDATA(DestTimeLine)
 
 		RESULT = DMXFACEconsole.DMXface.SAVE_TIMELINE(DestTimeLine.myINDEX)
-		If RESULT <> COMM_ERRORS.NO_ERROR Then
+		If RESULT <> COMM_ERRORS.OK Then
 			MsgBox(RESULT.ToString, MsgBoxStyle.OkOnly)
 		End If
 
@@ -357,7 +357,7 @@ Public Class FrmTIMELINE
 		RESULT = DMXFACEconsole.DMXface.TIMELINE_GETTIME(DMXfaceREQtime, lastLINEcalled, DMXfaceSTATUS)
 
 
-		If RESULT = COMM_ERRORS.NO_ERROR Then
+		If RESULT = COMM_ERRORS.OK Then
 			' Only a successful poll sets the reference time, so the click-time estimate measures
 			' from the last good reply.
 			TIMERatREQUEST = Now.TimeOfDay.TotalMilliseconds
@@ -374,7 +374,7 @@ Public Class FrmTIMELINE
 
 
 		Else
-			'STANDARD COMM_ERRORS.NO_ERROR : OR TEST IN NEXT SECTION:
+			'STANDARD COMM_ERRORS.OK : OR TEST IN NEXT SECTION:
 			lbSTATUS.Text = "Playing timeline " & DMXfaceSTATUS
 
 			If IDX_EDITOR = DMXfaceSTATUS - 1 Then

@@ -413,8 +413,8 @@ Partial Public Class FrmTRIGGERnew
 
 			cmbINPORTS.Items.Clear()
 
-			TMDRobject(0) = ObjectNr.TMDR
-			TMDRobject(1) = ObjectNr.TMDR + 2048
+			TMDRobject(0) = ObjectNr.PORTS
+			TMDRobject(1) = ObjectNr.PORTS + 2048
 
 			Call OBJECTStoLISTBOX(cmbINPORTS, TMDRobject, "", "", Nothing)
 
@@ -551,7 +551,7 @@ Partial Public Class FrmTRIGGERnew
 
 							sbTEXT = "TG " & (i + 1).ToString
 
-							sbTEXT = sbTEXT & vbTab & OBJECTtoTEXT(.INPORTnumber - 1 + ObjectNr.TMDR, True, "", False)
+							sbTEXT = sbTEXT & vbTab & OBJECTtoTEXT(.INPORTnumber - 1 + ObjectNr.PORTS, True, "", False)
 
 							'simple input port used as key
 							If (.INPORTvalue And 1) Then sbTEXT = sbTEXT & " at ON" Else sbTEXT = sbTEXT & " at OFF"

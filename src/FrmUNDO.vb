@@ -130,9 +130,9 @@ Public Class FrmUNDO
                 line = in_File.ReadLine()
                 ID = GetObjectNrFromSetupString(line, out_Text)
                 If ID <> ObjectNr.NOTHNG Then
-                    ' A SYSTEM line sets the restore target for every following entry until the
-                    ' next SYSTEM line. Lines that give NOTHNG are skipped.
-                    If ID = ObjectNr.SYSTEM Then
+                    ' An UND line sets the restore target for every following entry until the
+                    ' next UND line. Lines that give NOTHNG are skipped.
+                    If ID = ObjectNr.UNDOTEXT Then
                         RestoreToObject = out_Text
                     Else
                         UNDO_AddData(line, ID, RestoreToObject)

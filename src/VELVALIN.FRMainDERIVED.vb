@@ -172,7 +172,7 @@ Public Class FrmDMXINtoSCENE
         Dim blockERROR As COMM_ERRORS = DMXFACEconsole.DMXface.SAY(DATAreadCOMMAND, BLOCKBUFFER, 100)
         timeCURRENT = Now.TimeOfDay.TotalMilliseconds
         ' A failed read stores nothing, so the recording has a time gap there.
-        If blockERROR = COMM_ERRORS.NO_COMM_ERROR Then
+        If blockERROR = COMM_ERRORS.OK Then
             dataTIMES(dataPTR) = timeCURRENT
             dataCHANNELS(dataPTR) = BLOCKBUFFER
             dataPTR += 1
@@ -667,15 +667,15 @@ nachzaehlen:
             Application.DoEvents()
             ' Errors are counted and writing carries on; the label reports only whether any error
             ' occurred.
-            If DMXFACEconsole.DMXface.SAVE_SCENE(SNR) <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
+            If DMXFACEconsole.DMXface.SAVE_SCENE(SNR) <> COMM_ERRORS.OK Then errCOUNT += 1
         Next
         lbSTATUS.Text = "Write text "
         Application.DoEvents()
-        If DMXFACEconsole.DMXface.SAVE_SCENE_TEXTS() <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
+        If DMXFACEconsole.DMXface.SAVE_SCENE_TEXTS() <> COMM_ERRORS.OK Then errCOUNT += 1
 
         lbSTATUS.Text = "Write timeline "
         Application.DoEvents()
-        If DMXFACEconsole.DMXface.SAVE_TIMELINE(TIMELINEnr - 1) <> SWRITE_ERRORS.TABLE_SAVED Then errCOUNT += 1
+        If DMXFACEconsole.DMXface.SAVE_TIMELINE(TIMELINEnr - 1) <> COMM_ERRORS.OK Then errCOUNT += 1
 
         If errCOUNT Then
             lbSTATUS.Text = "Write errors"

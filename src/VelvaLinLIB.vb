@@ -42,9 +42,9 @@ Partial Module DMXfaceLIB
         'OK ONTO READCONTENTS
         For X As Integer = 0 To OBJselected.Count - 1
             'CHANNELS ------------------------------------------------------------
-            If OBJselected(X) = ObjectNr.CHANNEL Then
-                ' The CHANNEL kind is read from the SCENE list. Its object number is
-                ' ObjectNr.CHANNEL plus the row index, so row 3 gives CHANNEL + 3.
+            If OBJselected(X) = ObjectNr.SCENE Then
+                ' The SCENE kind is read from the SCENE list. Its object number is
+                ' ObjectNr.SCENE plus the row index, so row 3 gives SCENE + 3.
                 Dim MYROW As ClsSCENE
                 COUNTER = 0
                 For Y As Integer = 0 To DMXFACEconsole.DMXface.SCENE.Count - 1
@@ -52,19 +52,19 @@ Partial Module DMXfaceLIB
 
                     If txtFILTER = "" Then
                         If DMXFACEconsole.DMXface.SCENE(Y).TEXT <> "" Then
-                            theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.CHANNEL, False, "", False))
+                            theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.SCENE, False, "", False))
                             ' CType to UShort throws an OverflowException if base plus index
                             ' exceeds 65535. This holds for every AddObjectToArray call in this
                             ' method.
-                            AddObjectToArray(CType(Y + ObjectNr.CHANNEL, UShort), ObjectList)
+                            AddObjectToArray(CType(Y + ObjectNr.SCENE, UShort), ObjectList)
                             COUNTER += 1
                         End If
                     Else
 
                         If InStr(MYROW.TEXT.ToUpper, txtFILTER) = 0 Then
                         Else
-                            theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.CHANNEL, False, "", False))
-                            AddObjectToArray(CType(Y + ObjectNr.CHANNEL, UShort), ObjectList)
+                            theLISTBOX.Items.Add(addTEXT & OBJECTtoTEXT(Y + ObjectNr.SCENE, False, "", False))
+                            AddObjectToArray(CType(Y + ObjectNr.SCENE, UShort), ObjectList)
                         End If
                         ' Under a filter COUNTER becomes 1 for every row, matched or not. So S[NR]
                         ' shows only when the scene list is empty, or when there is no filter and

@@ -565,9 +565,9 @@ Partial Public Class ClsDMXface
         If Version >= 5.4 Then
             ' Names fill entries 0-255, and fades follow from entry 256. A name failure stops
             ' before fades are loaded.
-            Dim pageError As COMM_ERRORS = LOAD_TEXTPAGE_OBJECT(OBJECTSTART.DMXCHANNELnames, DMX_Channels, 0, 256, Nothing)
+            Dim pageError As COMM_ERRORS = LOAD_TEXTPAGE_OBJECT(&HB800US, DMX_Channels, 0, 256, Nothing)
             If pageError <> COMM_ERRORS.OK Then Return pageError
-            Return LOAD_TEXTPAGE_OBJECT(OBJECTSTART.DMXCHANNELFADES, DMX_Channels, 256, -1, Nothing)
+            Return LOAD_TEXTPAGE_OBJECT(&HB820US, DMX_Channels, 256, -1, Nothing)
         End If
 
         Dim INCOMINGDATA As String = ""

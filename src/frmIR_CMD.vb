@@ -49,7 +49,7 @@ Public Class frmIR_CMD
 
     If RECFLAG = False Then
       If SEQ_MODE = False Then ' normales IR-Kommando, Standard
-        If DMXFACEconsole.DMXface.GET_IRcaptureDATA(RXIRDATA$) = ANTWORT.OK Then
+        If DMXFACEconsole.DMXface.GET_IRcaptureDATA(RXIRDATA$) = COMM_ERRORS.OK Then
 
           Dim RXSTATUS As Byte = CByte(Asc(RXIRDATA$.Chars(0)))
 
