@@ -412,7 +412,7 @@ Public Class COMM_CHANNEL
   ''' </summary>
   Public Function SCANBUS(ByVal toADDRESS As Integer, ByRef BUSdevices As _BUS_DEVICES_AVAILABLE) As COMM_ERRORS
     Call ThWAIT_COMPLETE()
-    Call BUSdevices.INITIALIZE()
+    Call BUSdevices.INITIALIZE(0)
     If CONN_STATUS = G_STATUS.CLOSED_ERR Then
       SCANBUS = DevRETURNCODE
       Exit Function
@@ -441,7 +441,7 @@ Public Class COMM_CHANNEL
     RECEIVEdata = ""
 
     '***********Quick_ScanBus schicken
-    frame = DevSEND(STX & ETX & Chr(&HFF) & Chr(BUSADRESS_HOST) & NAK & ETX)
+    frame = DevSEND(Chr(2) & Chr(3) & Chr(&HFF) & Chr(BUSADRESS_HOST) & Chr(&H15) & Chr(3))
     If Not frame = COMM_ERRORS.OK Then
       DevRETURNCODE = frame
       DevCLOSE()

@@ -136,6 +136,7 @@ Partial Module DMXfaceLIB
     ''' Digits are collected from anywhere in the text and other characters are skipped, so "12ab3"
     ''' gives 123. Parsing stops at "(".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToInteger(ByVal INDATA As String,
                     Optional ByVal LOWLIMIT As Integer = 0,
                     Optional ByVal HIGHLIMIT As Integer = Int32.MaxValue,
@@ -191,6 +192,7 @@ Partial Module DMXfaceLIB
     ''' Characters other than digits, minus, exponent letters and separators are dropped, so "1,5 V"
     ''' gives 1.5. Val stops at the second point, so "1.2.3" gives 1.2.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToSingle(ByVal INDATA As String, ByVal Allow_Exponents As Boolean) As Single
         '##############################################################################
         ' works similar to VAL ... 

@@ -153,7 +153,7 @@ Partial Module DMXfaceLIB
             ' CInt throws when the number does not fit an Integer. The exception is swallowed, no
             ' prefix is added, and such input ends without a matched key.
             Try
-                CInt(cINDATA)
+                Dim NRcheck As Integer = CInt(cINDATA)
                 ' A bare number takes its type from OBJbyNRonly, so "DMX" and "12" give "DMX12".
                 ' With OBJbyNRonly empty no key is added and the number stays unmatched.
                 cINDATA = Replace(OBJbyNRonly, ".", "").ToUpper & cINDATA 'negative and zero result in errtext

@@ -82,7 +82,7 @@ Public Class FrmTIMERSETTING
         Dim respLog As String = ""
         Dim z As Integer = 0
 
-        If Global.DMXFACEconsole.DMXface.GET_TIMERstatus(respLog) = 0 Then
+        If DMXFACEconsole.DMXface.GET_TIMERstatus(respLog) = 0 Then
             ' The reply holds 8 two-char time words, then 8 call chars at 16 and 8 state chars at
             ' 24, so index 31 is the last one read. Shorter replies, or a non-zero status, leave
             ' the last shown values in place.

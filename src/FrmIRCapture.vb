@@ -340,9 +340,9 @@ Public Class FrmIRcapture
         DMXFACEconsole.DMXface.GET_IRstatus(STATUSflag)
 
         Dim FARBEstring As String = ""
-        ' A clear irfertig bit is taken as capture finished. The timer is then stopped before the
+        ' A clear bit 16 (capture busy) is taken as capture finished. The timer is then stopped before the
         ' data is read into the waiting buffer.
-        If (STATUSflag And _VelvaLin.STATUSbitMaske.irfertig) = 0 Then
+        If (STATUSflag And 16) = 0 Then
             'readout data
             DMXFACEconsole.DMXface.GET_IRsequenceDATA(FARBEstring)
             TIMER1.Enabled = False

@@ -66,7 +66,7 @@ Public Class frmIR_CMD
             ' Skips the status byte, takes 8 characters and prefixes their count. With 8 received
             ' characters, the result is Chr(8) plus those 8, so 9 characters in all.
             IR_CODEA$ = Mid$(RXIRDATA$, 2, 8)                         ' kopieren ohne Anzahl aber mit CHK
-            IR_CODEA$ = Chr$(Len(IR_CODEA$)) + IR_CODEA$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
+            IR_CODEA$ = Chr(Len(IR_CODEA$)) + IR_CODEA$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
             RaiseEvent IR_DATA_OK(TO_IDX, IR_CODEA$)
             Me.Dispose()
             Exit Sub
@@ -77,7 +77,7 @@ Public Class frmIR_CMD
             Me.Height = cmdCODEB.Location.Y + cmdCODEB.Height + 50
             lbSTATUS.Text = "Select one of two received codes"
             IR_CODEA$ = Mid$(RXIRDATA$, 2, 8)                         ' kopieren ohne Anzahl aber mit CHK
-            IR_CODEA$ = Chr$(Len(IR_CODEA$)) + IR_CODEA$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
+            IR_CODEA$ = Chr(Len(IR_CODEA$)) + IR_CODEA$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
             ' A reply of 9 characters is the status byte plus one 8-character code, so there is no
             ' code B to choose.
             If Len(RXIRDATA$) = 9 Then
@@ -88,12 +88,12 @@ Public Class frmIR_CMD
 
             lbSTATUS.Text = "Two codes received / select"
             IR_CODEA$ = Mid$(RXIRDATA$, 2, 8)                         ' kopieren ohne Anzahl aber mit CHK
-            IR_CODEA$ = Chr$(Len(IR_CODEA$)) + IR_CODEA$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
+            IR_CODEA$ = Chr(Len(IR_CODEA$)) + IR_CODEA$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
 
             ' Code B starts at position 10, right after the status byte and the 8 characters of
             ' code A.
             IR_CODEB$ = Mid$(RXIRDATA$, 10, 8)                         ' kopieren ohne Anzahl aber mit CHK
-            IR_CODEB$ = Chr$(Len(IR_CODEB$)) + IR_CODEB$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
+            IR_CODEB$ = Chr(Len(IR_CODEB$)) + IR_CODEB$               ' zuerst die Anzahl der Zeichen eintragen und danach den IR-Code
 
             If IR_CODEA$ = IR_CODEB$ Then       ' beide gleich, alles OK
               RaiseEvent IR_DATA_OK(TO_IDX, IR_CODEA$)
@@ -180,15 +180,15 @@ Public Class frmIR_CMD
   ''' </summary>
   Public Sub CHECKforDEVICEcodes()
     Select Case DMXfaceLIB.CheckIRforREPEATcode(IR_CODEA$, IR_CODEB$)
-      Case BOTHfalse
+      Case 0
         cmdCODEA.BackgroundImage = My.Resources.Button_Grün
         cmdCODEB.BackgroundImage = My.Resources.Button_Grün
 
-      Case ATRUEofB
+      Case 1
         cmdCODEA.BackgroundImage = My.Resources.Button_Gelb
         cmdCODEB.BackgroundImage = My.Resources.Button_Grün
 
-      Case AFALSEofBTRUE
+      Case 2
         cmdCODEA.BackgroundImage = My.Resources.Button_Grün
         cmdCODEB.BackgroundImage = My.Resources.Button_Gelb
     End Select

@@ -17,7 +17,7 @@ Public Class frmSEQ_KNXeditor
     '-------------------------------------------------------
     Public Sub SHOWknxDATA()
         txtDATAbyte.Text = ""
-        If SEQ_DATA(0) <> SEQCMD.KNX_Command Then lstCOMMAND.SetSelected(0, True) : Exit Sub
+        If SEQ_DATA(0) <> SEQtype.KNX_COMMAND Then lstCOMMAND.SetSelected(0, True) : Exit Sub
         ' Bytes 1 and 2 form the datapoint high byte first, e.g. 0 and &H5B give 91.
         DATAPOINT = CUShort(SEQ_DATA(1) << 8) + CUShort(SEQ_DATA(2))
         DATABYTE = SEQ_DATA(5)
@@ -46,7 +46,7 @@ Public Class frmSEQ_KNXeditor
 
         ReDim SEQ_DATA(5)
         ' Byte 5 stays 0 when neither command entry is selected.
-        SEQ_DATA = {SEQCMD.KNX_Command, &H0, &H5B, 3, &H1, &H0} 'KNX sequence" = DP91 "1-byte unsigned integer"
+        SEQ_DATA = {SEQtype.KNX_COMMAND, &H0, &H5B, 3, &H1, &H0} 'KNX sequence" = DP91 "1-byte unsigned integer"
 
         DATABYTE = ToInteger(txtDATAbyte.Text, 0, [Integer].MaxValue, 0, True)
         ' A bad number keeps the dialog open without raising Edit_DONE.

@@ -179,6 +179,16 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
+        Friend ReadOnly Property LorlaVia_WE_TRANSP() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("LorlaVia_WE_TRANSP", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized resource of type System.Drawing.Bitmap.
+        '''</summary>
         Friend ReadOnly Property SPaL_WE_TRANSP() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("SPaL_WE_TRANSP", resourceCulture)
