@@ -290,10 +290,10 @@ Partial Public Class ClsDMXface
             If Len(ANS) >= 1 Then
                 Dest_Setup.TriggerSetup = Asc(ANS) ' to set Trigger edge type
                 If Dest_Setup.TriggerSetup = 255 Then Dest_Setup.TriggerSetup = 1 'for autodetect set "any transition" 
-                Dest_Setup.ChangeBits += ClsSETUP.SetupBits.TriggerTYPE
+                Dest_Setup.ChangeBits += ClsSETUP.SetupBits.TriggerSetup
             End If
         Else
-            ERROR_MASK += ClsSETUP.SetupBits.TriggerTYPE
+            ERROR_MASK += ClsSETUP.SetupBits.TriggerSetup
         End If
 
         If Me.XRGB Then
@@ -315,9 +315,9 @@ Partial Public Class ClsDMXface
                 End If
 
                 Dest_Setup.RGBstartDMX = DMXfaceLIB.DMXOLDtoOBJECT(READV)
-                Dest_Setup.ChangeBits += ClsSETUP.SetupBits.RGBstartDMX
+                Dest_Setup.ChangeBits += ClsSETUP.SetupBits.RGBsetup
             Else
-                ERROR_MASK += ClsSETUP.SetupBits.RGBstartDMX
+                ERROR_MASK += ClsSETUP.SetupBits.RGBsetup
             End If
         End If
 
@@ -329,10 +329,10 @@ Partial Public Class ClsDMXface
                 Dest_Setup.LEDgreen = Asc(ANS(0)) : Dest_Setup.LEDorange = Asc(ANS(1))
             End If
             If Len(ANS) >= 3 Then Dest_Setup.LEDblue = Asc(ANS(2))
-            Dest_Setup.ChangeBits += ClsSETUP.SetupBits.LED
+            Dest_Setup.ChangeBits += ClsSETUP.SetupBits.LedSetup
             '
         Else
-            ERROR_MASK += ClsSETUP.SetupBits.LED
+            ERROR_MASK += ClsSETUP.SetupBits.LedSetup
 
         End If
 
@@ -447,10 +447,10 @@ Partial Public Class ClsDMXface
                 Dest_Setup.ACTIVE_SEND_MODE = Asc(ANS(0))
                 Dest_Setup.ACTIVE_SEND_ITEM = Asc(ANS(1))
                 Dest_Setup.ACTIVE_SEND_ADR = Asc(ANS(2))
-                Dest_Setup.ChangeBits += ClsSETUP.SetupBits.ACTIVE_SEND
+                Dest_Setup.ChangeBits += ClsSETUP.SetupBits.ActiveSend
             End If
         Else
-            ERROR_MASK += ClsSETUP.SetupBits.ACTIVE_SEND
+            ERROR_MASK += ClsSETUP.SetupBits.ActiveSend
         End If
 
         ' The setup is marked loaded and unchanged even when parts failed, so callers must
@@ -544,14 +544,14 @@ Partial Public Class ClsDMXface
 
         '
         'write Trigger data
-        If ((OnlyChangeBits = False) Or (Source_Setup.ChangeBits And ClsSETUP.SetupBits.TriggerTYPE) <> 0) Then
+        If ((OnlyChangeBits = False) Or (Source_Setup.ChangeBits And ClsSETUP.SetupBits.TriggerSetup) <> 0) Then
 
             ' A negative trigger setup is not sent, so an unread value does not overwrite the
             ' device.
             If Source_Setup.TriggerSetup >= 0 Then 'do not destroy if for any reason the user has not read Trigger value
                 If MyCOMM.SEND("t" & Chr(1) & Chr(Source_Setup.TriggerSetup), Answer, 200, MyBUSADDRESS) Then
                     'problem during save command
-                    ERROR_MASK += ClsSETUP.SetupBits.TriggerTYPE
+                    ERROR_MASK += ClsSETUP.SetupBits.TriggerSetup
 
                 End If
             End If
@@ -559,7 +559,7 @@ Partial Public Class ClsDMXface
 
         '
         'Save RGB start
-        If ((OnlyChangeBits = False) Or (Source_Setup.ChangeBits And ClsSETUP.SetupBits.RGBstartDMX) <> 0) Then
+        If ((OnlyChangeBits = False) Or (Source_Setup.ChangeBits And ClsSETUP.SetupBits.RGBsetup) <> 0) Then
             Dim READV As Integer
 
             If Me.XRGB Then
@@ -572,7 +572,7 @@ Partial Public Class ClsDMXface
                 DATA += Chr(Source_Setup.RGBclkDIVIDER >> 8) + Chr(Source_Setup.RGBclkDIVIDER And 255)
                 DATA += Chr(READV >> 8) 'MSB
                 If MyCOMM.SEND(DATA, Answer, 200, MyBUSADDRESS) Then
-                    ERROR_MASK += ClsSETUP.SetupBits.RGBstartDMX
+                    ERROR_MASK += ClsSETUP.SetupBits.RGBsetup
                     'problem during save command
                 End If
             End If  ' XRGB
@@ -582,7 +582,7 @@ Partial Public Class ClsDMXface
         '
         ' set LED brightness
         '
-        If Not OnlyChangeBits Or Source_Setup.ChangeBits And ClsSETUP.SetupBits.LED Then
+        If Not OnlyChangeBits Or Source_Setup.ChangeBits And ClsSETUP.SetupBits.LedSetup Then
             DATA = ""
             ' Negative brightness values are left out, and the command is sent only when at
             ' least two values remain.
@@ -602,7 +602,7 @@ Partial Public Class ClsDMXface
 
             If Len(DATA) >= 2 Then  'save green and orange only
                 If MyCOMM.SEND("l" & Chr(1) & DATA, Answer, 200, MyBUSADDRESS) Then
-                    ERROR_MASK += ClsSETUP.SetupBits.LED
+                    ERROR_MASK += ClsSETUP.SetupBits.LedSetup
                 End If
             End If
         End If
@@ -650,11 +650,11 @@ Partial Public Class ClsDMXface
         '
         'save active send
         '
-        If ((OnlyChangeBits = False) Or (Source_Setup.ChangeBits And ClsSETUP.SetupBits.ACTIVE_SEND)) AndAlso Source_Setup.ACTIVE_SEND_MODE >= 0 Then
+        If ((OnlyChangeBits = False) Or (Source_Setup.ChangeBits And ClsSETUP.SetupBits.ActiveSend)) AndAlso Source_Setup.ACTIVE_SEND_MODE >= 0 Then
             DATA = Chr(24) & Chr(1) & Chr(Source_Setup.ACTIVE_SEND_MODE) & Chr(Source_Setup.ACTIVE_SEND_ITEM) & Chr(Source_Setup.ACTIVE_SEND_ADR)
             If MyCOMM.SEND(DATA, Answer, 200, MyBUSADDRESS) Then
 
-                ERROR_MASK = ERROR_MASK + ClsSETUP.SetupBits.ACTIVE_SEND
+                ERROR_MASK = ERROR_MASK + ClsSETUP.SetupBits.ActiveSend
             End If
 
 

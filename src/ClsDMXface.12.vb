@@ -130,10 +130,10 @@ Partial Public Class ClsDMXface
         '*************************
         sSTRING = sSTRING & "********** BASIC SETUP DATA " & "****" & vbCrLf
         '*************************
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_STARTSCENE)) Then sSTRING = sSTRING & "STM:" &
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.StartObject)) Then sSTRING = sSTRING & "STM:" &
             "01" & BYTEtoHEX8(OBJECTtoCALLold(SourceDATA.StartObject, 0)) & vbCrLf '<-- DMXFACE ASCII OK
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_XRGBSTART)) AndAlso XRGB Then
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.RGBsetup)) AndAlso XRGB Then
             ' The field order is start low byte, 16-bit clock divider, start high byte. The reader
             ' takes them in this order. A start of 300 gives 2C, the divider, then 01.
             sSTRING = sSTRING & "RGB:" & BYTEtoHEX8(CByte(OBJECTtoDMXOLD(SourceDATA.RGBstartDMX) And &HFF)) '<-- DMXFACE ASCII
@@ -142,7 +142,7 @@ Partial Public Class ClsDMXface
             sSTRING = sSTRING & vbCrLf
         End If
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_PWM_OUTPORTS)) Then
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.OutportToDMX)) Then
             '>>> DMXFACE ASCII
             sSTRING = sSTRING & "PWM:"
             For i As Integer = 0 To 7   'PWMs
@@ -151,16 +151,16 @@ Partial Public Class ClsDMXface
             sSTRING = sSTRING & vbCrLf
         End If
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_TRIGGERSETUP)) Then sSTRING = sSTRING & "TTS:" &
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.TriggerSetup)) Then sSTRING = sSTRING & "TTS:" &
             BYTEtoHEX8(CByte(SourceDATA.TriggerSetup)) & vbCrLf '<-- DMXFACE ASCII OK
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_NAME)) Then sSTRING = sSTRING & "SYN:" &
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.DMXfaceName)) Then sSTRING = sSTRING & "SYN:" &
             SETUP.DMXfaceName & vbCrLf '<-- DMXFACE ASCII OK
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_BUSADDRESS)) Then sSTRING = sSTRING & "SYA:" &
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.BusAddress)) Then sSTRING = sSTRING & "SYA:" &
             BYTEtoHEX8(CByte(SourceDATA.BUSaddress)) & vbCrLf '<-- DMXFACE ASCII OK
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_SERIALPORT1)) Then
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.SerialPort1)) Then
             '>>> DMXFACE ASCII (Changed 2022-03-14)
             sSTRING = sSTRING & "RS2:" & BYTEtoHEX8(SourceDATA.SerialPort1_PARITY) & BYTEtoHEX8(SourceDATA.SerialPort1_BAUD)
             ' These three are raw zero characters, not hex pairs. The reader uses only parity and
@@ -170,7 +170,7 @@ Partial Public Class ClsDMXface
         End If
 
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_SERIALPORT2)) Then
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.SerialPort2)) Then
             '>>> DMXFACE ASCII (Changed 2022-03-14)
             sSTRING = sSTRING & "SP2:" & BYTEtoHEX8(SourceDATA.SerialPort2_PARITY) & BYTEtoHEX8(SourceDATA.SerialPort2_BAUD)
             sSTRING = sSTRING & BYTEtoHEX8(SourceDATA.SerialPort2_MODE)
@@ -181,13 +181,13 @@ Partial Public Class ClsDMXface
             sSTRING = sSTRING & vbCrLf
         End If
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_ACTIVESEND)) Then
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ActiveSend)) Then
             sSTRING = sSTRING & "ACS:" &
                 BYTEtoHEX8(SourceSetup.ACTIVE_SEND_MODE) & BYTEtoHEX8(SourceSetup.ACTIVE_SEND_ITEM) & BYTEtoHEX8(SourceSetup.ACTIVE_SEND_ADR) '<-- DMXFACE ASCII OK
             sSTRING = sSTRING & vbCrLf
         End If
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_TASKS)) Then
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.Tasks)) Then
             '>>> DMXFACE ASCII
             sSTRING = sSTRING & "TPR:"
             For i As Integer = 0 To 3
@@ -202,7 +202,7 @@ Partial Public Class ClsDMXface
             sSTRING = sSTRING & vbCrLf
         End If
 
-        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.ID_STATUSLED)) Then
+        If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.LedSetup)) Then
             '>>> DMXFACE ASCII
             sSTRING = sSTRING & "LED:"
             sSTRING = sSTRING & BYTEtoHEX8(SourceDATA.LEDgreen) '<-- DMXFACE ASCII
@@ -232,12 +232,12 @@ Partial Public Class ClsDMXface
                         ' The name is cut to 32 characters after the "SYN:" prefix.
                         .DMXfaceName = Mid(Lines(i), 1 + 4, 32)
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_NAME
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.DMXfaceName
 
                     Case "SYA"
                         .BUSaddress = CInt(Val(Mid(Lines(i), 1 + 4)))
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_BUSADDRESS
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.BusAddress
 
                     Case "STM"
                         ' Skips the "01" that the builder puts before the object byte and reads
@@ -245,7 +245,7 @@ Partial Public Class ClsDMXface
                         .StartObject = CallOldToObject(CByte(Val("&H" & Mid(Lines(i), 1 + 6, 2))), ObjectNr.ALLOFF)
                         If DMXFACEconsole.DMXface.SETUP.StartObject = &HFFF Then DMXFACEconsole.DMXface.SETUP.StartObject = &HFFE
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_STARTSCENE
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.StartObject
 
                     Case "TPR"
                         Dim TaskString As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -273,7 +273,7 @@ Partial Public Class ClsDMXface
                             .TASK_OBJECT(3) = CallOldToObject(Asc(TaskString(15)), ObjectNr.NOTHNG)
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_TASKS
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.Tasks
 
                     Case "RGB"
                         ' Each field is optional by length. Without the fourth byte, the start
@@ -285,7 +285,7 @@ Partial Public Class ClsDMXface
                         If RgbString.Length >= 4 Then RGBstart += Asc(RgbString(3)) * 256
                         .RGBstartDMX = DMXOLDtoOBJECT(RGBstart)
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_XRGBSTART
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.RGBsetup
 
                     Case "PWM"
                         Dim PwmString As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -302,13 +302,13 @@ Partial Public Class ClsDMXface
                             Next n
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_PWM_OUTPORTS
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.OutportToDMX
 
                     Case "TTS"
                         .TriggerSetup = CInt(Val("&H" & Mid(Lines(i), 1 + 4, 2)))
                         If .TriggerSetup = 255 Then DMXFACEconsole.DMXface.SETUP.TriggerSetup = 1
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_TRIGGERSETUP
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.TriggerSetup
 
                     Case "RS2"
                         Dim rs232String As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -322,7 +322,7 @@ Partial Public Class ClsDMXface
                         .SerialPort1_DMXSTART = 0
                         .SerialPort1_DMX_WINDOW = 0
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_SERIALPORT1
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.SerialPort1
 
                     Case "SP2"
                         ' Reset first, so a short line leaves these at zero rather than at old
@@ -350,7 +350,7 @@ Partial Public Class ClsDMXface
                         End If
 
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_SERIALPORT2
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.SerialPort2
 
                     Case "ACS"
                         Dim ACS_SEND_String As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -360,7 +360,7 @@ Partial Public Class ClsDMXface
                             .ACTIVE_SEND_ADR = Asc(ACS_SEND_String(2))
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_ACTIVESEND
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ActiveSend
 
                     Case "DAL"
                         Dim dali_String As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -376,7 +376,7 @@ Partial Public Class ClsDMXface
                             If Asc(dali_String(1)) And &H80 Then .SerialPort2_MODE = &H41
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_SERIALPORT2
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.SerialPort2
 
                     Case "LED"
                         Dim LedArray() As Integer = Nothing
@@ -389,7 +389,7 @@ Partial Public Class ClsDMXface
                         End If
                         If LedArray.Length = 3 Then .LEDblue = LedArray(2)
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ID_STATUSLED
+                        DestSetup.ChangeBits += ClsSETUP.SetupBits.LedSetup
 
                 End Select
             Next i

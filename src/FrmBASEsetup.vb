@@ -121,7 +121,7 @@ Public Class FrmBASEsetup
         End If
         If DMXFACEconsole.DMXface.SETUP.StartObject <> startSCENEnr Then
             DMXFACEconsole.DMXface.SETUP.StartObject = CType(startSCENEnr, UInt16)
-            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits + ClsSETUP.SetupBits.ColdStartCall
+            DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits + ClsSETUP.SetupBits.StartObject
         End If
 
         For n = 0 To 7                  ' Ausgang auf DMX umschalten
