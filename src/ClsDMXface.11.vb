@@ -408,9 +408,9 @@ Partial Public Class ClsDMXface
                     Dest_Setup.SerialPort2_DMXSTART = Asc(ANS(0)) + 1   ' amazing, the old DALI command set used a 0 .. 63 addres range instead of 1 .. 64
                     Dest_Setup.SerialPort2_DMX_WINDOW = Asc(ANS(1)) And 127
                     If Asc(ANS(1)) And 128 Then
-                        Dest_Setup.SerialPort2_MODE = SerialMODE.DALI_ALT_DI
+                        Dest_Setup.SerialPort2_MODE = MODE.DALI_SENDGROUP
                     Else
-                        Dest_Setup.SerialPort2_MODE = SerialMODE.DALI_STD
+                        Dest_Setup.SerialPort2_MODE = MODE.DALI_SENDCHANNEL
                     End If
                     Dest_Setup.ChangeBits += ClsSETUP.SetupBits.SerialPort2
 
@@ -419,7 +419,7 @@ Partial Public Class ClsDMXface
                 ' A MIDI unit gets a fixed MIDI mode with zeroed fields and counts as read,
                 ' with no query sent.
                 If MIDI = 1 Then
-                    Dest_Setup.SerialPort2_MODE = SerialMODE.MIDI_BINARY   ' miodi mode
+                    Dest_Setup.SerialPort2_MODE = MODE.MIDI_MODE   ' miodi mode
                     Dest_Setup.SerialPort2_PARITY = 0
                     Dest_Setup.SerialPort2_BAUD = 0
                     Dest_Setup.SerialPort2_DMXSTART = 0

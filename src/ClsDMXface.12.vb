@@ -366,14 +366,14 @@ Partial Public Class ClsDMXface
                         Dim dali_String As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
                         ' Only a DALI firmware uses this line. It maps onto serial port 2: the
                         ' start is the first byte plus one, and the window is the low 7 bits of
-                        ' the second byte. The top bit of that byte selects mode &H41 over &H40,
-                        ' so &H85 gives a window of 5 and mode &H41.
+                        ' the second byte. The top bit of that byte selects mode 41 over 40 (group),
+                        ' so &H85 gives a window of 5 and mode 41.
                         If DMXFACEconsole.DMXface.DALI Then
                             '*** THIS IS A DALI FIRMWARE
-                            .SerialPort2_MODE = &H40
+                            .SerialPort2_MODE = MODE.DALI_SENDCHANNEL
                             .SerialPort2_DMXSTART = Asc(dali_String(0)) + 1
                             .SerialPort2_DMX_WINDOW = Asc(dali_String(1)) And &H7F
-                            If Asc(dali_String(1)) And &H80 Then .SerialPort2_MODE = &H41
+                            If Asc(dali_String(1)) And &H80 Then .SerialPort2_MODE = MODE.DALI_SENDGROUP
                         End If
                         .HasChanged = True
                         DestSetup.ChangeBits += ClsSETUP.SetupBits.SerialPort2

@@ -86,13 +86,13 @@ Partial Public Class FrmTRIGGERnew
 
 		Select Case SETUP.SerialPort2_MODE
 
-			Case eMODE.DMX_DALIusb
+			Case MODE.MIDI_MODE
 
 				pnlMIDI.Visible = True
 				pnlDALI.Visible = False
 
 			' MIDI and DALI panels are never shown together, so DALI takes the MIDI panel's place.
-			Case eMODE.DMX_CDM, eMODE.DMX_CDR
+			Case MODE.DALI_SENDCHANNEL, MODE.DALI_SENDGROUP
 				'show settings for CDM - DALI
 
 				pnlMIDI.Visible = False

@@ -78,6 +78,20 @@ Public Enum SEQtype
     CharBuffer12 = 235
 End Enum
 
+''' <summary>
+''' Serial port 2 mode as the device stores it (SETUP.SerialPort2_MODE, sent with "w" 17 and the
+''' SP2 setup line). The numbers are decimal: MIDI is 30 (&amp;H1E) and DALI 40 (&amp;H28).
+''' </summary>
+Public Enum MODE
+    UNDEFINED = 0
+    RS232MODE = 1
+    CANOPEN_SENDCHANNEL = 20
+    KNX_SENDCHANNEL = 21
+    MIDI_MODE = 30
+    DALI_SENDCHANNEL = 40
+    DALI_SENDGROUP = 41
+End Enum
+
 Public Enum SEQcommands
     ''' <summary>
     ''' Values are explicit, so members may be reordered. A new command still needs the next
