@@ -97,13 +97,13 @@ Partial Public Class FrmPROGRAMMEDITOR
                     PORTinput.Show()
                     Exit Sub
                 Case 10 'fader start value
-                    READABLE = New ObjectNr() {ObjectNr.FADER_ACTUAL_VALUE, ObjectNr.FADER_DVALUE_TO_SCENE}
+                    READABLE = New ObjectNr() {ObjectNr.INPORT, ObjectNr.BUSPORT}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 12 'fader target value 
-                    READABLE = New ObjectNr() {ObjectNr.FADER_TARGET_VALUE, ObjectNr.FADER_SETUP_VALUE}
+                    READABLE = New ObjectNr() {ObjectNr.INPORT_AD, ObjectNr.BUSPORT_AD}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 11 'fader control
-                    READABLE = New ObjectNr() {ObjectNr.FADER_CONTROL}
+                    READABLE = New ObjectNr() {ObjectNr.OUTPORT}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 19
                     ' No list here: the field just toggles between "and EXIT" and empty on each
@@ -132,19 +132,19 @@ Partial Public Class FrmPROGRAMMEDITOR
                     lstSELECT.Items.Add("<")
                     lstSELECT.Items.Add(">")
                 Case 3 'a Layer to check status from
-                    READABLE = New ObjectNr() {ObjectNr.LAYER_STATE}
+                    READABLE = New ObjectNr() {ObjectNr.DMXOUT}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 31 'a scene to check status from
-                    READABLE = New ObjectNr() {ObjectNr.SCENE_STATE}
+                    READABLE = New ObjectNr() {ObjectNr.DMXIN}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 5 'a layer to copy to)
-                    READABLE = New ObjectNr() {ObjectNr.LAYER_STATE}
+                    READABLE = New ObjectNr() {ObjectNr.DMXOUT}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , "to ", )
                 Case 4 'a layer to copy from
-                    READABLE = New ObjectNr() {ObjectNr.LAYER_STATE}
+                    READABLE = New ObjectNr() {ObjectNr.DMXOUT}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , "Source ", )
                 Case 6 'index to read from
-                    READABLE = New ObjectNr() {ObjectNr.LAYER_STATE}
+                    READABLE = New ObjectNr() {ObjectNr.DMXOUT}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , "Index from ", )
                 Case 20 'value for Compare Value
                     For i = 0 To 255
@@ -153,10 +153,10 @@ Partial Public Class FrmPROGRAMMEDITOR
                 Case 23 'OPT24_VALUE_TO_ADD
                     lstSELECT.Items.Add("Enter +-value")
                 Case 13 'analog value
-                    READABLE = New ObjectNr() {ObjectNr.ANALOG_VALUE}
+                    READABLE = New ObjectNr() {ObjectNr.TIMER}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 14 'eeprom start addr
-                    READABLE = New ObjectNr() {ObjectNr.EEPROM}
+                    READABLE = New ObjectNr() {ObjectNr.TRIGGER}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
 
                 Case 21 'hour
@@ -200,10 +200,10 @@ Partial Public Class FrmPROGRAMMEDITOR
                     lstSELECT.Items.Add("STOP")
 
                 Case 29 'executed routine
-                    READABLE = New ObjectNr() {ObjectNr.ROUTINE_NR}
+                    READABLE = New ObjectNr() {ObjectNr.TIMELINE}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 34 'Texbuffer
-                    READABLE = New ObjectNr() {ObjectNr.CHAR_OUT_SET}
+                    READABLE = New ObjectNr() {ObjectNr.LCDPAGE}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 33 'LCD_addr
                     For i = 0 To 7
@@ -223,7 +223,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     READABLE = New ObjectNr() {ObjectNr.CHARBUFFER}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , "to ", )
                 Case 36 'Char copy from
-                    READABLE = New ObjectNr() {ObjectNr.CHARBUFFER, ObjectNr.TEMPCHARBUFFER}
+                    READABLE = New ObjectNr() {ObjectNr.CHARBUFFER, ObjectNr.LASTRECEIVED}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , "from ", )
                 Case 38 'char start address
                     For i = 1 To 255
@@ -245,7 +245,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     lstSELECT.Items.Add("Right side")
 
                 Case 42 'Harddrive readable files
-                    READABLE = New ObjectNr() {ObjectNr.FILENAME}
+                    READABLE = New ObjectNr() {ObjectNr.SEQUENCE}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 43 'conversiontable
                     lstSELECT.Items.Add(OPT85_BYTEtoBYTE)
@@ -280,7 +280,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                         lstSELECT.Items.Add("Backconvert with table 16")
                     End If
                 Case 44 'Terminoperation Operator
-                    READABLE = New ObjectNr() {ObjectNr.CONDITION_AND, ObjectNr.CONDITION_OR, ObjectNr.CONDITION_XOR}
+                    READABLE = New ObjectNr() {ObjectNr.SCENE, ObjectNr.PROGRAM, ObjectNr.SEQUENCE}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , , )
                 Case 45 'FX command listing
                     For i = 0 To FX_SUBCOMMANDS.Count - 1 ' listing of the FX_SUBCOMMANDS
@@ -339,7 +339,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End If
 
                 Case 7 'a layer or charbuffer to copy to
-                    READABLE = New ObjectNr() {ObjectNr.LAYER_STATE}
+                    READABLE = New ObjectNr() {ObjectNr.DMXOUT}
                     OBJECTStoLISTBOX(lstSELECT, READABLE, , "to ", )
                     ' From 5.31, charbuffers are appended after the layers in the same list.
                     If DMXFACEconsole.DMXface.Version >= 5.31F Then

@@ -577,6 +577,36 @@ Partial Public Class FrmTRIGGERnew
         OBJECTdisable(pnlRS232)
     End Sub
 
+    ''' <summary>
+    ''' Shows the serial data of the current trigger: the port and socket boxes from COM_SELECT and
+    ''' LAN_SOCKET (the inverse of GET_SOCKET_BYTES), and one byte per box after the count byte,
+    ''' as decimal or, with RS232HEXMODE, as hex. A count of zero shows the panel disabled.
+    ''' </summary>
+    Private Sub SHOW_SERIAL_DATA()
+        If currINDEX = -1 Then Exit Sub
+        With WorkBuff(currINDEX)
+            chkSERIALPORT1.Checked = (.COM_SELECT And 1) <> 0
+            chkSERIALPORT2.Checked = (.COM_SELECT And 2) <> 0
+            chkLONGER_RX.Checked = (.COM_SELECT And &H40I) <> 0
+            chkWILDCARD.Checked = (.COM_SELECT And &H80I) <> 0
+            chkSOCKET2.Checked = (.LAN_SOCKET And 2) <> 0
+            chkSOCKET3.Checked = (.LAN_SOCKET And 4) <> 0
+            chkSOCKET4.Checked = (.LAN_SOCKET And 8) <> 0
+            chkSOCKET5.Checked = (.LAN_SOCKET And &H10I) <> 0
+            chkSOCKET6.Checked = (.LAN_SOCKET And &H20I) <> 0
+            chkSOCKET7.Checked = (.LAN_SOCKET And &H40I) <> 0
+            Dim LENGTH As Integer = Asc(.SERIAL(0))
+            For I As Integer = 0 To txtRS232byte.Count - 1
+                If I < LENGTH And I + 1 < .SERIAL.Length Then
+                    txtRS232byte(I).Text = VISIBLEofASCII(Asc(.SERIAL(I + 1)), RS232HEXMODE)
+                Else
+                    txtRS232byte(I).Text = ""
+                End If
+            Next
+            If LENGTH > 0 Then OBJECTenable(pnlRS232) Else OBJECTdisable(pnlRS232)
+        End With
+    End Sub
+
     Private Sub TxtRS232byte0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtxtRS232.Click
         ' The number in the clicked box's name sets the start box for string input.
         RS232txtPOS = ToInteger(sender.name, 0, Integer.MaxValue, 0, True)

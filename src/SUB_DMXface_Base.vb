@@ -355,8 +355,8 @@ Public Enum ObjectNr As UShort
     DMXOUT = &H2000
     ''' <summary>
     ''' Several members share a value (DMXOUT/DMXOUT1, DMXIN/DMXIN1, PORTS/INPORT,
-    ''' BUFFERS/CHARBUFFER, VALUE_BYTE/VALUE_CHAR). ToString on such a value may return either
-    ''' name, so compare numerically.
+    ''' BUFFERS/CHARBUFFER, VALUE_BYTE/VALUE_CHAR, TIMER/TIMER1 and the other first-object
+    ''' names). ToString on such a value may return either name, so compare numerically.
     ''' </summary>
     DMXOUT1 = &H2000
     ''' <summary>
@@ -372,6 +372,7 @@ Public Enum ObjectNr As UShort
     DMXIN3 = &H3800
     DMXIN4 = &H3C00
     TIMELINE = &H4000
+    Timelines = &H4000
     ''' <summary>
     ''' &amp;H4000 + &amp;HFFD = &amp;H4FFD. PLAY, STOP and RESET take the top three numbers
     ''' just below SEQUENCE at &amp;H5000.
@@ -380,16 +381,23 @@ Public Enum ObjectNr As UShort
     TIMELINE_STOP = (TIMELINE + &HFFE)
     TIMELINE_RESET = (TIMELINE + &HFFF)
     SEQUENCE = &H5000
+    DMXsequences1 = &H5000
     TRIGGER = &H6000
+    TRIGGER1 = &H6000
     OUTPORT = &H7000
+    PORTout1 = &H7000
     PORTS = &H8000
     INPORT = &H8000
+    PORTin1 = &H8000
+    InportRAM1 = &H8000
     INPORT_AD = &H8200
     BUSPORT = &H8800
     BUSPORT_AD = &H8A00
     TIMER = &H9000
+    TIMER1 = &H9000
     BUFFERS = &HA000
     CHARBUFFER = &HA000
+    CharBufferA = &HA000
     LASTRECEIVED = &HAD00
     RTCTIME = &HAE00
     DMXMASTER = &HAE10
@@ -402,6 +410,7 @@ Public Enum ObjectNr As UShort
     LANBUFFER = &HAF80
     IRBUFFER = &HAFF0
     LCDPAGE = &HB000
+    LCDsendDrive1 = &HB000
     TEXTPAGE = &HB800
     DATATABLE = &HC000
     VALUE_BYTE = &HF000
