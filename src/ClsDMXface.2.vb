@@ -481,9 +481,9 @@ Partial Public Class ClsDMXface
         Dim RetSTR As String
         Dim SceneINDEX As Integer = fromSCENE.MyIndex
 
-        ' Offline, no controller is contacted and the stored scene is treated as current.
+        ' Offline, no controller is contacted: the stored scene is the data, copied to the current scene on request.
         If OfflineMode Then
-            COPY_SCENE(fromSCENE, currentSCENE)
+            If COPYtoCURRENTscene Then COPY_SCENE(fromSCENE, currentSCENE)
             Return COMM_ERRORS.OK
         End If
 

@@ -1,0 +1,105 @@
+Imports System.IO
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program's start form as Main does (the default instance My.Forms.FrmDMXFACE), with its
+''' data folder in a fresh temp folder, and runs each test body on one UI thread that pumps messages.
+''' </summary>
+Public Module Program
+
+    Public Function NewDataPath(Optional lastConnection As String = Nothing) As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "velvalin-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        If lastConnection IsNot Nothing Then File.WriteAllText(Path.Combine(dir, "lastCONNECTION.txt"), lastConnection)
+        Return dir
+    End Function
+
+    ''' <summary>The lines INTERFACES.SAVEconnection writes for a LAN controller.</summary>
+    Public Function LanConnection(port As Integer) As String
+        Return "CONNTYP:LAN_PORT" & vbCrLf & "DMXFACE" & vbCrLf & "BUS_ADR:0" & vbCrLf & "IP__ADR:127.0.0.1" & vbCrLf &
+               "PORTADR:" & port & vbCrLf & "SERIALN:" & vbCrLf
+    End Function
+
+    ''' <summary>Runs body on a fresh thread (forms belong to the thread that makes them) and rethrows its failure.</summary>
+    Public Sub OnUi(body As Action)
+        Dim failure As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    failure = ex
+                                End Try
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    Public Sub Pump(ms As Integer)
+        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
+        While DateTime.Now < until
+            Application.DoEvents()
+            Thread.Sleep(5)
+        End While
+    End Sub
+
+    Public Function WaitFor(cond As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
+        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
+        While DateTime.Now < until
+            Application.DoEvents()
+            If cond() Then Return True
+            Thread.Sleep(5)
+        End While
+        Return cond()
+    End Function
+
+    ''' <summary>Shows the start form with DATAPATH set to dataPath and waits until it has loaded the controller's data.</summary>
+    Public Function StartMain(dataPath As String) As FrmDMXFACE
+        DMXFACEconsole.DATAPATH = dataPath
+        Dim main As FrmDMXFACE = Global.VelvaLin.My.MyProject.Forms.FrmDMXFACE
+        main.Show()
+        Return main
+    End Function
+
+    ''' <summary>Picks the offline model as the connection dialog's "OFFLINE EDIT" entry does, and waits for the data.</summary>
+    Public Sub GoOffline(main As FrmDMXFACE, model As DMXfaceTYPES)
+        main.mnuCOM.PerformClick()
+        Dim dlg As FrmCONNECTION = Application.OpenForms.OfType(Of FrmCONNECTION)().First()
+        Assert.True(WaitFor(Function() dlg.tvCONNECTIONS.Nodes.ContainsKey("OFL" & CInt(model)), 5000))
+        Dim node As TreeNode = dlg.tvCONNECTIONS.Nodes("OFL" & CInt(model))
+        dlg.GetType().GetMethod("TvCONNECTIONS_AfterSelect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(dlg, {dlg.tvCONNECTIONS, New TreeViewEventArgs(node, TreeViewAction.ByMouse)})
+        Assert.True(WaitFor(Function() DMXFACEconsole.DMXface.DMXface_PROPERTYS_LOADED AndAlso main.mnuEditProgramms.Enabled, 15000))
+    End Sub
+
+    Public Sub CloseMain(main As FrmDMXFACE)
+        main.Close()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Pump(50)
+    End Sub
+End Module
+
+Public Module Ui
+    ''' <summary>A control of the form found by name anywhere below it.</summary>
+    Public Function Find(Of T As Control)(parent As Control, name As String) As T
+        Return CType(parent.Controls.Find(name, True).First(), T)
+    End Function
+
+    ''' <summary>Presses the mouse on a control as a click on it does (MouseDown, then MouseUp).</summary>
+    Public Sub Press(ctl As Control)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Control).GetMethod("OnMouseDown", flags).Invoke(ctl, {e})
+        GetType(Control).GetMethod("OnMouseUp", flags).Invoke(ctl, {e})
+        Application.DoEvents()
+    End Sub
+
+    Public Function Fader(main As FrmDMXFACE, index As Integer) As SPaLFADER
+        Return Find(Of SPaLFADER)(main.Controls.Find("pnlFADER" & index, True).First(), index.ToString)
+    End Function
+End Module
