@@ -16,7 +16,7 @@ Public Class FrmDMXPATCH_ADDDEV
 
          ' init values
          If refPATCH.LASTpatchedCHANNEL <= 0 Then
-            refPATCH.LASTpatchedCHANNEL = refPATCH.GetFreeDMXchannel(refPATCH.DEVICElist.Item(DEVICEidx).CHANNELfunction.Count)
+            refPATCH.LASTpatchedCHANNEL = refPATCH.GetFreeDMXchannel(refPATCH.DEVICElist(DEVICEidx).CHANNELfunction.Count)
          End If
          Me.txtDMX.Text = refPATCH.LASTpatchedCHANNEL.ToString
 
@@ -45,7 +45,7 @@ Public Class FrmDMXPATCH_ADDDEV
       If ST_DMXaddr < 1 Then ST_DMXaddr = 1
       ' Clamp the start so the device's last channel stays within 512, e.g. a 6-channel device can
       ' start at 507 at most (507..512).
-      If ST_DMXaddr > 513 - refPATCH.DEVICElist.Item(DEVICEidx).CHANNELfunction.Count Then ST_DMXaddr = 513 - refPATCH.DEVICElist.Item(DEVICEidx).CHANNELfunction.Count
+      If ST_DMXaddr > 513 - refPATCH.DEVICElist(DEVICEidx).CHANNELfunction.Count Then ST_DMXaddr = 513 - refPATCH.DEVICElist(DEVICEidx).CHANNELfunction.Count
       Me.txtDMX.Text = ST_DMXaddr.ToString
 
       ' The whole block of ANZ devices is checked before any is added, so an overlap adds none of
@@ -69,7 +69,7 @@ Public Class FrmDMXPATCH_ADDDEV
             ' now we can attach it!
             refPATCH.AddDEVICEtoPATCH(DEVICEidx, ST_DMXaddr, NAMEofDEVICE)
 
-            ST_DMXaddr += refPATCH.DEVICElist.Item(DEVICEidx).CHANNELfunction.Count
+            ST_DMXaddr += refPATCH.DEVICElist(DEVICEidx).CHANNELfunction.Count
             ' Holds the next free channel after this block, offered as the start for the next add.
             refPATCH.LASTpatchedCHANNEL = ST_DMXaddr
             ALREADY_ATTACHED += 1
