@@ -83,7 +83,7 @@ Namespace SPaL_FADERcontrol
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim cx As Integer = Width \ 2
-            e.Graphics.FillRectangle(Brushes.Black, cx - 2, TrackTop(), 4, TrackLength())
+            e.Graphics.FillRectangle(Brushes.DimGray, cx - 2, TrackTop(), 4, TrackLength())
             Dim ky As Integer = ValueToY(_value)
             Dim knob As New Rectangle(2, ky - KNOB_HEIGHT \ 2, Math.Max(4, Width - 4), KNOB_HEIGHT)
             e.Graphics.FillRectangle(Brushes.Silver, knob)
