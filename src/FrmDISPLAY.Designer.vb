@@ -155,7 +155,7 @@ Partial Class FrmDISPLAY
         Me.cmdCLOSE.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.cmdCLOSE.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdCLOSE.ForeColor = System.Drawing.Color.White
-        Me.cmdCLOSE.Location = New System.Drawing.Point(1030, 8)
+        Me.cmdCLOSE.Location = New System.Drawing.Point(1002, 8)
         Me.cmdCLOSE.Name = "cmdCLOSE"
         Me.cmdCLOSE.Size = New System.Drawing.Size(100, 30)
         Me.cmdCLOSE.TabIndex = 8
@@ -181,7 +181,7 @@ Partial Class FrmDISPLAY
         Me.DG.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DG.Location = New System.Drawing.Point(8, 66)
         Me.DG.Name = "DG"
-        Me.DG.Size = New System.Drawing.Size(1284, 600)
+        Me.DG.Size = New System.Drawing.Size(1094, 600)
         Me.DG.TabIndex = 10
         '
         'dlgSAVE
@@ -200,7 +200,7 @@ Partial Class FrmDISPLAY
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Teal
-        Me.ClientSize = New System.Drawing.Size(1300, 674)
+        Me.ClientSize = New System.Drawing.Size(1110, 674)
         Me.Controls.Add(Me.DG)
         Me.Controls.Add(Me.lbINFO)
         Me.Controls.Add(Me.cmdCLOSE)
