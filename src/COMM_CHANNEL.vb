@@ -890,9 +890,9 @@ Public Class COMM_CHANNEL
         Return h
       Case DEVICE_TYPES.LAN_PORT
         Try
-          ' DevRECEIVE decodes with the same Encoding.Default, so both directions use one
+          ' DevRECEIVE decodes with the same ANSI code page as Chr/Asc, so both directions use one
           ' character mapping.
-          Dim bytes As [Byte]() = Encoding.Default.GetBytes(DATA)   'nach AscII wandeln
+          Dim bytes As [Byte]() = Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(DATA)   'nach AscII wandeln
           STREAM.Write(bytes, 0, bytes.Length)
           DevRETURNCODE = COMM_ERRORS.OK
           Return COMM_ERRORS.OK
@@ -953,7 +953,7 @@ Public Class COMM_CHANNEL
           If Not anzahl = 0 Then
             Dim bytes(anzahl - 1) As Byte
             STREAM.Read(bytes, 0, anzahl)
-            RECEIVEdata &= Encoding.Default.GetString(bytes, 0, bytes.Length)
+            RECEIVEdata &= Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetString(bytes, 0, bytes.Length)
           End If
           DevRETURNCODE = COMM_ERRORS.OK
           Return COMM_ERRORS.OK

@@ -513,9 +513,9 @@ Partial Public Class ClsDMXface
         If (RetSTR.Length < (RECVDlen + 11)) Then
             Return COMM_ERRORS.Non_Expected_Data_Received
         End If
-        ' Encoding.Default is the system ANSI code page. The byte offsets below assume one byte
+        ' The ANSI code page of Chr/Asc is used. The byte offsets below assume one byte
         ' for each received character.
-        Dim BAdata As Byte() = System.Text.Encoding.Default.GetBytes(RetSTR)
+        Dim BAdata As Byte() = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(RetSTR)
 
         With fromSCENE
             ' first save CHANNELvalues and flags

@@ -177,7 +177,7 @@ Partial Public Class ClsDMXface
 
             ' The first 4 characters are not scene data; the rest is turned back into one byte per
             ' character.
-            Dim DATARCV() As Byte = System.Text.Encoding.Default.GetBytes(RESPONSE.ToCharArray(), Len, RESPONSE.Length - Len)
+            Dim DATARCV() As Byte = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(RESPONSE.ToCharArray(), Len, RESPONSE.Length - Len)
 
 
             ' 78 bytes cover the fixed header up to the call-object words, which start at 38 (38 +
@@ -324,7 +324,7 @@ Partial Public Class ClsDMXface
             Dim COMMAND As String = ")" & Chr(160) & Chr(IDX >> 8) & Chr(IDX And &HFF)
             ' SEND takes a string, so the bytes are packed into characters with the same default
             ' encoding Load_Scene_Object uses to unpack them.
-            COMMAND += System.Text.Encoding.Default.GetString(DATAout)
+            COMMAND += System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetString(DATAout)
             response = MyCOMM.SEND(COMMAND, Data, 500, MyBUSADDRESS)
             Return response
 

@@ -174,7 +174,7 @@ Class ClsSckUDP
             sck.EnableBroadcast = True
             sck.Bind(wEP)
 
-            wRemoteEP = New IPEndPoint(IPAddress.Broadcast, 0)
+            wRemoteEP = New IPEndPoint(IPAddress.Parse(My.Settings.UDP_BROADCAST_ADDRESS), 0)
             ' The receive is posted before the send so that replies arriving right after the
             ' broadcast are not missed.
             ReceiveFrom(wRemoteEP)
@@ -182,12 +182,12 @@ Class ClsSckUDP
             If SendData = "" Then
                 bData = SeachMsgBytes()
             Else
-                ' Encoding.Default is the system ANSI code page, whereas the built-in search
+                ' The ANSI code page of Chr/Asc is used here, whereas the built-in search
                 ' message is pure ASCII.
-                bData = Encoding.Default().GetBytes(SendData)
+                bData = Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(SendData)
             End If
 
-            wRemoteEP = New IPEndPoint(IPAddress.Broadcast, 50001)
+            wRemoteEP = New IPEndPoint(IPAddress.Parse(My.Settings.UDP_BROADCAST_ADDRESS), 50001)
             sck.BeginSendTo(bData, 0, bData.Length, SocketFlags.None, wRemoteEP, New AsyncCallback(AddressOf SendToCallback), sck)
 
         Catch ex As Exception
@@ -240,7 +240,7 @@ Class ClsSckUDP
                                  state.RemoteEP, AddressOf ReceiveFromCallback, state)
         Catch ex As Exception
             Dim remoteEP As IPEndPoint
-            remoteEP = New IPEndPoint(IPAddress.Broadcast, 0)
+            remoteEP = New IPEndPoint(IPAddress.Parse(My.Settings.UDP_BROADCAST_ADDRESS), 0)
             ReceiveFrom(remoteEP)
         End Try
     End Sub

@@ -82,6 +82,18 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("255.255.255.255")>  _
+        Public Property UDP_BROADCAST_ADDRESS() As String
+            Get
+                Return CType(Me("UDP_BROADCAST_ADDRESS"),String)
+            End Get
+            Set
+                Me("UDP_BROADCAST_ADDRESS") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property lastCHECKLOOP() As Boolean
             Get
