@@ -55,6 +55,7 @@ Namespace DeviceStandIn
         End Sub
 
         Private Sub WRITE_LOG(ByVal line As String)
+            line = Now.ToString("HH:mm:ss.fff") & " " & line
             SyncLock Log
                 Log.Add(line)
             End SyncLock
@@ -76,6 +77,7 @@ Namespace DeviceStandIn
                 Dim c As TcpClient
                 Try
                     c = LISTENER.AcceptTcpClient()
+                    c.NoDelay = True
                 Catch
                     Exit While
                 End Try

@@ -44,7 +44,7 @@ Namespace DeviceStandIn
 
         ' live state
         Public ReadOnly DmxOut(CHANNELS + 31) As Byte
-        Public ReadOnly DmxIn(CHANNELS + 31) As Byte
+        Public ReadOnly DmxIn(511) As Byte
         Public Outports As Integer
         Public Inports As Integer
         Public ReadOnly InportAnalog(23) As Byte
@@ -339,10 +339,10 @@ Namespace DeviceStandIn
                     Return Cat(Fixed(Part(DmxOut, start, 16), 16), STATUS_BLOCK())
                 Case "C"c : Return STATUS_BLOCK()
                 Case ChrW(20) : Return PORTS_BLOCK(sub1)
-                Case "D"c : Return Cat(Part(DmxIn, 0, CHANNELS), Reflect(req))
+                Case "D"c : Return Cat(Part(DmxIn, 0, 512), Reflect(req))   ' one DMX input universe
                 Case ChrW(23)                               ' DMX in block: 17 00 countLo 00 countHi
                     Dim cnt As Integer = Arg(req, 2) + (Arg(req, 4) << 8)
-                    Return Cat(Fixed(Part(DmxIn, 0, Math.Min(cnt, CHANNELS)), cnt), Reflect(req))
+                    Return Cat(Fixed(Part(DmxIn, 0, Math.Min(cnt, 512)), cnt), Reflect(req))
                 Case "U"c
                     Select Case sub1
                         Case 0                              ' read channels: start(1-based) hi lo, count hi lo
