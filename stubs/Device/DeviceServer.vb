@@ -127,7 +127,14 @@ Namespace DeviceStandIn
                             Continue Do
                         End If
                         Dim reply As Byte() = HANDLE_FRAME(conn, payload)
-                        If reply IsNot Nothing Then s.Write(reply, 0, reply.Length)
+                        If reply IsNot Nothing Then
+                            ' Long replies go out in pieces: the program's 2048-byte receive buffer
+                            ' otherwise stalls a loopback reply of more than about 530 bytes for 200 ms.
+                            For p As Integer = 0 To reply.Length - 1 Step 256
+                                If p > 0 Then Thread.Sleep(1)
+                                s.Write(reply, p, Math.Min(256, reply.Length - p))
+                            Next
+                        End If
                     Loop
                 Loop
             Catch ex As Exception
