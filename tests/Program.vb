@@ -33,8 +33,10 @@ Public Module Program
                                 End Try
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
         t.Start()
-        t.Join()
+        ' A modal message box would block the thread for good: such a test fails after two minutes.
+        If Not t.Join(120000) Then Throw New TimeoutException("the UI thread is blocked (a message box?)")
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
@@ -101,5 +103,23 @@ Public Module Ui
 
     Public Function Fader(main As FrmDMXFACE, index As Integer) As SPaLFADER
         Return Find(Of SPaLFADER)(main.Controls.Find("pnlFADER" & index, True).First(), index.ToString)
+    End Function
+End Module
+
+Public Module Device
+    ''' <summary>Starts the device stand-in on 127.0.0.1 (a free TCP port, UDP search port 50001) and points the program's search at it.</summary>
+    Public Function StartDevice() As DeviceStandIn.DeviceServer
+        Dim dev As New DeviceStandIn.DeviceServer
+        dev.Start(0, 50001)
+        Global.VelvaLin.My.MySettings.Default.UDP_BROADCAST_ADDRESS = "127.0.0.1"
+        Return dev
+    End Function
+
+    ''' <summary>Starts the program with lastCONNECTION.txt pointing at the stand-in, and waits until it has loaded the controller's data.</summary>
+    Public Function StartOnline(dev As DeviceStandIn.DeviceServer, Optional data As String = Nothing) As FrmDMXFACE
+        If data Is Nothing Then data = NewDataPath(LanConnection(dev.Port))
+        Dim main = StartMain(data)
+        Assert.True(WaitFor(Function() DMXFACEconsole.DMXface.DMXface_PROPERTYS_LOADED AndAlso main.mnuEditProgramms.Enabled, 20000), "connected")
+        Return main
     End Function
 End Module
