@@ -35,7 +35,8 @@ Public Class frmPASSWORD
         End If
         Select Case RET
             Case COMM_ERRORS.OK
-                ' Unlocked: the main timer's next "V" gets the identification and loads the data.
+                ' Entered: the unit is unlocked, the main timer's next "V" gets the identification
+                ' and loads the data. New: the password is set (or removed).
                 Close()
             Case COMM_ERRORS.PASSWORD_REQUIRED
                 lbINFO.Text = "Wrong password, the DMXface stays locked"
