@@ -141,7 +141,7 @@ Partial Public Class FrmPROGRAMMEDITOR
         End If
     End Sub
 
-    Private Sub FrmPROGRAMMEDITOR_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FrmPROGRAMMEDITOR_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         DragSourceIDX = -1
         Me.Cursor = Cursors.Default
 

@@ -6,7 +6,7 @@ Partial Public Class FrmPROGRAMMEDITOR
     Public WithEvents FormTASKproSETUP As FrmTASKproEDIT
     Private WithEvents InputBOXhufi As frmTEXTinput
     Private CACHE_INDEX_COUNT As Object
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The char buffer menu is hidden for versions below 5.12.
         If DMXFACEconsole.DMXface.Version < 5.12F Then
             Me.mnuCHARbuffers.Visible = False
@@ -14,6 +14,8 @@ Partial Public Class FrmPROGRAMMEDITOR
         If DMXFACEconsole.DMXface.OfflineMode Then
             Text = "DMXface offline mode, tasks and programs will no be executed, just editing!"
         End If
+
+        CREATE_PROGRAM_FIELDS()
 
         FrmDMXFACE.txtINFO.Text = "Loading programs"
         ' DoEvents lets the status text paint before the blocking load.
@@ -28,13 +30,83 @@ Partial Public Class FrmPROGRAMMEDITOR
         FrmDMXFACE.txtINFO.Text = ""
         Application.DoEvents()
     End Sub
-    Private Sub FrmPROGRAMMEDITOR_Shown(sender As Object, e As EventArgs)
+    Private Sub FrmPROGRAMMEDITOR_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         isSHOWN = True
+        ReorgTABindex()
     End Sub
-    Private Sub FrmPROGCODE_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub FrmPROGCODE_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closing only hides the form, so buffers and unsaved edits survive reopening.
         Me.Hide()
         e.Cancel = True
+    End Sub
+    Private Sub CREATE_PROGRAM_FIELDS()
+        'build the fields of the SHOWN_PROGS programs on screen from the designer templates
+        'field names: program offset, line, column (one digit each)
+        PROGRAM_LINES = DMXFACEconsole.DMXface.PROGRAM_LINES
+        PROGRAM_COLUMNS = 7 'command, up to 5 options, and EXIT
+        COMMAND_SETUP()
+
+        ReDim lbTASKpro(3)
+        For X As Integer = 0 To 3
+            lbTASKpro(X) = New Label
+            CopyLABEL(dlbTASKpro, lbTASKpro(X), Me, "T" & X.ToString)
+            lbTASKpro(X).Left = dlbTASKpro.Left + X * dlbTASKpro.Width
+            AddHandler lbTASKpro(X).DoubleClick, AddressOf MnuEDITtasks_Click
+        Next
+
+        ReDim txtCMD(SHOWN_PROGS - 1, PROGRAM_LINES - 1, PROGRAM_COLUMNS - 1)
+        ReDim lbSTEP(SHOWN_PROGS - 1, PROGRAM_LINES - 1)
+        ReDim lbPROG(SHOWN_PROGS - 1)
+        ReDim cmdSAVE(SHOWN_PROGS - 1)
+        ReDim cmdTEST(SHOWN_PROGS - 1)
+        ReDim cmdCLEAR(SHOWN_PROGS - 1)
+        Y_POSITION = SCROLL_PGNR.Top
+        For bCOL = 0 To SHOWN_PROGS - 1
+            lbPROG(bCOL) = New Label
+            CopyLABEL(dlbPROG, lbPROG(bCOL), Me, bCOL.ToString)
+            lbPROG(bCOL).Location = New Point(POS_PROGNAME, Y_POSITION)
+            AddHandler lbPROG(bCOL).Click, AddressOf PANEL_Click
+            Y_POSITION += Y_OFFSET_SMALL
+
+            cmdSAVE(bCOL) = New Button
+            CopyBUTTON(dcmdSAVE, cmdSAVE(bCOL), Me, bCOL.ToString, "Save")
+            cmdSAVE(bCOL).Location = New Point(POS_BUTTONS, Y_POSITION)
+            AddHandler cmdSAVE(bCOL).Click, AddressOf DcmdSAVE_Click
+            cmdTEST(bCOL) = New Button
+            CopyBUTTON(dcmdSAVE, cmdTEST(bCOL), Me, bCOL.ToString, "Test")
+            cmdTEST(bCOL).Location = New Point(POS_BUTTONS, Y_POSITION + 2 * Y_OFFSET_WIDE)
+            AddHandler cmdTEST(bCOL).Click, AddressOf DcmdTEST_Click
+            cmdCLEAR(bCOL) = New Button
+            CopyBUTTON(dcmdSAVE, cmdCLEAR(bCOL), Me, bCOL.ToString, "Clear")
+            cmdCLEAR(bCOL).Location = New Point(POS_BUTTONS, Y_POSITION + 4 * Y_OFFSET_WIDE)
+            AddHandler cmdCLEAR(bCOL).Click, AddressOf DcmdCLEAR_Click
+
+            For j = 0 To PROGRAM_LINES - 1
+                lbSTEP(bCOL, j) = New Label
+                CopyLABEL(dlbSTEP, lbSTEP(bCOL, j), Me, bCOL.ToString & j.ToString, "Step " & (j + 1).ToString)
+                lbSTEP(bCOL, j).Location = New Point(POS_STEP, Y_POSITION + 2)
+                lbSTEP(bCOL, j).Width = POS_TEXTS - POS_STEP
+                AddHandler lbSTEP(bCOL, j).MouseDown, AddressOf LBSTEP_MOUSEDOWN
+                Dim X As Integer = POS_TEXTS
+                For i = 0 To PROGRAM_COLUMNS - 1
+                    txtCMD(bCOL, j, i) = New TextBox
+                    If i = 0 Then
+                        CopyTEXTBOX(dtxtSTEPl, txtCMD(bCOL, j, i), Me, bCOL.ToString & j.ToString & i.ToString)
+                    Else
+                        CopyTEXTBOX(dtxtSTEPs, txtCMD(bCOL, j, i), Me, bCOL.ToString & j.ToString & i.ToString)
+                    End If
+                    txtCMD(bCOL, j, i).Location = New Point(X, Y_POSITION)
+                    X += txtCMD(bCOL, j, i).Width + 4
+                    AddHandler txtCMD(bCOL, j, i).Enter, AddressOf ENTER_TEXTBOX
+                    AddHandler txtCMD(bCOL, j, i).Leave, AddressOf DtxtCMD_Leave
+                    AddHandler txtCMD(bCOL, j, i).DoubleClick, AddressOf TxtCMD_DOUBLECLICK
+                    AddHandler txtCMD(bCOL, j, i).MouseEnter, AddressOf DtxtSTEPs_MouseEnter
+                    AddHandler txtCMD(bCOL, j, i).KeyDown, AddressOf CmbPROGRAM_KeyDown
+                Next
+                Y_POSITION += Y_OFFSET_WIDE
+            Next
+        Next
+        origSIZE = Me.Size
     End Sub
     Private Sub ReorgTABindex()
         'upgrade Tab Index to sort in the right order
@@ -50,14 +122,14 @@ Partial Public Class FrmPROGRAMMEDITOR
             Next
         Next
     End Sub
-    Private Sub PANEL_Click(sender As Object, e As EventArgs)
+    Private Sub PANEL_Click(sender As Object, e As EventArgs) Handles Me.Click
         lstSELECT.Hide()
         ' -1 means the list box has no target field.
         LISTBOX_PROG = -1
         LISTBOX_LINE = -1
         LISTBOX_TEXT = -1
     End Sub
-    Private Sub FrmPROGRAMMEDITOR_Resize(sender As Object, e As EventArgs)
+    Private Sub FrmPROGRAMMEDITOR_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         ' Resizes before Shown or while minimized are ignored so the scale ratio is not taken from
         ' a startup or minimized size. Widening 800 to 1000 scales by 1.25, then origSIZE becomes
         ' the new base.
@@ -70,7 +142,7 @@ Partial Public Class FrmPROGRAMMEDITOR
             origSIZE = Me.Size
         End If
     End Sub
-    Private Sub FrmPROGRAMMEDITOR_LocationChanged(sender As Object, e As EventArgs)
+    Private Sub FrmPROGRAMMEDITOR_LocationChanged(sender As Object, e As EventArgs) Handles Me.LocationChanged
         If isSHOWN Then
             ' Saved only after Shown so the initial placement does not overwrite the stored
             ' location.

@@ -29,7 +29,7 @@ Partial Public Class FrmPROGRAMMEDITOR
         End If
     End Sub
 
-    Private Sub Form1_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form1_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         ' Scrolling is ignored while lstSELECT is shown, so PROG_POINTER does not change
         ' underneath the open list.
         If lstSELECT.Visible = True Then Exit Sub
@@ -94,7 +94,7 @@ Partial Public Class FrmPROGRAMMEDITOR
     End Sub
 
 
-    Private Sub DcmdTEST_Click(sender As Object, e As System.EventArgs, Optional NAMErequest As Boolean = True) Handles dcmdSAVE.Click
+    Private Sub DcmdTEST_Click(sender As Object, e As System.EventArgs, Optional NAMErequest As Boolean = True)
         Dim PG As Integer = DMXfaceLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
         ' Unsaved edits are saved first so the run uses the edited program. cmdSAVE(PG) is passed
         ' with the visible offset because the save handler adds PROG_POINTER itself.
@@ -301,7 +301,7 @@ Partial Public Class FrmPROGRAMMEDITOR
         Return True
     End Function
 
-    Private Sub FrmPROGRAMMEDITOR_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub FrmPROGRAMMEDITOR_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             lstSELECT.Visible = False
             ' -1 marks that no field owns the command list.

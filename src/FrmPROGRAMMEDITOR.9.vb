@@ -2,8 +2,15 @@ Partial Public Class FrmPROGRAMMEDITOR
     Inherits System.Windows.Forms.Form
 
 #Region "VARIABLES"
-
-
+    'index of the FX sub command (OPoption(0) of SCENE_FX_command) in FX_SUBCOMMANDS
+    Const FX_idx_START As Integer = 0
+    Const FX_IDX_MIRROR As Integer = 1
+    Const FX_IDX_COPY_SCENE As Integer = 2
+    Const FX_IDX_COPY_SCENE_INDEXED As Integer = 3
+    Const FX_IDX_SHIFT As Integer = 4
+    Const FX_IDX_COPY_LAYER As Integer = 5
+    Const FX_IDX_COPY_LAYER_INDEXED As Integer = 6
+    Const FX_IDX_COPY_CHANNEL As Integer = 7
 
 #End Region
 
@@ -391,6 +398,24 @@ Partial Public Class FrmPROGRAMMEDITOR
             mnuBEARBEITEN.Show(Cursor.Position.X, Cursor.Position.Y)
         End If
     End Sub
+
+    ''' <summary>
+    ''' True when program INDEX starts a new block: it is the first program, or the program before
+    ''' it ends for sure (an EXIT PROGRAM line or a command other than IF with "and EXIT"), so it
+    ''' can not run on into INDEX.
+    ''' </summary>
+    Public Function IS_PREVIOUS_ABSOLUT_EXIT(ByVal INDEX As Integer) As Boolean
+        If INDEX <= 0 Then Return True
+        For L As Integer = 0 To PROGRAM_LINES - 1
+            If TEXT_BUFFER(INDEX - 1).TEXT(L, 0).Text = "EXIT PROGRAM" Then Return True
+            If Mid(TEXT_BUFFER(INDEX - 1).TEXT(L, 0).Text, 1, 2) = "IF" Then Continue For
+            For N As Integer = 1 To PROGRAM_COLUMNS - 1
+                If TEXT_BUFFER(INDEX - 1).TEXT(L, N).Boxaction = CLICK_ACTION.OPTEXIT And _
+                TEXT_BUFFER(INDEX - 1).TEXT(L, N).Text = "and EXIT" Then Return True
+            Next
+        Next
+        Return False
+    End Function
 
     ''' <summary>
     ''' Finds the line that ends the selected block. If none is found, both cache indexes become -1,

@@ -367,7 +367,7 @@ Partial Public Class FrmPROGRAMMEDITOR
     Dim COMMAND_LIST() As String
     Dim COMMAND_ABC() As String
     Dim COMMAND_FIND() As Boolean
-    Dim COMMAND_OPTS() As String
+    Dim COMMAND_OPTS(7) As String
     Dim FX_SUBCOMMANDS() As String
     Dim FX_LAYEROPTION() As String
     Dim TIMELINE_PLAYER_OPTIONS() As String
