@@ -1,4 +1,4 @@
-' temporary placeholders so the rest builds while the real members are written (lcd, progedit); removed as they land
+' temporary placeholders so the rest builds while the real members are written (lcd); removed as they land
 Partial Public Class ClsDMXface
 Sub LCD_SEND_SHUTUP(ms As Integer)
 End Sub
@@ -50,9 +50,4 @@ End Sub
 Function TIMELINE_GETTIME(ByRef a As Integer, ByRef b As Integer, ByRef c As Integer) As COMM_ERRORS
 Return COMM_ERRORS.OK
 End Function
-End Class
-Partial Class FrmPROGRAMMEDITOR
-Function IS_PREVIOUS_ABSOLUT_EXIT(i As Integer) As Boolean
-End Function
-Const FX_idx_START = 0, FX_IDX_MIRROR = 1, FX_IDX_COPY_SCENE = 2, FX_IDX_COPY_SCENE_INDEXED = 3, FX_IDX_SHIFT = 4, FX_IDX_COPY_LAYER = 5, FX_IDX_COPY_LAYER_INDEXED = 6, FX_IDX_COPY_CHANNEL = 7
 End Class
