@@ -51,6 +51,8 @@ Partial Public Class FrmPROGRAMMEDITOR
             lbTASKpro(X) = New Label
             CopyLABEL(dlbTASKpro, lbTASKpro(X), Me, "T" & X.ToString)
             lbTASKpro(X).Left = dlbTASKpro.Left + X * dlbTASKpro.Width
+            lbTASKpro(X).AutoSize = True 'the template is lower than a text line, Mono then draws no text
+            lbTASKpro(X).BringToFront() 'above the menu strip as the template
             AddHandler lbTASKpro(X).DoubleClick, AddressOf MnuEDITtasks_Click
         Next
 
@@ -106,6 +108,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 Y_POSITION += Y_OFFSET_WIDE
             Next
         Next
+        lstSELECT.Visible = False
         origSIZE = Me.Size
     End Sub
     Private Sub ReorgTABindex()
