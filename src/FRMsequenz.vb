@@ -734,12 +734,12 @@ Public Class FrmSEQUENZ
         If SEQdata.Length = 0 Then
             Return ""
         Else
-            ' The datapoint address is Data(2) as high byte and Data(3) as low byte, e.g. 1 and 4
-            ' give 260. Non-empty data needs at least eight entries, since Data(7) holds the scene
-            ' byte.
-            DPADR = (SEQdata(2) << 8) + SEQdata(3)
+            ' The layout is the one frmSEQ_KNXeditor writes: the datapoint address is Data(1) as
+            ' high byte and Data(2) as low byte, e.g. 0 and &H5B give 91, and Data(5) holds the
+            ' scene byte.
+            DPADR = (SEQdata(1) << 8) + SEQdata(2)
             TEXT = "Datapoint:" & DPADR
-            CMD = SEQdata(7)
+            CMD = SEQdata(5)
             ' Bit 7 of the scene byte selects write, and its low six bits give the scene.
             If (CMD And &H80) Then
                 ' Adding an Integer to the string "1" is numeric addition here, so scenes count

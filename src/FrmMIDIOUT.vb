@@ -337,7 +337,7 @@ Public Class FrmMIDIOUT
                 End If
             Next
             If hasCMD = True Then
-                Dim tCH As Integer = ToInteger(cmbMIDICH(r).Text, 0, 1, 16, True)
+                Dim tCH As Integer = ToInteger(cmbMIDICH(r).Text, 1, 16, 1, True)
                 cmbMIDICH(r).Text = "Channel:" & tCH
                 ' The channel is entered 1 to 16 and stored 0 to 15.
                 tCH -= 1
@@ -349,7 +349,7 @@ Public Class FrmMIDIOUT
                         cmbMIDIval1(r).Text = MIDItoNOTE(tVALUE1)
                         Dim tVALUE2 As Integer
                         ' An empty velocity gives 127 for NoteOn. NoteOff uses 0 instead.
-                        If cmbMIDIval2(r).Text = "" Then tVALUE2 = 127 Else tVALUE2 = ToInteger(cmbMIDIval2(r).Text, 0, 0, 127, True)
+                        If cmbMIDIval2(r).Text = "" Then tVALUE2 = 127 Else tVALUE2 = ToInteger(cmbMIDIval2(r).Text, 0, 127, 0, True)
                         cmbMIDIval2(r).Text = "Velocity: " & tVALUE2
                         ' ReDim uses the upper bound, so Length+2 adds three elements. For
                         ' example, length 0 becomes length 3.
@@ -366,7 +366,7 @@ Public Class FrmMIDIOUT
                         If tVALUE1 > 127 Then tVALUE1 = 127
                         cmbMIDIval1(r).Text = MIDItoNOTE(tVALUE1)
                         Dim tVALUE2 As Integer
-                        If cmbMIDIval2(r).Text = "" Then tVALUE2 = 0 Else tVALUE2 = ToInteger(cmbMIDIval2(r).Text, 0, 0, 127, True)
+                        If cmbMIDIval2(r).Text = "" Then tVALUE2 = 0 Else tVALUE2 = ToInteger(cmbMIDIval2(r).Text, 0, 127, 0, True)
                         ReDim Preserve MIDI_DATA(MIDI_DATA.Length + 2)
                         MIDI_DATA(MIDI_DATA.Length - 3) = (tCMD << 4) + tCH
                         MIDI_DATA(MIDI_DATA.Length - 2) = tVALUE1
@@ -374,7 +374,7 @@ Public Class FrmMIDIOUT
 
 
                     Case _MIDI_COMMAND.ProgramChange
-                        Dim tVALUE1 As Integer = ToInteger(cmbMIDIval1(r).Text, 0, 1, 128, True)
+                        Dim tVALUE1 As Integer = ToInteger(cmbMIDIval1(r).Text, 1, 128, 1, True)
                         tVALUE1 -= 1
                         ReDim Preserve MIDI_DATA(MIDI_DATA.Length + 1)
                         MIDI_DATA(MIDI_DATA.Length - 2) = (tCMD << 4) + tCH
@@ -387,13 +387,13 @@ Public Class FrmMIDIOUT
                         ReDim Preserve MIDI_DATA(MIDI_DATA.Length)
                         MIDI_DATA(MIDI_DATA.Length - 1) = (tCMD << 4) + tCH
                         If cmbMIDIval1(r).Text.Trim <> "" Then
-                            Dim tVALUE1 As Integer = ToInteger(cmbMIDIval1(r).Text, 0, 0, 127, True)
+                            Dim tVALUE1 As Integer = ToInteger(cmbMIDIval1(r).Text, 0, 127, 0, True)
                             cmbMIDIval1(r).Text = "Data:" & tVALUE1
                             ReDim Preserve MIDI_DATA(MIDI_DATA.Length)
                             MIDI_DATA(MIDI_DATA.Length - 1) = tVALUE1
                         End If
                         If cmbMIDIval2(r).Text.Trim <> "" Then
-                            Dim tVALUE2 As Integer = ToInteger(cmbMIDIval2(r).Text, 0, 0, 127, True)
+                            Dim tVALUE2 As Integer = ToInteger(cmbMIDIval2(r).Text, 0, 127, 0, True)
                             cmbMIDIval2(r).Text = "Data:" & tVALUE2
                             ReDim Preserve MIDI_DATA(MIDI_DATA.Length)
                             MIDI_DATA(MIDI_DATA.Length - 1) = tVALUE2

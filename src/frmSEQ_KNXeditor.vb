@@ -17,7 +17,7 @@ Public Class frmSEQ_KNXeditor
     '-------------------------------------------------------
     Public Sub SHOWknxDATA()
         txtDATAbyte.Text = ""
-        If SEQ_DATA(0) <> SEQtype.KNX_COMMAND Then lstCOMMAND.SetSelected(0, True) : Exit Sub
+        If SEQ_DATA.Length = 0 OrElse SEQ_DATA(0) <> SEQtype.KNX_COMMAND Then lstCOMMAND.SetSelected(0, True) : Exit Sub
         ' Bytes 1 and 2 form the datapoint high byte first, e.g. 0 and &H5B give 91.
         DATAPOINT = CUShort(SEQ_DATA(1) << 8) + CUShort(SEQ_DATA(2))
         DATABYTE = SEQ_DATA(5)
@@ -69,6 +69,7 @@ Public Class frmSEQ_KNXeditor
             End If
         End If
         Copy_Array(SEQ_DATA, DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).Data)
+        DMXFACEconsole.DMXface.SEQUENCE(SEQ_IDX).SequenceType = SEQtype.KNX_COMMAND
         RaiseEvent Edit_DONE(SEQ_IDX, True) 'Änderungen vorgenommen
     End Sub
 	'~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~
