@@ -1,8 +1,11 @@
 ''' <summary>The editors opened from the start form's menus (J18, J21, J23, J25), offline.</summary>
 Public Class EditorsTests
-    Private Shared Sub Shot(f As Form, name As String)
-        f.BringToFront() : Pump(300)
-        Diagnostics.Process.Start("import", "-window root /tmp/shots/" & name & ".png").WaitForExit()
+    Private Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    ''' <summary>Raises a control's protected event method (OnClick, OnLeave, ...) as the user's action does.</summary>
+    Private Shared Sub Raise(ctl As Control, name As String, Optional e As EventArgs = Nothing)
+        ctl.GetType().GetMethod(name, Flags, Nothing, {If(e Is Nothing, GetType(EventArgs), e.GetType())}, Nothing).Invoke(ctl, {If(e, EventArgs.Empty)})
+        Application.DoEvents()
     End Sub
 
     ''' <summary>Answers the next modal windows the program opens (MsgBox, file dialog), one action each, in turn.</summary>
@@ -29,58 +32,18 @@ Public Class EditorsTests
                End Sub
     End Function
 
-    Private Shared ReadOnly Ok As Action(Of Form) = Sub(m)
-                                                        Console.WriteLine("msg: " & String.Join(",", m.Controls.Cast(Of Control).Select(Function(c) c.GetType().Name & ":" & c.Text)))
-                                                        Dim b = m.Controls.OfType(Of Button)().FirstOrDefault(Function(x) x.Text = "OK")
-                                                        If b Is Nothing Then m.Close() Else b.PerformClick()
-                                                    End Sub
-
-    ''' <summary>Raises a control's protected event method (OnClick, OnLeave, ...) as the user's action does.</summary>
-    Private Shared Sub Raise(ctl As Control, name As String)
-        ctl.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(ctl, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
-    <Fact>
-    Public Sub J18_TriggerCreatedSavedReloadedCopiedAndFired()
-        OnUi(Sub()
-                 Dim main = StartMain(NewDataPath())
-                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
-                 Dim dmx = DMXFACEconsole.DMXface
-                 main.mnuINPORTTrigger.PerformClick()
-                 Dim f = main.TRIGGEReditor
-                 Pump(200)
-                 f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
-                 f.txtTRGname.Text = "Door" : Raise(f.txtTRGname, "OnLeave")
-                 f.txtCALL1.Text = "S3" : Raise(f.txtCALL1, "OnLeave")
-                 f.cmbINPORTS.Text = "IN.DIG2" : Raise(f.cmbINPORTS, "OnLeave")
-                 Console.WriteLine("cmb " & f.cmbINPORTS.Text & " txtcall " & f.txtCALL1.Text)
-                 f.cmdSAVE.PerformClick()
-                 Dim t = dmx.TRIGGER(1)
-                 Console.WriteLine(t.TEXT & " " & t.CALL_OBJECTS(0) & " " & t.INPORTnumber & " " & t.INPORTvalue & " " & t.INPORTtime)
-                 Shot(f, "trigger")
-                 f.cmdRELOAD.PerformClick()
-                 Console.WriteLine(f.txtTRGname.Text & " " & f.txtCALL1.Text & " " & f.cmbINPORTS.Text)
-                 f.cmdCOPY.PerformClick()
-                 f.lstTRIGGER.SelectedIndex = 4 : Raise(f.lstTRIGGER, "OnClick")
-                 f.cmdPASTE.PerformClick()
-                 f.cmdSAVEall.PerformClick()
-                 Dim t4 = dmx.TRIGGER(4)
-                 Console.WriteLine(t4.TEXT & " " & t4.CALL_OBJECTS(0) & " " & t4.INPORTnumber & " " & t4.INPORTvalue & " " & t4.INPORTtime)
-                 Dim in2 = main.Controls.OfType(Of Button)().First(Function(b) b.Name = "1" AndAlso b.Top = main.dcmdIN1.Top)
-                 Dim e As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
-                 in2.GetType().GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(in2, {e})
-                 Pump(300)
-                 in2.GetType().GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(in2, {e})
-                 Console.WriteLine(WaitFor(Function() dmx.STATUS.LAST_SCENE_TRIG = 2, 3000) & " " & dmx.STATUS.LAST_SCENE_TRIG)
-                 main.TRIGGEReditor = Nothing
-                 CloseMain(main)
-             End Sub)
-    End Sub
+    Private Shared ReadOnly Ok As Action(Of Form) = Sub(m) m.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
 
     ''' <summary>A control of a sequence row: the rows' copies are named by their index.</summary>
-    Private Shared Function SeqRow(Of T As Control)(f As FrmSEQUENZ, row As Integer, Optional text As String = Nothing) As T
+    Private Shared Function SeqRow(Of T As Control)(f As Form, row As Integer, Optional text As String = Nothing) As T
         Return f.Controls.Find(row.ToString, True).OfType(Of T)().First(Function(c) text Is Nothing OrElse c.Text = text)
+    End Function
+
+    ''' <summary>Opens the step editor of a sequence row for the given type, as picking the type and pressing Edit does.</summary>
+    Private Shared Function EditStep(Of T As Form)(f As FrmSEQUENZ, row As Integer, type As String) As T
+        SeqRow(Of ComboBox)(f, row).Text = type
+        SeqRow(Of Button)(f, row, "Edit").PerformClick()
+        Return Application.OpenForms.OfType(Of T)().First()
     End Function
 
     ''' <summary>Names a freshly saved sequence in the name box the sequence editor opens.</summary>
@@ -90,108 +53,141 @@ Public Class EditorsTests
         box.cmdOK.PerformClick()
     End Sub
 
+    Private Shared Function OpenSequences(main As FrmDMXFACE) As FrmSEQUENZ
+        main.mnuIRSequence.PerformClick()
+        Pump(100)
+        Return Application.OpenForms.OfType(Of FrmSEQUENZ)().First()
+    End Function
+
     <Fact>
-    Public Sub J21_Explore()
+    Public Sub J18_TriggerCreatedSavedReloadedCopiedAndFiredByItsInport()
         OnUi(Sub()
                  Dim main = StartMain(NewDataPath())
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
                  Dim dmx = DMXFACEconsole.DMXface
-                 main.mnuIRSequence.PerformClick()
-                 Dim f = Application.OpenForms.OfType(Of FrmSEQUENZ)().First()
-                 Pump(300)
-                 SeqRow(Of ComboBox)(f, 0).Text = "SERIALPORT 1"
-                 SeqRow(Of Button)(f, 0, "Edit").PerformClick()
-                 Dim ser = Application.OpenForms.OfType(Of FrmEDITserial)().First()
-                 Dim line0 = ser.pnl.Controls.Find("0", False).OfType(Of TextBox)().Where(Function(t) Not t.ReadOnly).ToList()
-                 Console.WriteLine("serial line boxes " & line0.Count)
-                 line0(0).Text = "A"
-                 ser.GetType().GetMethod("COMPILE_LINE", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ser, {0})
-                 Console.WriteLine("line0: " & String.Join("|", line0.Select(Function(t) t.Text)))
-                 Shot(ser, "seqserial")
-                 ser.cmdOK.PerformClick()
-                 NameIt("Hello")
-                 Console.WriteLine("seq0 " & dmx.SEQUENCE(0).SequenceType.ToString & " " & String.Join(",", dmx.SEQUENCE(0).Data) & " " & dmx.SEQUENCE(0).TEXT & " txt=" & SeqRow(Of TextBox)(f, 0).Text)
-                 SeqRow(Of ComboBox)(f, 1).Text = "BUS COMMAND"
-                 SeqRow(Of Button)(f, 1, "Edit").PerformClick()
-                 Dim bus = Application.OpenForms.OfType(Of frmEDITbusCMD)().First()
-                 bus.cmbADR.Text = "Bus Adr: 3" : bus.cmbPAR1.Text = "S5"
-                 bus.cmdOK.PerformClick()
-                 NameIt("Bus")
-                 Console.WriteLine("seq1 " & dmx.SEQUENCE(1).SequenceType.ToString & " " & String.Join(",", dmx.SEQUENCE(1).Data) & " txt=" & SeqRow(Of TextBox)(f, 1).Text)
-                 SeqRow(Of ComboBox)(f, 2).Text = "MIDI SEND"
-                 SeqRow(Of Button)(f, 2, "Edit").PerformClick()
-                 Dim midi = Application.OpenForms.OfType(Of FrmMIDIOUT)().First()
-                 Dim mrow = midi.Controls.Find("0", False).OfType(Of ComboBox)().ToList()
-                 Console.WriteLine("midi row boxes " & mrow.Count)
-                 mrow(0).SelectedIndex = 1
-                 Console.WriteLine("midi row: " & String.Join("|", mrow.Select(Function(t) t.Text)))
-                 mrow(1).Text = "Channel 2" : mrow(2).Text = "C4" : mrow(3).Text = "100"
-                 Shot(midi, "seqmidi")
-                 midi.cmdOK.PerformClick()
-                 NameIt("Midi")
-                 Console.WriteLine("seq2 " & dmx.SEQUENCE(2).SequenceType.ToString & " " & String.Join(",", dmx.SEQUENCE(2).Data) & " txt=" & SeqRow(Of TextBox)(f, 2).Text)
-                 SeqRow(Of ComboBox)(f, 3).Text = "KNX COMMAND"
-                 SeqRow(Of Button)(f, 3, "Edit").PerformClick()
-                 Dim knx = Application.OpenForms.OfType(Of frmSEQ_KNXeditor)().First()
-                 knx.lstCOMMAND.SelectedIndex = 1 : knx.txtDATAbyte.Text = "6"
-                 Shot(knx, "seqknx")
-                 Try
-                     knx.cmdOK.PerformClick()
-                 Catch ex As Exception
-                     Console.WriteLine("KNX OK failed " & ex.ToString())
-                 End Try
-                 Application.OpenForms.OfType(Of frmTEXTinput)().ToList().ForEach(Sub(x) NameIt("Knx"))
-                 Console.WriteLine("seq3 " & dmx.SEQUENCE(3).SequenceType.ToString & " " & String.Join(",", dmx.SEQUENCE(3).Data) & " txt=" & SeqRow(Of TextBox)(f, 3).Text)
-                 f.Close() : Pump(200)
-                 main.mnuIRSequence.PerformClick()
-                 f = Application.OpenForms.OfType(Of FrmSEQUENZ)().First()
-                 Pump(200)
-                 For i = 0 To 3
-                     Console.WriteLine("reload " & i & " " & SeqRow(Of Label)(f, i).Text & " | " & SeqRow(Of ComboBox)(f, i).Text & " | " & SeqRow(Of TextBox)(f, i).Text)
-                 Next
-                 Shot(f, "seq")
+                 main.mnuINPORTTrigger.PerformClick()
+                 Dim f = main.TRIGGEReditor
+                 f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
+                 f.txtTRGname.Text = "Door" : Raise(f.txtTRGname, "OnLeave")
+                 f.txtCALL1.Text = "S3" : Raise(f.txtCALL1, "OnLeave")
+                 f.cmbINPORTS.Text = "IN.DIG2" : Raise(f.cmbINPORTS, "OnLeave")
+                 f.cmdSAVE.PerformClick()
+                 Assert.Equal("Door", dmx.TRIGGER(1).TEXT)
+                 Assert.Equal(2, dmx.TRIGGER(1).INPORTnumber)
+                 f.cmdRELOAD.PerformClick()
+                 Assert.Equal("S3", f.txtCALL1.Text)
+                 f.cmdCOPY.PerformClick()
+                 f.lstTRIGGER.SelectedIndex = 4 : Raise(f.lstTRIGGER, "OnClick")
+                 f.cmdPASTE.PerformClick()
+                 f.cmdSAVEall.PerformClick()
+                 Assert.Equal(dmx.TRIGGER(1).CALL_OBJECTS(0), dmx.TRIGGER(4).CALL_OBJECTS(0))
+                 Assert.Equal(2, dmx.TRIGGER(4).INPORTnumber)
+
+                 ' Holding the inport 2 button calls the trigger's scene 3 in the offline controller.
+                 Dim in2 = main.Controls.OfType(Of Button)().First(Function(b) b.Name = "1" AndAlso b.Top = main.dcmdIN1.Top)
+                 Dim e As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+                 Raise(in2, "OnMouseDown", e)
+                 Assert.True(WaitFor(Function() dmx.STATUS.LAST_SCENE_TRIG = 3, 3000))
+                 Raise(in2, "OnMouseUp", e)
+                 main.TRIGGEReditor = Nothing
                  CloseMain(main)
              End Sub)
     End Sub
 
     <Fact>
-    Public Sub J23_TableEditedSavedToFileAndLoaded()
+    Public Sub J21_SerialAndBusStepsEditedSavedAndReloaded()
         OnUi(Sub()
                  Dim main = StartMain(NewDataPath())
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 Dim f = OpenSequences(main)
+                 Dim ser = EditStep(Of FrmEDITserial)(f, 0, "SERIALPORT 1")
+                 ser.pnl.Controls.Find("0", False).OfType(Of TextBox)().First(Function(t) Not t.ReadOnly AndAlso t.Text = "").Text = "A"
+                 ser.GetType().GetMethod("COMPILE_LINE", Flags).Invoke(ser, {0})
+                 ser.cmdOK.PerformClick()
+                 NameIt("Hello")
+                 Assert.Equal({SEQcommands.ADD_ASCII, 65US}, dmx.SEQUENCE(0).Data)
+                 Dim bus = EditStep(Of frmEDITbusCMD)(f, 1, "BUS COMMAND")
+                 bus.cmbADR.Text = "Bus Adr: 3" : bus.cmbPAR1.Text = "S5"
+                 bus.cmdOK.PerformClick()
+                 NameIt("Bus")
+
+                 f.Close() : Pump(100)
+                 f = OpenSequences(main)
+                 Assert.Equal("SEQ:1 (Hello)", SeqRow(Of Label)(f, 0).Text)
+                 Assert.Equal("SERIALPORT 1", SeqRow(Of ComboBox)(f, 0).Text)
+                 Assert.Equal("Send call S5 to Busadr: 3", SeqRow(Of TextBox)(f, 1).Text)
+                 ' Offline, Test plays nothing (the form's title says so); it must not fail.
+                 SeqRow(Of Button)(f, 0, "Test").PerformClick()
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J21_MidiStepKeepsChannelAndVelocity_KnxStepOnANewRowIsStoredAndShown()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 Dim f = OpenSequences(main)
+                 Dim midi = EditStep(Of FrmMIDIOUT)(f, 2, "MIDI SEND")
+                 Dim row = midi.Controls.Find("0", False).OfType(Of ComboBox)().ToList()
+                 row(0).SelectedIndex = 1
+                 row(1).Text = "Channel 2" : row(2).Text = "C4" : row(3).Text = "100"
+                 midi.cmdOK.PerformClick()
+                 NameIt("Midi")
+                 Assert.Equal(&H91US, dmx.SEQUENCE(2).Data(0))
+                 Assert.Equal(100US, dmx.SEQUENCE(2).Data(2))
+
+                 Dim knx = EditStep(Of frmSEQ_KNXeditor)(f, 3, "KNX COMMAND")
+                 knx.lstCOMMAND.SelectedIndex = 1 : knx.txtDATAbyte.Text = "6"
+                 knx.cmdOK.PerformClick()
+                 NameIt("Knx")
+                 Assert.Equal(SEQtype.KNX_COMMAND, dmx.SEQUENCE(3).SequenceType)
+                 Assert.Equal("Datapoint:91,call scene:6", SeqRow(Of TextBox)(f, 3).Text)
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J23_TableSavedToDeviceToFileLoadedAndCopiedToAnother()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
                  main.mnuTABLES.PerformClick()
                  Dim f = Application.OpenForms.OfType(Of FrmDATAtranslation)().First()
-                 Pump(200)
                  f.rbTABLE1.PerformClick()
                  f.txtNAME.Text = "Temp"
                  f.dtxtVALUE0.Text = "200" : f.dtxtOUT0.Text = "40"
                  f.dtxtVALUE1.Text = "10" : f.dtxtOUT1.Text = "-5"
                  f.cmdSAVE.PerformClick()
-                 Dim t = DMXFACEconsole.DMXface.DATA_TABLE(1)
-                 Console.WriteLine(t.TEXT & " " & t.FUNKTION & " " & t.TABELLE(0).WERT & " " & t.TABELLE(4).WERT & " " & f.rbTABLE1.Text)
-                 Shot(f, "tables")
-                 Dim file = IO.Path.Combine(DMXFACEconsole.DATAPATH, "t.txt")
+                 Assert.Equal("Temp", dmx.DATA_TABLE(1).TEXT)
+                 Assert.Equal(200, dmx.DATA_TABLE(1).TABELLE(4).WERT)
+                 Assert.Equal("Table2 (Temp)", f.rbTABLE1.Text)
+
+                 Dim file = IO.Path.Combine(DMXFACEconsole.DATAPATH, "table.txt")
                  OnModal(FileName(file), Ok)
                  f.cmdSAVEtable.PerformClick()
-                 Console.WriteLine(IO.File.ReadAllText(file))
                  f.cmdCLEARsettings.PerformClick()
                  OnModal(FileName(file))
                  f.cmdLOADtable.PerformClick()
-                 Console.WriteLine(f.txtNAME.Text & " " & f.dtxtVALUE4.Text & " " & f.dtxtOUT3.Text)
+                 Assert.Equal("Temp", f.txtNAME.Text)
+                 Assert.Equal("-5", f.dtxtOUT3.Text)
+
                  f.cmdCOPY.PerformClick()
-                 Console.WriteLine("clip " & Clipboard.GetText())
                  OnModal(Ok)
                  f.rbTABLE2.PerformClick()
                  f.cmdPASTE.PerformClick()
                  f.cmdSAVE.PerformClick()
-                 Dim t2 = DMXFACEconsole.DMXface.DATA_TABLE(2)
-                 Console.WriteLine(t2.TEXT & " " & t2.FUNKTION & " " & t2.TABELLE(3).WERT & " " & t2.TABELLE(4).WERT & " " & TEXTofDATA(t2.TABELLE(3).TEXT) & " " & f.rbTABLE2.Text)
+                 Assert.Equal("Temp", dmx.DATA_TABLE(2).TEXT)
+                 Assert.Equal(10, dmx.DATA_TABLE(2).TABELLE(3).WERT)
                  CloseMain(main)
              End Sub)
     End Sub
 
     <Fact>
-    Public Sub J25_MyControlElementsAddedMovedSavedAndReloaded()
+    Public Sub J25_MyControlElementsAddedMovedRemovedSavedAndReloaded()
         OnUi(Sub()
                  Dim main = StartMain(NewDataPath())
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
@@ -199,27 +195,25 @@ Public Class EditorsTests
                  DMXFACEconsole.DMXface.PROGRAM(0).TEXT = "Run"
                  main.MyCONTROLConfigurationToolStripMenuItem.PerformClick()
                  Dim f = Application.OpenForms.OfType(Of FrmDATAdisplay)().First()
-                 Pump(200)
+                 Dim cells = Function(r As Integer) String.Join("|", f.DG.Rows(r).Cells.Cast(Of DataGridViewCell).Skip(1).Select(Function(c) CStr(c.Value)))
                  f.rbSCENES.Checked = True
-                 Console.WriteLine("channels " & f.lstCHANNELS.Items.Count & " actions " & f.lstACTION.Items.Count)
-                 f.lstCHANNELS.SelectedIndex = 0
-                 f.lstACTION.SelectedIndex = 0
+                 f.lstCHANNELS.SelectedIndex = 0 : f.lstACTION.SelectedIndex = 0
                  f.cmdADD.PerformClick()
                  f.rbPROGRAMS.Checked = True
-                 f.lstCHANNELS.SelectedIndex = 0
-                 f.lstACTION.SelectedIndex = 0
+                 f.lstCHANNELS.SelectedIndex = 0 : f.lstACTION.SelectedIndex = 0
                  f.cmdADD.PerformClick()
-                 For r = 0 To 2
-                     Console.WriteLine(r & ": " & String.Join("|", f.DG.Rows(r).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value))))
-                 Next
+                 f.DG.CurrentCell = f.DG.Item(1, 0)
+                 f.cmdINSERT.PerformClick()
+                 Assert.Equal("S3|Red|1", cells(1))
+                 f.cmdREMOVE.PerformClick()
                  f.DG.CurrentCell = f.DG.Item(1, 1)
                  f.cmdMOVEUP.PerformClick()
                  f.cmdSAVE.PerformClick()
+                 f.DG.Rows(0).Cells(1).Value = ""
                  f.cmdRELOAD.PerformClick()
-                 For r = 0 To 2
-                     Console.WriteLine(r & ": " & String.Join("|", f.DG.Rows(r).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value))))
-                 Next
-                 Shot(f, "datadisplay")
+                 Assert.Equal("P1|Run|1", cells(0))
+                 Assert.Equal("S3|Red|1", cells(1))
+                 Assert.Equal("||", cells(2))
                  CloseMain(main)
              End Sub)
     End Sub
