@@ -36,7 +36,10 @@ Public Module Program
         t.IsBackground = True
         t.Start()
         ' A modal message box would block the thread for good: such a test fails after two minutes.
-        If Not t.Join(120000) Then Throw New TimeoutException("the UI thread is blocked (a message box?)")
+        If Not t.Join(120000) Then
+            Throw New TimeoutException("the UI thread is blocked (a message box?); open: " &
+                                       String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'")))
+        End If
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
