@@ -29,6 +29,9 @@ Public Class frmOUTPORT
 
 
     Private BITstart As Integer = 0
+    ' Mono's RadioButton flips Checked itself before Click even with AutoCheck off; the click
+    ' handlers undo that first, so they see the state from before the click.
+    Private Shared ReadOnly CLICK_FLIPS As Boolean = Not IsNothing(Type.GetType("Mono.Runtime"))
     Private BITend As Integer = 7
 
     Private Sub FrmOUTPORT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -194,6 +197,7 @@ Public Class frmOUTPORT
     Private Sub RBON_CLICK(sender As Object, e As EventArgs)
         Dim IDX As Integer = GET_IDX_FROM_NAME(sender.name)
         Dim BITnr As Integer = GET_BITNR_FROM_NAME(sender.name)
+        If CLICK_FLIPS Then rbON(IDX).Checked = Not rbON(IDX).Checked
         ' Clicking an already checked button clears it, so the port becomes ignored.
         If rbON(IDX).Checked Then
             rbON(IDX).Checked = False
@@ -206,6 +210,7 @@ Public Class frmOUTPORT
     Private Sub RBOFF_CLICK(sender As Object, e As EventArgs)
         Dim IDX As Integer = GET_IDX_FROM_NAME(sender.name)
         Dim BITnr As Integer = GET_BITNR_FROM_NAME(sender.name)
+        If CLICK_FLIPS Then rbOFF(IDX).Checked = Not rbOFF(IDX).Checked
         If rbOFF(IDX).Checked Then
             rbOFF(IDX).Checked = False
             Exit Sub
