@@ -119,6 +119,7 @@ Public Class DMXfaceOFFLINE
                                     ' A DMX based hold time is read from the channel now, and
                                     ' again at each reload.
                                     TIMER(I).TIMER_TIME = GET_TIMER_TIME(TIMER(I).TIMER_BUFF_TIME)
+                                    TIMER(I).TIMER_CALL_OBJECTS(0) = .SCENE(SCENE_INDIX).TIMER_CALL_OBJECTS(0) 'first call, every timer has it
                                     TIMER(I).TIMER_PTR = 0
                                     TIMER(I).TIMER_RUNS = 1 'run one time normal
                                     TIMER(I).TIMER_BUFF_CTRL = 0

@@ -63,7 +63,8 @@ Public Class FrmCHARbuffer
 
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         lbRELOAD.Visible = True
-        If DMXFACEconsole.DMXface.MyCOMM.CONN_STATUS = G_STATUS.OPEN Then
+        ' Offline there is no channel; the simulated buffers are shown as they are.
+        If DMXFACEconsole.DMXface.OfflineMode OrElse DMXFACEconsole.DMXface.MyCOMM.CONN_STATUS = G_STATUS.OPEN Then
             Dim g_style As TEXTofDATAFormat
             For I As Integer = 0 To DMXFACEconsole.DMXface.CHARbuffer.Count - 1
                 ' A row that fails to load keeps its previous length and text.

@@ -5,8 +5,43 @@ Imports System.Reflection
 ''' <summary>The start form's other console jobs (J8-J12, J14, J17, J34), offline.</summary>
 Public Class ConsoleJobsTests
     Private Shared Function Field(Of T)(owner As Object, name As String) As T
-        Return CType(owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(owner), T)
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim ty As Type = owner.GetType()
+        While ty.GetField(name, flags) Is Nothing
+            ty = ty.BaseType
+        End While
+        Return CType(ty.GetField(name, flags).GetValue(owner), T)
     End Function
+
+    Private Shared Sub Invoke(owner As Object, name As String, ParamArray args As Object())
+        owner.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(owner, args)
+    End Sub
+
+    ''' <summary>Runs body while a timer answers the modal dialog it opens (under Mono MsgBox and InputBox are
+    ''' forms): answer gets that form (default: OK). Returns the text the dialog showed.</summary>
+    Private Shared Function Modal(body As Action, Optional answer As Action(Of Form) = Nothing) As String
+        Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+        Dim text As String = Nothing
+        Dim t As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal AndAlso Not before.Contains(x))
+                               If f Is Nothing Then Return
+                               t.Stop()
+                               Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                               text = If(msg IsNot Nothing, CStr(msg.GetValue(f)), String.Join("|", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                               If answer IsNot Nothing Then answer(f) Else f.DialogResult = DialogResult.OK
+                           End Sub
+        t.Start()
+        body()
+        t.Stop()
+        Return text
+    End Function
+
+    ''' <summary>Holds the Ctrl key down as Mono's X11 keyboard state reports it.</summary>
+    Private Shared Sub HoldCtrl(down As Boolean)
+        Dim kb = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Field(Of Byte())(kb, "key_state_table")(17) = If(down, CByte(&H80), CByte(0))
+    End Sub
 
     <Fact>
     Public Sub J8_AllOffWithOnlyPortsClearsOutportsAndKeepsDmx()
@@ -82,6 +117,166 @@ Public Class ConsoleJobsTests
                  main.cmdLOOPerror.PerformClick()
                  Assert.False(dmx.STATUS.ERRinnerLOOP)
                  Assert.True(WaitFor(Function() Not main.cmdLOOPerror.Visible, 3000))
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J11_MonitorsShowInportsTimersAndCharBuffers()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 main.cmdBUSINPORTanzeige.PerformClick()
+                 Dim logic = Application.OpenForms.OfType(Of frmINPORTanzeige)().Single()
+                 Pump(400)
+                 Dim inp = Field(Of Button())(main, "cmdIN")(2)
+                 Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+                 GetType(Control).GetMethod("OnMouseDown", flags).Invoke(inp, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                 Assert.True(WaitFor(Function() logic.TextBox1.Text.Contains(" is ON"), 5000))
+                 GetType(Control).GetMethod("OnMouseUp", flags).Invoke(inp, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                 Assert.True(WaitFor(Function() logic.TextBox1.Text.Contains(" is OFF"), 5000), logic.TextBox1.Text)
+
+                 main.cmdSHOWANALOG.PerformClick()
+                 Dim an = Application.OpenForms.OfType(Of FrmANALOGinport)().Single()
+                 Assert.Equal(dmx.INPORT.Length, Field(Of TextBox())(an, "txtSTATE").Length)
+
+                 main.cmdSHOWcharbuffers.PerformClick()
+                 Dim cb = Application.OpenForms.OfType(Of FrmCHARbuffer)().Single()
+                 Pump(300)
+                 Field(Of TextBox())(cb, "txtBUFFER")(1).Text = "HELLO"
+                 Field(Of Button())(cb, "cmdSET")(1).PerformClick()
+                 Assert.StartsWith("HELLO", dmx.CHARbuffer(1).DATA)
+
+                 main.cmdSHOWtimers.PerformClick()
+                 Dim tm = Application.OpenForms.OfType(Of FrmTIMERSETTING)().Single()
+                 Assert.True(WaitFor(Function() Field(Of Label())(tm, "lbTIME")(0).Text = "--", 3000))
+
+                 Assert.Contains("Offline mode", Modal(Sub() main.mnuShowPropertys.PerformClick()))
+                 Assert.Contains("Hardware Status", Modal(Sub() main.mnuReadStatusRegister.PerformClick()))
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J12_RawSendToolTakesBytesAndOffersThemAgain()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 HoldCtrl(True)
+                 Try
+                     Dim prompt = Modal(Sub() Invoke(main, "Label1_Click", main.Label1, EventArgs.Empty),
+                                        Sub(f)
+                                            f.Controls.OfType(Of TextBox)().Single().Text = "65,0x42,'c'"
+                                            f.DialogResult = DialogResult.OK
+                                        End Sub)
+                     Assert.Contains("Bytes to send", prompt)
+                     Dim again = Modal(Sub() Invoke(main, "Label1_Click", main.Label1, EventArgs.Empty),
+                                       Sub(f) f.DialogResult = DialogResult.Cancel)
+                     Assert.Contains("65,0X42,'C'", again)
+                 Finally
+                     HoldCtrl(False)
+                 End Try
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J14_SceneTimerCallsTheListedSceneAndLinksASequence()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 main.txtFADEtime.Text = "0"
+                 Fader(main, 0).Value = 77
+                 main.cmdSAVEchanges.PerformClick()
+                 Press(Find(Of SCENEbutton)(main, "CHB0"))
+                 main.cmdALLOFF.PerformClick()
+
+                 Field(Of Button())(main, "cmdTMRi")(0).PerformClick()
+                 Invoke(main, "LstTIMERcalls_Click", main.lstTIMERcalls, EventArgs.Empty)
+                 Invoke(main, "LstTIMERcalls_DoubleClick", main.lstTIMERcalls, EventArgs.Empty)
+                 Dim list = Application.OpenForms.OfType(Of FrmSCENElist)().Single()
+                 list.DG.Rows(0).Cells(1).Value = "S1"
+                 list.cmdOK.PerformClick()
+                 Assert.Equal(1, main.lstTIMERcalls.Items.Count)
+                 main.txtTIMERtime.Text = "1"
+                 main.cmbSEQUENCE.SelectedIndex = 1
+                 main.cmdSAVEchanges.PerformClick()
+                 Press(Find(Of SCENEbutton)(main, "CHB5"))
+                 Assert.Equal(1, CInt(dmx.SCENE(5).TIMERnumber))
+                 Assert.Equal(&H5001, CInt(dmx.SCENE(5).SEQUENCE_OBJECT))
+                 Assert.Equal(0, CInt(dmx.SCENE(5).TIMER_CALL_OBJECTS(0)))
+
+                 main.cmdALLOFF.PerformClick()
+                 Assert.True(WaitFor(Function() dmx.DMX_Channels(0).VALUE = 0, 5000))
+                 Press(Find(Of SCENEbutton)(main, "CHB5"))
+                 Assert.True(WaitFor(Function() dmx.DMX_Channels(0).VALUE = 77, 8000))
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J17_SetTextThenClickRenamesAScene()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 main.cmdTEXT.PerformClick()
+                 Press(Find(Of SCENEbutton)(main, "CHB2"))
+                 Dim box = Application.OpenForms.OfType(Of frmTEXTinput)().Single()
+                 box.txtINPUT.Text = "Stage wash"
+                 box.cmdOK.PerformClick()
+                 Assert.Equal("Stage wash", DMXFACEconsole.DMXface.SCENE(2).TEXT)
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J17_OverviewRenamesPastesNumberedNamesAndExportsCsv()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 main.mnuPortnamesAndText.PerformClick()
+                 Dim ov = Application.OpenForms.OfType(Of FrmOverviewAndText)().Single()
+                 ov.DG.Rows(0).Cells(1).Value = "Spot 1"
+                 ov.DG.ClearSelection()
+                 ov.DG.Rows(0).Cells(1).Selected = True
+                 HoldCtrl(True)
+                 Try
+                     Invoke(ov, "DG_KeyDown", ov.DG, New KeyEventArgs(Keys.C Or Keys.Control))
+                     ov.DG.ClearSelection()
+                     ov.DG.Rows(1).Cells(1).Selected = True
+                     ov.DG.Rows(2).Cells(1).Selected = True
+                     Invoke(ov, "DG_KeyDown", ov.DG, New KeyEventArgs(Keys.V Or Keys.Control))
+                 Finally
+                     HoldCtrl(False)
+                 End Try
+                 ov.cmdSAVE.PerformClick()
+                 Assert.Equal("Spot 1|Spot 2|Spot 3", dmx.SCENE(0).TEXT & "|" & dmx.SCENE(1).TEXT & "|" & dmx.SCENE(2).TEXT)
+
+                 Dim csv = Path.Combine(Path.GetTempPath(), "velvalin-" & Guid.NewGuid().ToString("N"))
+                 Dim shown = Modal(Sub() ov.cmdEXPORT.PerformClick(),
+                                   Sub(f)
+                                       Field(Of ComboBox)(ov.saveDLG, "fileNameComboBox").Text = csv
+                                       Field(Of Button)(ov.saveDLG, "openSaveButton").PerformClick()
+                                   End Sub)
+                 Assert.True(File.Exists(csv & ".csv"), shown)
+                 Dim lines = File.ReadAllLines(csv & ".csv")
+                 Assert.Equal(dmx.SCENE.Length + 1, lines.Length)
+                 Assert.StartsWith("2;Spot 2;", lines(2))
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J34_ResetWindowLocationsPutsWindowsBackAtTheCorner()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Global.VelvaLin.My.Settings.frmLOCATION_TIMERS = New Point(300, 200)
+                 Assert.Contains("Screen:", Modal(Sub() main.ResetWindowLocationsToolStripMenuItem.PerformClick()))
+                 Assert.Equal(New Point(0, 0), Global.VelvaLin.My.Settings.frmLOCATION_TIMERS)
                  CloseMain(main)
              End Sub)
     End Sub
