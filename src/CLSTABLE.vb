@@ -108,7 +108,7 @@ Public Class ClsTABLE 'uses 128 Bytes
         lowRESPONSE = DMXfaceLIB.MidReplace0(TBLdata, POS_LOW, 8, False)
         highRESPONSE = DMXfaceLIB.MidReplace0(TBLdata, POS_HIGH, 8, False)
         ' Takes the 32 object bytes, two per slot.
-        Dim CHANNELS() As Byte = System.Text.Encoding.Default.GetBytes(TBLdata.ToCharArray, POS_OBJECTS, 32)
+        Dim CHANNELS() As Byte = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(TBLdata.ToCharArray, POS_OBJECTS, 32)
         ChannelsToObject(CHANNELS)
 
         ' Mid counts from 1, so each 0-based position gets +1.

@@ -1,0 +1,82 @@
+Imports System.IO
+
+''' <summary>Device and data jobs (J15, J16, J28-J33), offline.</summary>
+Public Class DataJobsTests
+
+    ''' <summary>Objects of each kind the setup file holds, set apart from their defaults.</summary>
+    Private Shared Sub FillSetup(dmx As ClsDMXface)
+        With dmx.SCENE(3)
+            .CHANNELflag(0) = 1 : .CHANNELvalue(0) = 77 : .FADEtime = 20 : .TEXT = "Warm"
+        End With
+        dmx.PROGRAM(1).LINE(0).OPcode = OPCODES.CALL_o0 : dmx.PROGRAM(1).LINE(0).OPoption(0) = 4 : dmx.PROGRAM(1).TEXT = "Prog"
+        dmx.TRIGGER(2).INPORTnumber = 3 : dmx.TRIGGER(2).CALL_OBJECTS(0) = 4 : dmx.TRIGGER(2).TEXT = "Trig"
+        dmx.SEQUENCE(0).SequenceType = SEQtype.SERIAL_PORT1 : dmx.SEQUENCE(0).AddCommand(SEQcommands.ADD_ASCII, 65) : dmx.SEQUENCE(0).TEXT = "Seq"
+        dmx.DATA_TABLE(0).FUNKTION = 1 : dmx.DATA_TABLE(0).TEXT = "Tab" : dmx.DATA_TABLE(0).UNIT = "V"
+        dmx.DMX_Channels(5).TEXT = "Dimmer"
+        dmx.SETUP.DMXfaceName = "Stage" : dmx.SETUP.HasChanged = True
+    End Sub
+
+    Private Shared Function Body(file As String) As String()
+        Return IO.File.ReadAllLines(file).Where(Function(l) Not l.StartsWith("Created:")).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub J28_J29_SetupSavedComesBackEqualInAnEmptyController()
+        Dim dir = NewDataPath()
+        OnUi(Sub()
+                 Dim main = StartMain(dir)
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 FillSetup(DMXFACEconsole.DMXface)
+                 Answered(Sub() main.MnuSaveSetupfrom555.PerformClick(), Path.Combine(dir, "a"))
+                 CloseMain(main)
+
+                 main = StartMain(dir)
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 Assert.Equal("", dmx.SCENE(3).TEXT)
+                 Answered(Sub() main.mnuLoadSetup.PerformClick(), Path.Combine(dir, "a.dmxface"))
+                 Assert.Equal("Upload completed", main.txtINFO.Text)
+                 Assert.Equal(77, dmx.SCENE(3).CHANNELvalue(0))
+                 Assert.Equal("Dimmer", dmx.DMX_Channels(5).TEXT)
+                 Answered(Sub() main.MnuSaveSetupfrom555.PerformClick(), Path.Combine(dir, "b"))
+                 Assert.Equal(Body(Path.Combine(dir, "a.dmxface")), Body(Path.Combine(dir, "b.dmxface")))
+                 CloseMain(main)
+             End Sub)
+    End Sub
+End Class
+
+''' <summary>Answers the modal boxes the program opens while a step runs, as the user would.</summary>
+Public Module Boxes
+    ''' <summary>
+    ''' Runs act; a file dialog it opens gets fileName typed in and confirmed, each message box is answered
+    ''' with the next of answers (OK or Yes once they run out). Returns the texts of the message boxes.
+    ''' </summary>
+    Public Function Answered(act As Action, Optional fileName As String = Nothing, Optional answers As DialogResult() = Nothing) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim t As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler t.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
+                    Select Case f.GetType().Name
+                        Case "DialogForm"
+                            Dim dlg = f.GetType().GetField("owner", fl).GetValue(f)
+                            CType(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(dlg), ComboBox).Text = fileName
+                            CType(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(dlg), Button).PerformClick()
+                        Case "MessageBoxForm"
+                            texts.Add(CStr(f.GetType().GetField("msgbox_text", fl).GetValue(f)))
+                            Dim yesNo = CType(f.GetType().GetField("msgbox_buttons", fl).GetValue(f), MessageBoxButtons) >= MessageBoxButtons.YesNoCancel
+                            f.DialogResult = If(answers IsNot Nothing AndAlso answers.Length >= texts.Count, answers(texts.Count - 1),
+                                                If(yesNo, DialogResult.Yes, DialogResult.OK))
+                    End Select
+                Next
+            End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Dispose()
+        End Try
+        Return texts
+    End Function
+End Module
