@@ -20,17 +20,21 @@ Public Class DataJobsTests
         Return IO.File.ReadAllLines(file).Where(Function(l) Not l.StartsWith("Created:")).ToArray()
     End Function
 
-    <Fact>
-    Public Sub J28_J29_SetupSavedComesBackEqualInAnEmptyController()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub J28_J29_SetupSavedComesBackEqualInAnEmptyController(compatible As Boolean)
         Dim dir = NewDataPath()
         OnUi(Sub()
                  Dim main = StartMain(dir)
+                 Dim save = If(compatible, main.MnuSaveSetupbefore555, main.MnuSaveSetupfrom555)
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
                  FillSetup(DMXFACEconsole.DMXface)
-                 Answered(Sub() main.MnuSaveSetupfrom555.PerformClick(), Path.Combine(dir, "a"))
+                 Answered(Sub() save.PerformClick(), Path.Combine(dir, "a"))
                  CloseMain(main)
 
                  main = StartMain(dir)
+                 save = If(compatible, main.MnuSaveSetupbefore555, main.MnuSaveSetupfrom555)
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
                  Dim dmx = DMXFACEconsole.DMXface
                  Assert.Equal("", dmx.SCENE(3).TEXT)
@@ -38,8 +42,29 @@ Public Class DataJobsTests
                  Assert.Equal("Upload completed", main.txtINFO.Text)
                  Assert.Equal(77, dmx.SCENE(3).CHANNELvalue(0))
                  Assert.Equal("Dimmer", dmx.DMX_Channels(5).TEXT)
-                 Answered(Sub() main.MnuSaveSetupfrom555.PerformClick(), Path.Combine(dir, "b"))
+                 Answered(Sub() save.PerformClick(), Path.Combine(dir, "b"))
                  Assert.Equal(Body(Path.Combine(dir, "a.dmxface")), Body(Path.Combine(dir, "b.dmxface")))
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J29_ObjectsTheControllerCannotHoldAreReportedOnce()
+        Dim dir = NewDataPath()
+        OnUi(Sub()
+                 Dim main = StartMain(dir)
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXHpro)
+                 Answered(Sub() main.MnuSaveSetupfrom555.PerformClick(), Path.Combine(dir, "pro"))
+                 CloseMain(main)
+
+                 main = StartMain(dir)
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim boxes = Answered(Sub() main.mnuLoadSetup.PerformClick(), Path.Combine(dir, "pro.dmxface"))
+                 Dim report = boxes.Single(Function(b) b.Contains("needs more features"))
+                 For Each part In {"more than 64 triggers", "more than 28 programs", "more than 32 sequences"}
+                     Assert.Equal(1, report.Split({part}, StringSplitOptions.None).Length - 1)
+                 Next
+                 Assert.Equal("Upload completed", main.txtINFO.Text)
                  CloseMain(main)
              End Sub)
     End Sub
