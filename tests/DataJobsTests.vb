@@ -68,6 +68,27 @@ Public Class DataJobsTests
                  CloseMain(main)
              End Sub)
     End Sub
+
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub J30_ClearEntireMemory(restoreDefaults As Boolean)
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 FillSetup(dmx)
+                 Answered(Sub() main.mnuClearEntireMemory.PerformClick(), answers:={DialogResult.OK, If(restoreDefaults, DialogResult.OK, DialogResult.Cancel)})
+                 Assert.Equal(0, dmx.SCENE(3).CHANNELvalue(0))
+                 Assert.Equal("", dmx.SCENE(3).TEXT & dmx.PROGRAM(1).TEXT & dmx.TRIGGER(2).TEXT & dmx.SEQUENCE(0).TEXT & dmx.DATA_TABLE(0).TEXT & dmx.DMX_Channels(5).TEXT)
+                 Assert.Equal(OPCODES.EXIT_PROGRAM, dmx.PROGRAM(1).LINE(0).OPcode)
+                 Assert.Equal(0, dmx.TRIGGER(2).INPORTnumber)
+                 Assert.Empty(dmx.SEQUENCE(0).Data)
+                 Assert.Equal(0, CInt(dmx.DATA_TABLE(0).FUNKTION))
+                 Assert.Equal(If(restoreDefaults, "DMXfaceXH", "Stage"), dmx.SETUP.DMXfaceName)
+                 CloseMain(main)
+             End Sub)
+    End Sub
 End Class
 
 ''' <summary>Answers the modal boxes the program opens while a step runs, as the user would.</summary>
