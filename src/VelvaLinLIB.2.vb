@@ -252,6 +252,8 @@ Partial Module DMXfaceLIB
                     NR = ObjectNr.LCDPAGE
                     NR += Val("&H" + Mid(SetupString, 4, 4))
                 Case pfDMXOUT
+                    ' The file header line "DMXface:<model>" starts like a DMX line but names no object.
+                    If Mid(SetupString, 4, 4) = "face" Then Return ObjectNr.NOTHNG
                     NR = ObjectNr.DMXOUT
                     NR += Val("&H" + Mid(SetupString, 4, 4))
                 Case "INP"

@@ -8,6 +8,7 @@ Public Class DataJobsTests
         With dmx.SCENE(3)
             .CHANNELflag(0) = 1 : .CHANNELvalue(0) = 77 : .FADEtime = 20 : .TEXT = "Warm"
         End With
+        dmx.SAVE_SCENE(3)
         dmx.PROGRAM(1).LINE(0).OPcode = OPCODES.CALL_o0 : dmx.PROGRAM(1).LINE(0).OPoption(0) = 4 : dmx.PROGRAM(1).TEXT = "Prog"
         dmx.TRIGGER(2).INPORTnumber = 3 : dmx.TRIGGER(2).CALL_OBJECTS(0) = 4 : dmx.TRIGGER(2).TEXT = "Trig"
         dmx.SEQUENCE(0).SequenceType = SEQtype.SERIAL_PORT1 : dmx.SEQUENCE(0).AddCommand(SEQcommands.ADD_ASCII, 65) : dmx.SEQUENCE(0).TEXT = "Seq"
@@ -86,6 +87,63 @@ Public Class DataJobsTests
                  Assert.Empty(dmx.SEQUENCE(0).Data)
                  Assert.Equal(0, CInt(dmx.DATA_TABLE(0).FUNKTION))
                  Assert.Equal(If(restoreDefaults, "DMXfaceXH", "Stage"), dmx.SETUP.DMXfaceName)
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    Private Shared Sub Key(f As Form, k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
+    End Sub
+
+    <Fact>
+    Public Sub J16_CopyPasteAndDeleteAScene()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 FillSetup(dmx)
+                 Press(Find(Of SCENEbutton)(main, "CHB3"))
+                 Key(main, Keys.Control Or Keys.C)
+                 Press(Find(Of SCENEbutton)(main, "CHB5"))
+                 Dim boxes = Answered(Sub() Key(main, Keys.Control Or Keys.V), answers:={DialogResult.Yes})
+                 Assert.Single(boxes)
+                 Assert.Equal(77, dmx.SCENE(5).CHANNELvalue(0))
+                 Assert.Equal(20, dmx.SCENE(5).FADEtime)
+                 Assert.Equal("Warm", dmx.SCENE(5).TEXT)
+                 Answered(Sub() Key(main, Keys.Delete))
+                 Assert.Equal(0, dmx.SCENE(5).CHANNELvalue(0))
+                 Assert.Equal("", dmx.SCENE(5).TEXT)
+                 Assert.Equal(77, dmx.SCENE(3).CHANNELvalue(0))
+                 CloseMain(main)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J31_UndoListSavedLoadedAndRestored()
+        Dim dir = NewDataPath()
+        OnUi(Sub()
+                 Dim main = StartMain(dir)
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 FillSetup(dmx)
+                 Press(Find(Of SCENEbutton)(main, "CHB3"))
+                 Answered(Sub() Key(main, Keys.Delete))
+                 Assert.Equal(0, dmx.SCENE(3).CHANNELvalue(0))
+                 main.UndoToolStripMenuItem.PerformClick()
+                 Dim undo = main.FRM_UNDO
+                 Assert.Equal(1, undo.LstUndo.Items.Count)
+                 Answered(Sub() undo.CmdCreateSetup.PerformClick(), Path.Combine(dir, "s"))
+                 Assert.Contains("SZD0004:", File.ReadAllText(Path.Combine(dir, "s.dmxface")))
+                 Answered(Sub() undo.CmndSaveUndo.PerformClick(), Path.Combine(dir, "u"))
+                 Answered(Sub() undo.CmdUndoClear.PerformClick())
+                 Assert.Equal("No undo steps available", undo.LstUndo.Items(0))
+                 Answered(Sub() undo.CmdLoadUndo.PerformClick(), Path.Combine(dir, "u.dmxface"))
+                 Assert.Equal(1, undo.LstUndo.Items.Count)
+                 undo.LstUndo.SelectedIndex = 0
+                 GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(undo.LstUndo, {EventArgs.Empty})
+                 Assert.Equal(77, dmx.SCENE(3).CHANNELvalue(0))
+                 Assert.Equal("Warm", dmx.SCENE(3).TEXT)
+                 Assert.Equal("No undo steps available", undo.LstUndo.Items(0))
                  CloseMain(main)
              End Sub)
     End Sub
