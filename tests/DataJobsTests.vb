@@ -147,6 +147,33 @@ Public Class DataJobsTests
                  CloseMain(main)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub J15_LinkScenesIntoALoopAndCopyTheChain()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 main.cmdSZlink.PerformClick()
+                 For Each b In {"CHB1", "CHB2", "CHB3", "CHB2"}
+                     Press(Find(Of SCENEbutton)(main, b))
+                 Next
+                 main.cmdSZlink.PerformClick()
+                 Dim link = Application.OpenForms.OfType(Of FrmSCENElink)().Single()
+                 Assert.Equal(3, link.lstSCENES.Items.Count)
+                 link.cmbACTION.Text = "Timer 2" : link.cmbPROGTIME.Text = "1.5" : link.chkLOOP.Checked = True
+                 link.cmdAPPLY.PerformClick()
+                 Assert.Equal(2, dmx.SCENE(1).TIMERnumber)
+                 Assert.Equal(30, dmx.SCENE(1).TIMERholdtime)
+                 Assert.Equal({2US, 3US, 1US}, {1, 2, 3}.Select(Function(i) dmx.SCENE(i).TIMER_CALL_OBJECTS(0)).ToArray())
+
+                 link.txtNEWPOS.Text = "10" : link.chkKEEPDATA.Checked = False
+                 link.cmdCOPY.PerformClick()
+                 Assert.Equal({10US, 11US, 9US}, {9, 10, 11}.Select(Function(i) dmx.SCENE(i).TIMER_CALL_OBJECTS(0)).ToArray())
+                 Assert.Equal("Linked to Scene 3", dmx.SCENE(9).TEXT)
+                 CloseMain(main)
+             End Sub)
+    End Sub
 End Class
 
 ''' <summary>Answers the modal boxes the program opens while a step runs, as the user would.</summary>
