@@ -174,6 +174,30 @@ Public Class DataJobsTests
                  CloseMain(main)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub J32_CtrlDragMovesASceneAndRewritesItsCallers()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 FillSetup(dmx)
+                 dmx.TRIGGER(2).CALL_OBJECTS(0) = 3
+                 Dim src = Find(Of SCENEbutton)(main, "CHB3"), dst = Find(Of SCENEbutton)(main, "CHB7")
+                 ' Ctrl held on MouseDown marks the button the drag starts from.
+                 GetType(FrmDMXFACE).GetField("MoveObjectFromIDX", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, 3)
+                 GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(src,
+                     {New MouseEventArgs(MouseButtons.Left, 1, dst.Left - src.Left + 5, dst.Top - src.Top + 5, 0)})
+                 Dim move = Application.OpenForms.OfType(Of FrmObjectMove)().Single()
+                 move.CmdExecuteMove.PerformClick()
+                 Assert.Contains("OK", CStr(move.DG.Rows(0).Cells(2).Value))
+                 Assert.Equal(77, dmx.SCENE(7).CHANNELvalue(0))
+                 Assert.Equal("Warm", dmx.SCENE(7).TEXT)
+                 Assert.Equal(0, dmx.SCENE(3).CHANNELvalue(0))
+                 Assert.Equal(7US, dmx.TRIGGER(2).CALL_OBJECTS(0))
+                 CloseMain(main)
+             End Sub)
+    End Sub
 End Class
 
 ''' <summary>Answers the modal boxes the program opens while a step runs, as the user would.</summary>
