@@ -338,7 +338,7 @@ Public Class FrmNETWORKsetup
 
         ' Over a LAN link with the default protocol, the new IP drops this connection, so the user
         ' is warned before saving.
-        If DMXFACEconsole.DMXface.MyCOMM.DEVICEtype = DEVICE_TYPES.LAN_PORT AndAlso DMXFACEconsole.DMXface.MyCOMM.PROTOCOLL = COMM_CHANNEL._PROTOCOL.ECP_DEFAULT Then
+        If Not DMXFACEconsole.DMXface.OfflineMode AndAlso DMXFACEconsole.DMXface.MyCOMM.DEVICEtype = DEVICE_TYPES.LAN_PORT AndAlso DMXFACEconsole.DMXface.MyCOMM.PROTOCOLL = COMM_CHANNEL._PROTOCOL.ECP_DEFAULT Then
             MsgBox("The current connection will be terminated if you changed the IP address. Reconnect the controller by the communication menu after waiting 10 sec.", MsgBoxStyle.Information)
         End If
 
