@@ -198,6 +198,39 @@ Public Class DataJobsTests
                  CloseMain(main)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub J33_BasicSetupAndNetworkSetupAreKept()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXP)
+                 Dim dmx = DMXFACEconsole.DMXface
+                 main.mnuBASICsetup.PerformClick()
+                 Dim basic = Application.OpenForms.OfType(Of FrmBASEsetup)().Single()
+                 basic.txtSYSNAME.Text = "Hall"
+                 basic.txtSCENE.Text = "S5"
+                 basic.txtXDMX3.Text = "DMX12"
+                 basic.cmdOK.PerformClick()
+                 Assert.Equal("Hall", dmx.SETUP.DMXfaceName)
+                 Assert.Equal(4US, dmx.SETUP.StartObject)
+                 Assert.Equal(12US, dmx.SETUP.OutportToDMX(2))
+                 Assert.Equal("Hall", basic.txtSYSNAME.Text)
+
+                 main.mnuNETWORKsetup.PerformClick()
+                 Dim net = Application.OpenForms.OfType(Of FrmNETWORKsetup)().Single()
+                 net.txtIPADDRESS.Text = "10.0.0.7" : net.txtGATEWAY.Text = "10.0.0.1" : net.txtSUBNET.Text = "255.255.255.0"
+                 Assert.Empty(Answered(Sub() net.cmdAPPLYnetwork.PerformClick()))
+                 Assert.Equal("10.0.0.7", dmx.NETWORK_SETUP.NW_IPADRESS)
+                 Dim row = Function(n As String) CType(GetType(FrmNETWORKsetup).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(net), Control())(1)
+                 CType(row("cmbPROTOKOLL"), ComboBox).SelectedIndex = 3
+                 CType(row("cmbUSAGE"), ComboBox).SelectedIndex = 1
+                 row("txtPORT").Text = "5000"
+                 Assert.Empty(Answered(Sub() CType(row("cmdAPPLY"), Button).PerformClick()))
+                 Assert.Equal(3, CInt(dmx.NETWORK_SETUP.NW_SOCKET_MODE(1)))
+                 Assert.Equal(5000, CInt(dmx.NETWORK_SETUP.NW_SOCKET_PORT(1)))
+                 CloseMain(main)
+             End Sub)
+    End Sub
 End Class
 
 ''' <summary>Answers the modal boxes the program opens while a step runs, as the user would.</summary>
