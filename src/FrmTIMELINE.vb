@@ -223,8 +223,8 @@ Public Class FrmTIMELINE
 			' and is not cleared again.
 			DG.Rows(JJ).Cells(0).Value = II.ToString
 			DG.Rows(JJ).Cells(1).Value = GETasTIME(DestTimeLine.ENTRY(II).EVENT_TIME)
-			DG.Rows(JJ).Cells(2).Value = OBJECTtoTEXT(DestTimeLine.ENTRY(II).CALL_OBJECTS0, False, True, False)
-			DG.Rows(JJ).Cells(3).Value = OBJECTtoTEXT(DestTimeLine.ENTRY(II).CALL_OBJECTS1, False, True, False)
+			DG.Rows(JJ).Cells(2).Value = OBJECTtoTEXT(DestTimeLine.ENTRY(II).CALL_OBJECTS0, False, "", False)
+			DG.Rows(JJ).Cells(3).Value = OBJECTtoTEXT(DestTimeLine.ENTRY(II).CALL_OBJECTS1, False, "", False)
 
 			JJ += 1
 		Next
