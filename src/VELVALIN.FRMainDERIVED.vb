@@ -351,10 +351,10 @@ Public Class FrmDMXINtoSCENE
                         OACTIVE += 1
                         Exit For
                     End If
-                    ' Conversion uses the current culture. Replacing dots with commas lets values
-                    ' typed with a dot parse where the comma is the decimal separator.
-                    OUTPUT(OACTIVE).STARTtime = Replace(.Cells(0).Value, ".", ",")
-                    OUTPUT(OACTIVE).FADEtime = Replace(.Cells(1).Value, ".", ",")
+                    ' Val reads the point as decimal separator in every culture; a comma (as Format
+                    ' writes it where the comma is the decimal separator) is turned into a point.
+                    OUTPUT(OACTIVE).STARTtime = Val(Replace(.Cells(0).Value, ",", "."))
+                    OUTPUT(OACTIVE).FADEtime = Val(Replace(.Cells(1).Value, ",", "."))
                     OUTPUT(OACTIVE).CHANNEL = .Cells(2).Value
                     ' The grid shows channels 1-based, while OUTPUT holds them 0-based; 0 stays 0.
                     If OUTPUT(OACTIVE).CHANNEL > 0 Then OUTPUT(OACTIVE).CHANNEL -= 1

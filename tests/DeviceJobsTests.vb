@@ -100,4 +100,45 @@ Public Class DeviceJobsTests
             dev.Stop()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub J27_DmxInCaptureMakesScenesAndATimelineOnTheController()
+        Dim dev = StartDevice()
+        Try
+            OnUi(Sub()
+                     Dim main = StartOnline(dev)
+                     main.mnuDMXinCAPTURE.PerformClick()
+                     Dim frm As FrmDMXINtoSCENE = Application.OpenForms.OfType(Of FrmDMXINtoSCENE)().First()
+                     frm.txtDMXchannels.Text = "16"
+                     frm.cmdSTART.PerformClick()
+                     Pump(300)
+                     dev.State.DmxIn(0) = 200 : dev.State.DmxIn(1) = &H90
+                     Pump(1100)
+                     dev.State.DmxIn(4) = &HFF
+                     Pump(1100)
+                     frm.cmdSTOP.PerformClick()
+                     Assert.Equal(3, frm.DG.Rows.Count)
+                     frm.txtFIRSTscene.Text = "20"
+                     frm.txtTIMELINE.Text = "2"
+                     frm.cmdSZENES.PerformClick()
+                     frm.cmdWRITE.PerformClick()
+                     Assert.Equal("Data written", frm.lbSTATUS.Text)
+                     ' scene 20: channels 1 and 2, scene 21: channel 5, on the controller
+                     Dim s20 = dev.State.GetObject(19), s21 = dev.State.GetObject(20)
+                     Assert.Equal({200, &H90}, {CInt(s20(238)), CInt(s20(239))})
+                     Assert.Equal(3, s20(110) And &H1F)
+                     Assert.Equal(&H10, s21(110) And &H1F)
+                     Assert.Equal(&HFF, CInt(s21(242)))
+                     ' timeline 2 calls scene 20, then scene 21 about a second later
+                     Dim tl = dev.State.GetObject(&H4001)
+                     Assert.Equal({20, 0}, {CInt(tl(2)), CInt(tl(3))})
+                     Assert.Equal({21, 0}, {CInt(tl(6)), CInt(tl(7))})
+                     Dim t0 = tl(0) * 256 + tl(1), t1 = tl(4) * 256 + tl(5)
+                     Assert.InRange(t1 - t0, 17, 27)
+                     CloseMain(main)
+                 End Sub)
+        Finally
+            dev.Stop()
+        End Try
+    End Sub
 End Class
