@@ -88,7 +88,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
     Private Sub DcmdSAVE_Click(sender As Object, e As System.EventArgs, Optional NAMErequest As Boolean = True) Handles dcmdSAVE.Click
         Dim PG As Integer = CInt(Val(sender.name)) + PROG_POINTER
-        SAVE_DATA(PG, False)
+        SAVE_DATA(PG, Not NAMErequest)
         SHOW_PROGRAM_BLOCK()
         SHOWTASKpro() 'update the tasklist views
     End Sub
