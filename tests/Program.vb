@@ -82,7 +82,16 @@ Public Module Program
 
     Public Sub CloseMain(main As FrmDMXFACE)
         main.Close()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+        Dim forms As New List(Of Form)
+        While forms.Count = 0
+            Try
+                forms = Application.OpenForms.Cast(Of Form)().ToList()
+            Catch ex As InvalidOperationException   ' changed by a form made on another thread
+                forms.Clear()
+            End Try
+            If forms.Count = 0 Then Exit While
+        End While
+        For Each f As Form In forms
             f.Dispose()
         Next
         Pump(50)
