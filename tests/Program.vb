@@ -82,15 +82,13 @@ Public Module Program
 
     Public Sub CloseMain(main As FrmDMXFACE)
         main.Close()
-        Dim forms As New List(Of Form)
-        While forms.Count = 0
+        Dim forms As List(Of Form) = Nothing
+        Do
             Try
                 forms = Application.OpenForms.Cast(Of Form)().ToList()
-            Catch ex As InvalidOperationException   ' changed by a form made on another thread
-                forms.Clear()
+            Catch ex As InvalidOperationException   ' changed meanwhile by a form made on another thread
             End Try
-            If forms.Count = 0 Then Exit While
-        End While
+        Loop While forms Is Nothing
         For Each f As Form In forms
             f.Dispose()
         Next
