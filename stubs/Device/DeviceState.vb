@@ -198,7 +198,11 @@ Namespace DeviceStandIn
                     Dim t(127) As Byte
                     For i As Integer = 0 To 127 : t(i) = 255 : Next
                     Return t
-                Case &H4000 To &H40FF : Return New Byte(1023) {}
+                Case &H4000 To &H40FF
+                    ' an empty timeline: every entry at time FFFF calling nothing (as ClsTIMELINE.Initialize)
+                    Dim t(1023) As Byte
+                    For i As Integer = 0 To 1023 Step 4 : t(i) = 255 : t(i + 1) = 255 : Next
+                    Return t
             End Select
             Return New Byte() {}
         End Function
