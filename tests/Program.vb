@@ -92,6 +92,8 @@ Public Module Program
         For Each f As Form In forms
             f.Dispose()
         Next
+        ' As the start form's closing does: the offline controller's threads end, or the test host can't exit.
+        If DMXFACEconsole.DMXface IsNot Nothing AndAlso DMXFACEconsole.DMXface.OFFLINE IsNot Nothing Then DMXFACEconsole.DMXface.OFFLINE.STOP_THREADS()
         Pump(50)
     End Sub
 End Module
