@@ -14,8 +14,9 @@ Partial Public Class FrmDMXFACE
         lstTIMERcalls.Items.Clear()
         Call INIT_COMMUNICATION()
         'Console starten
-        thSZENENWAHL = New Thread(AddressOf LOAD_SZENENWAHL)
-        thSZENENWAHL.Start()
+        ' Made on this (UI) thread: a form built on a worker thread shares Mono's drawing library
+        ' unsafely with the UI thread and can corrupt its memory.
+        Call LOAD_SZENENWAHL()
         mnuDMXinCAPTURE.Visible = True
         Me.Text = "DMXface Console V" & SINGLEtoSTRING(_REVISION.SWversion, 2) & "  Steuerungs PA und Lichttechnik"
         lbCONNECTION.Text = OFFLINEstring

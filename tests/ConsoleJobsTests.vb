@@ -22,14 +22,17 @@ Public Class ConsoleJobsTests
     Private Shared Function Modal(body As Action, Optional answer As Action(Of Form) = Nothing) As String
         Dim before = Application.OpenForms.Cast(Of Form)().ToList()
         Dim text As String = Nothing
-        Dim t As New Windows.Forms.Timer With {.Interval = 50}
+        Dim t As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal AndAlso Not before.Contains(x))
+                               ' answered on every tick until it closes: ShowDialog clears an answer given before its loop runs
+                               Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not before.Contains(x))
                                If f Is Nothing Then Return
-                               t.Stop()
                                Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                               text = If(msg IsNot Nothing, CStr(msg.GetValue(f)), String.Join("|", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                               If answer IsNot Nothing Then answer(f) Else f.DialogResult = DialogResult.OK
+                               If text Is Nothing Then text = If(msg IsNot Nothing, CStr(msg.GetValue(f)), String.Join("|", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                               Try
+                                   If answer IsNot Nothing Then answer(f) Else f.DialogResult = DialogResult.OK
+                               Catch ' not built yet: next tick
+                               End Try
                            End Sub
         t.Start()
         body()
