@@ -207,6 +207,33 @@ Namespace DeviceStandIn
             Return New Byte() {}
         End Function
 
+        ''' <summary>The text of the first stored data table that lists obj and has an entry for value v (layout as CLSTABLE: objects from 46, five 10-byte entries from 78).</summary>
+        Private Function TABLE_TEXT(ByVal obj As Integer, ByVal v As Integer) As Byte()
+            For t As Integer = &HC000 To &HC01F
+                If Not Objects.ContainsKey(t) Then Continue For
+                Dim tb As Byte() = Objects(t)
+                If tb.Length < 128 Then Continue For
+                Dim listed As Boolean = False
+                For o As Integer = 46 To 76 Step 2
+                    Dim n As Integer = (CInt(tb(o)) << 8) + tb(o + 1)
+                    Select Case tb(o)                      ' DMX outputs in letter form: D, E, F count from 1
+                        Case AscW("D"c) : n = &H2000 + tb(o + 1) - 1
+                        Case AscW("E"c) : n = &H2000 + tb(o + 1) + 254
+                        Case AscW("F"c) : n = &H2000 + tb(o + 1) + 509
+                    End Select
+                    If n = obj Then listed = True
+                Next
+                If Not listed Then Continue For
+                For e As Integer = 78 To 118 Step 10
+                    If tb(e) <> 255 AndAlso (CInt(tb(e)) << 8) + tb(e + 1) = v Then
+                        Dim n As Integer = Array.IndexOf(tb, CByte(0), e + 2, 8)
+                        Return Part(tb, e + 2, If(n < 0, 8, n - e - 2))
+                    End If
+                Next
+            Next
+            Return {}
+        End Function
+
         Public Function GetObject(ByVal obj As Integer) As Byte()
             If Objects.ContainsKey(obj) Then Return Objects(obj)
             Return DefaultObject(obj)
@@ -353,6 +380,10 @@ Namespace DeviceStandIn
                             Dim st As Integer = (Arg(req, 2) << 8) + Arg(req, 3)
                             Dim cnt As Integer = (Arg(req, 4) << 8) + Arg(req, 5)
                             Return Cat({CByte(st >> 8), CByte(st And 255)}, Fixed(Part(DmxOut, Math.Max(st - 1, 0), cnt), cnt), Reflect(req))
+                        Case 1                              ' DMX out value through its data table: 1-based hi lo
+                            Dim ch As Integer = (Arg(req, 2) << 8) + Arg(req, 3) - 1
+                            Dim v As Byte = If(ch >= 0 AndAlso ch < DmxOut.Length, DmxOut(ch), CByte(0))
+                            Return Cat({req(0), CByte(sub1), v}, TABLE_TEXT(&H2000 + ch, v), {0})
                         Case 2                              ' set channels: (hi lo value) * n, 1-based
                             For i As Integer = 2 To req.Length - 3 Step 3
                                 SET_DMX((CInt(req(i)) << 8) + req(i + 1) - 1, req(i + 2))
@@ -417,6 +448,10 @@ Namespace DeviceStandIn
                         Dim n As Integer = Array.IndexOf(cb, CByte(0))
                         If n < 0 Then n = cb.Length
                         Return Cat({CByte(n), 0}, Part(cb, 0, n))
+                    End If
+                    If sub1 >= 1 AndAlso sub1 <= 24 + BusAnalog.Length Then   ' analog port value through its data table
+                        Dim v As Byte = If(sub1 <= 24, InportAnalog(sub1 - 1), BusAnalog(sub1 - 25))
+                        Return Cat({req(0), v}, TABLE_TEXT(If(sub1 <= 24, &H8200 + sub1 - 1, &H8A00 + sub1 - 25), v), {0})
                     End If
                     Return {0, 0}
             End Select
