@@ -238,6 +238,8 @@ Class ClsSckUDP
             ' search.
             sck.BeginReceiveFrom(state.buf, 0, StateObject.bufSize, 0, _
                                  state.RemoteEP, AddressOf ReceiveFromCallback, state)
+        Catch ex As ObjectDisposedException
+            ' The socket was closed (END_INTERFACE): its receive loop ends here.
         Catch ex As Exception
             Dim remoteEP As IPEndPoint
             remoteEP = New IPEndPoint(IPAddress.Parse(My.Settings.UDP_BROADCAST_ADDRESS), 0)
