@@ -210,8 +210,6 @@ Class ClsSckUDP
             sck.BeginReceiveFrom(state.buf, 0, StateObject.bufSize, 0, _
                                  remoteEP, AddressOf ReceiveFromCallback, state)
 
-        Catch ex As ObjectDisposedException
-            ' Close ended the search: a closed socket takes no further receive.
         Catch ex As Exception
             MsgBox("UDP RECEIVE:" & ex.Message)
         End Try
