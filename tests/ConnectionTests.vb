@@ -44,4 +44,21 @@ Public Class ConnectionTests
             dev.Stop()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SettingsKeepTheirDefaultsOverASave()
+        ' A new user (Mono keeps user.config under XDG_DATA_HOME): a first start that reads another setting, and its close.
+        Dim home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", NewDataPath())
+        Try
+            Dim firstStart As New Global.VelvaLin.My.MySettings
+            Assert.NotEqual(Drawing.Color.Empty, firstStart.Color_SETTING)
+            firstStart.Save()
+            Dim nextStart As New Global.VelvaLin.My.MySettings
+            Assert.Equal("255.255.255.255", nextStart.UDP_BROADCAST_ADDRESS)
+            Assert.True(nextStart.lastCHECKLOOP)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", home)
+        End Try
+    End Sub
 End Class
