@@ -112,9 +112,10 @@ Public Class DeviceJobsTests
                      frm.txtDMXchannels.Text = "16"
                      frm.cmdSTART.PerformClick()
                      Pump(300)
-                     dev.State.DmxIn(0) = 200 : dev.State.DmxIn(1) = &H90
+                     ' DMX IN as typed at the stand-in's console
+                     Assert.True(dev.State.Input("dmx 1 200") And dev.State.Input("dmx 2 144"))
                      Pump(1100)
-                     dev.State.DmxIn(4) = &HFF
+                     Assert.True(dev.State.Input("dmx 5 255"))
                      Pump(1100)
                      frm.cmdSTOP.PerformClick()
                      Assert.Equal(3, frm.DG.Rows.Count)

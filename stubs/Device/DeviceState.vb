@@ -49,6 +49,10 @@ Namespace DeviceStandIn
         Public Inports As Integer
         Public ReadOnly InportAnalog(23) As Byte
         Public ReadOnly BusAnalog(31) As Byte
+        Public ReadOnly IrCode(7) As Byte            ' last IR code received
+        Public IrNew As Boolean                      ' an IR code came since the capture reset "I" 01
+        Public ReadOnly DaliRx(1) As Byte            ' last DALI frame received: address, byte
+        Public DaliNew As Boolean                    ' a DALI frame came since "2" 02 last read it
         Public BusPorts As Integer
         Public Master As Byte = 255
         Public TimerBlock As Boolean
@@ -326,6 +330,11 @@ Namespace DeviceStandIn
                 Case "2"c                                   ' DALI setup / last DALI received
                     If sub1 = 1 Then Settings("2") = Part(req, 2) : Return Reflect(req)
                     If sub1 = 0 Then Return Settings("2")
+                    If sub1 = 2 Then
+                        Dim r As Byte() = Cat(DaliRx, {CByte(If(DaliNew, 1, 0))}, Reflect(req))
+                        DaliNew = False
+                        Return r
+                    End If
                     Return Reflect(req)
 
                 ' ---- network
@@ -434,8 +443,9 @@ Namespace DeviceStandIn
                         Return Reflect(req)
                     End If
                     Return Cat(GET_CLOCK(), Reflect(req))
-                Case "I"c
-                    If sub1 = 0 Then Return Cat(New Byte(7) {}, Reflect(req))
+                Case "I"c                                   ' last IR code: status (128 when new) + 8 bytes; "I" 01 resets
+                    If sub1 = 0 Then Return Cat({CByte(If(IrNew, 128, 0))}, IrCode, Reflect(req))
+                    If sub1 = 1 Then IrNew = False
                     Return Reflect(req)
                 Case "i"c
                     If sub1 = 2 Then Return {&H10}
@@ -673,6 +683,50 @@ Namespace DeviceStandIn
             For i As Integer = 0 To 7 : r(24 + i) = BusAnalog(busIdx(i)) : Next
             Array.Copy(DmxOut, 0, r, 32, n)
             Return r
+        End Function
+
+        ' ------------------------------------------------------------------ inputs typed at the console
+        Public Const INPUT_USAGE As String = "usage: dmx CH(1-512) V | in N(1-24) on|off | analog N(1-24) V | ir HEX HEX .. (1-8 bytes) | dali ADR V   (values 0-255)"
+
+        ''' <summary>Sets one input of the device from a console line (see INPUT_USAGE); False, and nothing changed, for any other line.</summary>
+        Public Function Input(ByVal line As String) As Boolean
+            Dim w As String() = line.ToLowerInvariant.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+            If w.Length = 0 Then Return False
+            SyncLock LOCKER
+                If w(0) = "ir" Then
+                    If w.Length < 2 OrElse w.Length > 9 Then Return False
+                    Dim code(7) As Byte
+                    For i As Integer = 1 To w.Length - 1
+                        If Not Byte.TryParse(w(i), Globalization.NumberStyles.HexNumber, Nothing, code(i - 1)) Then Return False
+                    Next
+                    code.CopyTo(IrCode, 0) : IrNew = True
+                    Return True
+                End If
+                Dim n, v As Integer
+                If w.Length <> 3 OrElse Not Integer.TryParse(w(1), n) Then Return False
+                If w(0) = "in" Then
+                    v = Array.IndexOf({"off", "on"}, w(2))
+                ElseIf Not Integer.TryParse(w(2), v) Then
+                    Return False
+                End If
+                If v < 0 OrElse v > 255 Then Return False
+                Select Case w(0)
+                    Case "dmx"
+                        If n < 1 OrElse n > DmxIn.Length Then Return False
+                        DmxIn(n - 1) = CByte(v)
+                    Case "in"
+                        If n < 1 OrElse n > 24 Then Return False
+                        Inports = If(v = 1, Inports Or (1 << (n - 1)), Inports And Not (1 << (n - 1)))
+                    Case "analog"
+                        If n < 1 OrElse n > InportAnalog.Length Then Return False
+                        InportAnalog(n - 1) = CByte(v)
+                    Case "dali"
+                        If n < 0 OrElse n > 255 Then Return False
+                        DaliRx(0) = CByte(n) : DaliRx(1) = CByte(v) : DaliNew = True
+                    Case Else : Return False
+                End Select
+                Return True
+            End SyncLock
         End Function
 
         ' ------------------------------------------------------------------ clock and timeline

@@ -1,5 +1,6 @@
 ' Stand-in for the DMX controller hardware: starts the device stand-in (DeviceServer) from the
 ' command line. Usage: mono Device.exe [tcpPort] [--password PW] [--udp PORT] [--busaddress N]
+' Lines typed on standard input then set the device's inputs (DeviceState.Input).
 Namespace DeviceStandIn
     Public Module Program
         Public Function Main(ByVal args As String()) As Integer
@@ -19,6 +20,12 @@ Namespace DeviceStandIn
             server.LogToConsole = True
             server.Start(tcpPort, udpPort)
             Console.WriteLine("Device stand-in listening on 127.0.0.1:" & server.Port & " (TCP), UDP discovery on 127.0.0.1:" & udpPort & ". Press Ctrl+C to stop.")
+            Console.WriteLine(DeviceState.INPUT_USAGE)
+            Dim line As String = Console.ReadLine
+            While line IsNot Nothing
+                If Not server.State.Input(line) Then Console.WriteLine(DeviceState.INPUT_USAGE)
+                line = Console.ReadLine
+            End While
             System.Threading.Thread.Sleep(System.Threading.Timeout.Infinite)
             Return 0
         End Function
