@@ -40,7 +40,7 @@ Partial Class FrmANALOGinport
         Me.dlbNAME.ForeColor = System.Drawing.Color.Yellow
         Me.dlbNAME.Location = New System.Drawing.Point(3, 5)
         Me.dlbNAME.Name = "dlbNAME"
-        Me.dlbNAME.Size = New System.Drawing.Size(204, 15)
+        Me.dlbNAME.Size = New System.Drawing.Size(204, 17)
         Me.dlbNAME.TabIndex = 3
         Me.dlbNAME.Text = "IXPORT"
         Me.dlbNAME.TextAlign = System.Drawing.ContentAlignment.MiddleLeft

@@ -210,7 +210,7 @@ Partial Class FrmIRcapture
         '
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.BackColor = System.Drawing.Color.Black
         Me.Controls.Add(Me.cmdEXCHANGE)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.cmdSAVE)

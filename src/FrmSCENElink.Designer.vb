@@ -333,7 +333,7 @@ Partial Class FrmSCENElink
         Me.lbINFOb.ForeColor = System.Drawing.Color.Yellow
         Me.lbINFOb.Location = New System.Drawing.Point(6, 246)
         Me.lbINFOb.Name = "lbINFOb"
-        Me.lbINFOb.Size = New System.Drawing.Size(155, 15)
+        Me.lbINFOb.Size = New System.Drawing.Size(155, 17)
         Me.lbINFOb.TabIndex = 61
         Me.lbINFOb.Text = "Info message"
         Me.lbINFOb.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

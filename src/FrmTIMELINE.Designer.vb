@@ -224,7 +224,7 @@ Partial Class FrmTIMELINE
         Me.lbTIME.ForeColor = System.Drawing.Color.Yellow
         Me.lbTIME.Location = New System.Drawing.Point(763, 72)
         Me.lbTIME.Name = "lbTIME"
-        Me.lbTIME.Size = New System.Drawing.Size(191, 33)
+        Me.lbTIME.Size = New System.Drawing.Size(191, 38)
         Me.lbTIME.TabIndex = 90
         Me.lbTIME.Text = "00:00:00"
         '

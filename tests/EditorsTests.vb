@@ -1,4 +1,4 @@
-''' <summary>The editors opened from the start form's menus (J18, J21, J23, J25), offline.</summary>
+''' <summary>The editors opened from the start form's menus (J18, J21, J23, J25), offline; J21's IR step against the device stand-in.</summary>
 Public Class EditorsTests
     Private Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
@@ -147,6 +147,34 @@ Public Class EditorsTests
                  Assert.Equal("Datapoint:91,call scene:6", SeqRow(Of TextBox)(f, 3).Text)
                  CloseMain(main)
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J21_IrStepCapturedFromTheDeviceCutSavedAndReadBack()
+        Dim dev = StartDevice()
+        Try
+            OnUi(Sub()
+                     Dim main = StartOnline(dev)
+                     Dim dmx = DMXFACEconsole.DMXface
+                     Dim ir = EditStep(Of FrmIRcapture)(OpenSequences(main), 0, "INFRARED CAPTURE")
+                     ir.cmdCAPTURE1.PerformClick()
+                     Assert.Equal("Waiting for IR data", ir.cmdCAPTURE1.Text)
+                     dev.State.ReceiveIr({211, 105, 13, 13, 13, 40, 13, 13})
+                     Assert.True(WaitFor(Function() ir.cmdCAPTURE1.Text = "Start capture", 3000))
+                     ' 50 us a pixel from x 50: edges at 387 (falling) and 398 (rising); a click between marks
+                     ' both, and Cut right ends the code after the rising one.
+                     Raise(ir.picCAPTURE1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 392, 60, 0))
+                     Assert.StartsWith("Timepoint:17.", ir.lbTIME1.Text)
+                     ir.cmdCUT1.PerformClick()
+                     ir.cmdSAVE.PerformClick()
+                     NameIt("Tv")
+                     Assert.Equal(COMM_ERRORS.OK, dmx.LOAD_SEQUENCE(0))
+                     Assert.Equal({CUShort(SEQtype.IR_CODE), 7US, 211US, 105US, 13US, 13US, 13US, 40US, 13US}, dmx.SEQUENCE(0).Data)
+                     CloseMain(main)
+                 End Sub)
+        Finally
+            dev.Stop()
+        End Try
     End Sub
 
     <Fact>

@@ -65,6 +65,8 @@ Namespace DeviceStandIn
         Public TimelineSelected As Integer
         Public TimelineBase As Integer               ' 1/20 s at TimelineStart
         Public TimelineStart As DateTime
+        Public IrCapturing As Boolean               ' "i" 01 arms the IR sequence capture; the next IR signal ends it
+        Public IrCaptured As Byte() = {}            ' times of the captured signal, ticks of 42.68 us (240 + n: n x 10 ms gap)
 
         Private ReadOnly LOCKER As New Object
 
@@ -238,6 +240,13 @@ Namespace DeviceStandIn
             If Objects.ContainsKey(obj) Then Return Objects(obj)
             Return DefaultObject(obj)
         End Function
+
+        ''' <summary>An IR signal reaches the receiver: an armed sequence capture takes its times and ends.</summary>
+        Public Sub ReceiveIr(ByVal times As Byte())
+            SyncLock LOCKER
+                If IrCapturing Then IrCaptured = times : IrCapturing = False
+            End SyncLock
+        End Sub
 
         Private Sub WriteObject(ByVal obj As Integer, ByVal data As Byte())
             Dim rs As Integer = RecordSize(obj)
@@ -437,9 +446,10 @@ Namespace DeviceStandIn
                 Case "I"c
                     If sub1 = 0 Then Return Cat(New Byte(7) {}, Reflect(req))
                     Return Reflect(req)
-                Case "i"c
-                    If sub1 = 2 Then Return {&H10}
-                    If sub1 = 3 Then Return Cat(New Byte(7) {}, Reflect(req))
+                Case "i"c                                   ' IR sequence capture: 01 arm, 02 status (16 busy), 03 times
+                    If sub1 = 1 Then IrCapturing = True
+                    If sub1 = 2 Then Return {CByte(If(IrCapturing, &H10, 0))}
+                    If sub1 = 3 Then Return Cat({1, CByte(IrCaptured.Length)}, IrCaptured, Reflect(req))
                     Return Reflect(req)
                 Case "m"c : Return Reflect(req)
                 Case ChrW(27)                               ' short read of a char buffer (index + 225)
