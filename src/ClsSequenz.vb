@@ -1,7 +1,7 @@
 ''' <summary>
-''' One controller sequence. For IR, MIDI, KNX and bus types Data holds raw bytes. For every other
-''' type it holds command/value pairs, so command codes sit at even indexes and their values at odd
-''' indexes.
+''' One controller sequence. For IR, MIDI, KNX and bus types Data holds raw bytes, but a bus
+''' command's third value is its call object. For every other type it holds command/value pairs, so
+''' command codes sit at even indexes and their values at odd indexes.
 ''' </summary>
 Public Class ClsSEQUENZ
     Public HasChanged As Boolean
@@ -375,6 +375,8 @@ Public Class ClsSEQUENZ
                 For Cnt As Integer = 0 To Counter - 1
                     Me.AddByte(Asc(SEQ.Chars(Cnt + 2)))
                 Next
+                ' The bus command's call number goes back to the object number it was saved from.
+                If Me.SequenceType = SEQtype.BUS_COMMAND Then Me.Data(2) = CallOldToObject(Me.Data(2))
             Case SEQtype.IR_CODE
                 ' IR strings have no header, so the whole string, type character included, becomes
                 ' Data.
@@ -525,6 +527,7 @@ Public Class ClsSEQUENZ
                 For Cnt As Integer = 0 To Counter - 1
                     Me.AddByte(Asc(SEQ.Chars(Cnt + 2)))
                 Next
+                If Me.SequenceType = SEQtype.BUS_COMMAND Then Me.Data(2) = CallOldToObject(Me.Data(2))
             Case SEQtype.IR_CODE
                 For Cnt As Integer = 0 To SEQ.Length - 1
                     Me.AddByte(Asc(SEQ.Chars(Cnt)))

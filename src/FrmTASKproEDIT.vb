@@ -51,9 +51,9 @@ Public Class FrmTASKproEDIT
 
         For i As Integer = 0 To 3
             iTime = ToInteger(txtTIME(i).Text.Trim.ToUpper, 0, Integer.MaxValue, 0, True)
-            ' An "S" without "MS" means seconds, so "2 Sec." becomes 2000. "msec." stays in
+            ' An "S" without "MS" means seconds, so "1.5 Sec." becomes 1500. "msec." stays in
             ' milliseconds.
-            If InStr(txtTIME(i).Text.Trim.ToUpper, "MS") = 0 And InStr(txtTIME(i).Text.Trim.ToUpper, "S") <> 0 Then iTime = iTime * 1000 ' transform sec to msec.
+            If InStr(txtTIME(i).Text.Trim.ToUpper, "MS") = 0 And InStr(txtTIME(i).Text.Trim.ToUpper, "S") <> 0 Then iTime = ToSingle(txtTIME(i).Text, False) * 1000 ' transform sec to msec.
 
             oObject = TEXTtoOBJECT(txtPROG(i).Text, txtPROG(i).Text, "", ALLOW_PROGRAM_ONLY, "P", False)
 

@@ -261,7 +261,6 @@ Partial Public Class FrmTRIGGERnew
             Next
         End If
 
-        WorkBuff(currINDEX).HasChanged = False
         If WorkBuff(currINDEX).TRIG_ROUTING <> TMProute Then
             WorkBuff(currINDEX).TRIG_ROUTING = TMProute
             WorkBuff(currINDEX).HasChanged = True
@@ -514,8 +513,9 @@ Partial Public Class FrmTRIGGERnew
                 If DoesTRIGGERanything(TriggerIDX) = True Then WorkBuff(TriggerIDX).TEXT = "no name-" & (TriggerIDX + 1).ToString
             End If
 
-            ' The undo entry uses object number 24576 plus the index. It is recorded before the
-            ' live copy is overwritten.
+            ' The undo entry uses object number 24576 plus the index. It is recorded, and the
+            ' names compared, before the live copy is overwritten.
+            If DMXFACEconsole.DMXface.TRIGGER(TriggerIDX).TEXT <> WorkBuff(TriggerIDX).TEXT Then NAMEFLG = True
             UNDO_Add(TriggerIDX + 24576, "")
             Call DMXFACEconsole.DMXface.COPY_TRIGGER(WorkBuff(TriggerIDX), DMXFACEconsole.DMXface.TRIGGER(TriggerIDX))
             D1 = DMXFACEconsole.DMXface.SAVE_TRIGGER(TriggerIDX)

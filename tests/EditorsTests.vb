@@ -1,4 +1,4 @@
-''' <summary>The editors opened from the start form's menus (J18, J21, J23, J25), offline.</summary>
+''' <summary>The editors opened from the start form's menus (J18, J21, J23, J25), offline and against the device stand-in.</summary>
 Public Class EditorsTests
     Private Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
@@ -95,6 +95,39 @@ Public Class EditorsTests
     End Sub
 
     <Fact>
+    Public Sub J18_InportChangedBeforeACallFieldIsLeft_NameChangedWithData_BothReadBackAfterReconnecting()
+        Dim dev = StartDevice()
+        Try
+            OnUi(Sub()
+                     Dim main = StartOnline(dev)
+                     main.mnuINPORTTrigger.PerformClick()
+                     Dim f = main.TRIGGEReditor
+                     f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
+                     f.cmbINPORTS.Text = "IN.DIG2" : Raise(f.cmbINPORTS, "OnLeave")
+                     Raise(f.txtCALL1, "OnLeave")
+                     f.cmdSAVE.PerformClick()
+                     f.lstTRIGGER.SelectedIndex = 2 : Raise(f.lstTRIGGER, "OnClick")
+                     f.cmbINPORTS.Text = "IN.DIG3" : Raise(f.cmbINPORTS, "OnLeave")
+                     f.txtTRGname.Text = "Door" : Raise(f.txtTRGname, "OnLeave")
+                     f.cmdSAVE.PerformClick()
+                     main.TRIGGEReditor = Nothing
+                     CloseMain(main)
+
+                     main = StartOnline(dev)
+                     main.mnuINPORTTrigger.PerformClick()
+                     f = main.TRIGGEReditor
+                     Assert.Equal("T3 (Door)", f.lstTRIGGER.Items(2))
+                     f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
+                     Assert.Equal("IN.Dig:2", f.cmbINPORTS.Text)
+                     main.TRIGGEReditor = Nothing
+                     CloseMain(main)
+                 End Sub)
+        Finally
+            dev.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J21_SerialAndBusStepsEditedSavedAndReloaded()
         OnUi(Sub()
                  Dim main = StartMain(NewDataPath())
@@ -121,6 +154,27 @@ Public Class EditorsTests
                  SeqRow(Of Button)(f, 0, "Test").PerformClick()
                  CloseMain(main)
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J21_BusStepCallReadsBackFromTheDeviceAsEntered()
+        Dim dev = StartDevice()
+        Try
+            OnUi(Sub()
+                     Dim main = StartOnline(dev)
+                     Dim bus = EditStep(Of frmEDITbusCMD)(OpenSequences(main), 1, "BUS COMMAND")
+                     bus.cmbADR.Text = "Bus Adr: 3" : bus.cmbPAR1.Text = "S25"
+                     bus.cmdOK.PerformClick()
+                     NameIt("Bus")
+                     CloseMain(main)
+
+                     main = StartOnline(dev)
+                     Assert.Equal("Send call S25 to Busadr: 3", SeqRow(Of TextBox)(OpenSequences(main), 1).Text)
+                     CloseMain(main)
+                 End Sub)
+        Finally
+            dev.Stop()
+        End Try
     End Sub
 
     <Fact>
