@@ -121,8 +121,8 @@ endfunc:
         If DMXFACEconsole.DMXface.Version < 5.02F Then Return COMM_ERRORS.OK
         Dim i As Integer = 0
         Do
-            ' Missing entries are created before use. The loop runs i = 0..3, so TIMELINE must
-            ' have at least four slots. Unlike the other clear routines, this one does not stop or
+            ' Missing entries are created before use. The loop runs over the controller's
+            ' TIMELINE_MAX timelines. Unlike the other clear routines, this one does not stop or
             ' restart the timer.
             If IsNothing(DMXFACEconsole.DMXface.TIMELINE(i)) Then DMXFACEconsole.DMXface.TIMELINE(i) = New ClsTIMELINE
             DMXFACEconsole.DMXface.TIMELINE(i).Initialize(-1)
@@ -131,7 +131,7 @@ endfunc:
             Clear_TIMELINES = DMXFACEconsole.DMXface.SAVE_TIMELINE(i)
             If Clear_TIMELINES <> COMM_ERRORS.OK Then Exit Function
             i += 1
-        Loop Until i > 3
+        Loop Until i >= DMXFACEconsole.DMXface.TIMELINE_MAX
         Clear_TIMELINES = COMM_ERRORS.OK
     End Function
 

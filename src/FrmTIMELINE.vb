@@ -806,7 +806,7 @@ Public Class FrmTIMELINE
 
 	End Sub
 
-	Private Sub DG_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+	Private Sub DG_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellClick
 
 
 		Dim TEXT As String
@@ -833,10 +833,11 @@ Public Class FrmTIMELINE
 
 	End Sub
 
-	Private Sub FrmTIMELINE_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+	Private Sub FrmTIMELINE_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
-		'SPACE : start / stop
+		'SPACE : start / stop; not typed into the grid, where it would open the cell and blank it
 		If e.KeyCode = Keys.Space Then
+			e.SuppressKeyPress = True
 			If StateIsPlaying = False Then
 				CmdSTART_Click(Nothing, Nothing)
 				Exit Sub

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
 
-''' <summary>The start form's other console jobs (J8-J12, J14, J17, J34), offline.</summary>
+''' <summary>The start form's other console jobs (J7's typed value, J8-J12, J14, J17, J34), offline.</summary>
 Public Class ConsoleJobsTests
     Private Shared Function Field(Of T)(owner As Object, name As String) As T
         Dim flags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
@@ -44,6 +44,30 @@ Public Class ConsoleJobsTests
     Private Shared Sub HoldCtrl(down As Boolean)
         Dim kb = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         Field(Of Byte())(kb, "key_state_table")(17) = If(down, CByte(&H80), CByte(0))
+    End Sub
+
+    <Fact>
+    Public Sub J7_CtrlClickOnAFaderSetsTheTypedValueOnItsChannel()
+        OnUi(Sub()
+                 Dim main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 Dim fdr = Fader(main, 3)
+                 Dim e As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+                 HoldCtrl(True)
+                 Try
+                     Invoke(fdr, "OnMouseDown", e)   ' a click: down (the knob jumps there), Click, up
+                     Modal(Sub() Invoke(fdr, "OnClick", e),
+                           Sub(f)
+                               f.Controls.OfType(Of TextBox)().Single().Text = "123"
+                               f.DialogResult = DialogResult.OK
+                           End Sub)
+                     Invoke(fdr, "OnMouseUp", e)
+                 Finally
+                     HoldCtrl(False)
+                 End Try
+                 Assert.True(WaitFor(Function() DMXFACEconsole.DMXface.DMX_Channels(3).VALUE = 123, 5000))
+                 CloseMain(main)
+             End Sub)
     End Sub
 
     <Fact>

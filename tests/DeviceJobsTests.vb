@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>J4, J27 and issue 11's bus scan / scene round trip, against the device stand-in.</summary>
+''' <summary>J4, J27, J30's timelines and issue 11's bus scan / scene round trip, against the device stand-in.</summary>
 Public Class DeviceJobsTests
     Private Shared Sub AfterSelect(dlg As FrmCONNECTION, node As TreeNode)
         dlg.GetType().GetMethod("TvCONNECTIONS_AfterSelect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
@@ -135,6 +135,27 @@ Public Class DeviceJobsTests
                      Assert.Equal({21, 0}, {CInt(tl(6)), CInt(tl(7))})
                      Dim t0 = tl(0) * 256 + tl(1), t1 = tl(4) * 256 + tl(5)
                      Assert.InRange(t1 - t0, 17, 27)
+                     CloseMain(main)
+                 End Sub)
+        Finally
+            dev.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J30_ClearEntireMemoryClearsAllEightTimelinesOfAProController()
+        Dim dev = StartDevice()
+        Try
+            OnUi(Sub()
+                     Dim main = StartOnline(dev)
+                     Dim dmx = DMXFACEconsole.DMXface
+                     dmx.TIMELINE(7).ENTRY(0).EVENT_TIME = 40 : dmx.TIMELINE(7).ENTRY(0).CALL_OBJECTS0 = ObjectNr.SCENE + 2
+                     Assert.Equal(COMM_ERRORS.OK, dmx.SAVE_TIMELINE(7))
+                     Answered(Sub() main.mnuClearEntireMemory.PerformClick(), answers:={DialogResult.OK, DialogResult.Cancel})
+                     CloseMain(main)
+                     main = StartOnline(dev)
+                     Assert.Equal(COMM_ERRORS.OK, DMXFACEconsole.DMXface.LOAD_TIMELINE(7))
+                     Assert.Equal(65535, DMXFACEconsole.DMXface.TIMELINE(7).ENTRY(0).EVENT_TIME)
                      CloseMain(main)
                  End Sub)
         Finally

@@ -21,14 +21,20 @@ Public Class TimelineLcdTests
                  f.cmdOPENMEDIA.PerformClick()
                  Dim mp As FrmMEDIA_PLAYER = Application.OpenForms.OfType(Of FrmMEDIA_PLAYER)().First()
                  Priv(mp, "WinMedia_Enter", mp.WinMedia, EventArgs.Empty)   ' the user clicks into the player
-                 f.cmdSTART.PerformClick()
+                 Dim space As New KeyEventArgs(Keys.Space)
+                 Priv(f, "OnKeyDown", space)   ' the space bar starts, and again stops, and is not typed into the grid
+                 Assert.True(space.SuppressKeyPress)
                  Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, mp.WinMedia.playState)
                  Dim t = 0, l = 0, s = 0
                  Assert.True(WaitFor(Function() dmx.TIMELINE_GETTIME(t, l, s) = COMM_ERRORS.OK AndAlso t > 15, 5000), "time " & t)
                  Assert.Equal(2, s)
                  Assert.Equal(0, l)
-                 f.cmdSTOP.PerformClick()
+                 Priv(f, "OnKeyDown", New KeyEventArgs(Keys.Space))
                  Assert.Equal(WMPLib.WMPPlayState.wmppsPaused, mp.WinMedia.playState)
+                 Priv(f.DG, "OnCellClick", New DataGridViewCellEventArgs(1, 0))   ' a click on the time 0.5 moves there
+                 dmx.TIMELINE_GETTIME(t, l, s)
+                 Assert.Equal(10, t)
+                 Assert.Equal(0.5, mp.WinMedia.Ctlcontrols.currentPosition)
                  mp.PLAYER_CHANGE_POSITION(30)
                  dmx.TIMELINE_GETTIME(t, l, s)
                  Assert.Equal(0, s)

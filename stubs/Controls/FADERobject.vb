@@ -105,5 +105,11 @@ Namespace SPaL_FADERcontrol
             If e.Button = MouseButtons.Left Then Value = YToValue(e.Y)
             MyBase.OnMouseMove(e)
         End Sub
+
+        ' Released (after its Click handlers ran): draws itself anew, as the control does.
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            Invalidate()
+        End Sub
     End Class
 End Namespace
