@@ -213,7 +213,7 @@ Public Class EditorsTests
                      Dim ir = EditStep(Of FrmIRcapture)(OpenSequences(main), 0, "INFRARED CAPTURE")
                      ir.cmdCAPTURE1.PerformClick()
                      Assert.Equal("Waiting for IR data", ir.cmdCAPTURE1.Text)
-                     dev.State.ReceiveIr({211, 105, 13, 13, 13, 40, 13, 13})
+                     Assert.True(dev.State.Input("ir d3 69 0d 0d 0d 28 0d 0d"))   ' an IR signal, as typed at the stand-in's console
                      Assert.True(WaitFor(Function() ir.cmdCAPTURE1.Text = "Start capture", 3000))
                      ' 50 us a pixel from x 50: edges at 387 (falling) and 398 (rising); a click between marks
                      ' both, and Cut right ends the code after the rising one.

@@ -69,7 +69,7 @@ Namespace DeviceStandIn
         Public TimelineSelected As Integer
         Public TimelineBase As Integer               ' 1/20 s at TimelineStart
         Public TimelineStart As DateTime
-        Public IrCapturing As Boolean               ' "i" 01 arms the IR sequence capture; the next IR signal ends it
+        Public IrCapturing As Boolean               ' "i" 01 arms the IR sequence capture; the next "ir" line ends it
         Public IrCaptured As Byte() = {}            ' times of the captured signal, ticks of 42.68 us (240 + n: n x 10 ms gap)
 
         Private ReadOnly LOCKER As New Object
@@ -244,13 +244,6 @@ Namespace DeviceStandIn
             If Objects.ContainsKey(obj) Then Return Objects(obj)
             Return DefaultObject(obj)
         End Function
-
-        ''' <summary>An IR signal reaches the receiver: an armed sequence capture takes its times and ends.</summary>
-        Public Sub ReceiveIr(ByVal times As Byte())
-            SyncLock LOCKER
-                If IrCapturing Then IrCaptured = times : IrCapturing = False
-            End SyncLock
-        End Sub
 
         Private Sub WriteObject(ByVal obj As Integer, ByVal data As Byte())
             Dim rs As Integer = RecordSize(obj)
@@ -710,6 +703,8 @@ Namespace DeviceStandIn
                         If Not Byte.TryParse(w(i), Globalization.NumberStyles.HexNumber, Nothing, code(i - 1)) Then Return False
                     Next
                     code.CopyTo(IrCode, 0) : IrNew = True
+                    ' an armed sequence capture takes the same bytes as the signal's times, and ends
+                    If IrCapturing Then IrCaptured = Part(code, 0, w.Length - 1) : IrCapturing = False
                     Return True
                 End If
                 Dim n, v As Integer
