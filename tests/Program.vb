@@ -22,21 +22,37 @@ Public Module Program
                "PORTADR:" & port & vbCrLf & "SERIALN:" & vbCrLf
     End Function
 
-    ''' <summary>Runs body on a fresh thread (forms belong to the thread that makes them) and rethrows its failure.</summary>
+    ''' <summary>The one thread that runs the test bodies, as the program has one UI thread; a blocked one is left behind.</summary>
+    Private UiWork As Concurrent.BlockingCollection(Of Action)
+
+    ''' <summary>Runs body on the UI thread (forms belong to the thread that makes them) and rethrows its failure.</summary>
     Public Sub OnUi(body As Action)
+        If UiWork Is Nothing Then
+            Dim work As New Concurrent.BlockingCollection(Of Action)
+            Dim t As New Thread(Sub()
+                                    For Each item In work.GetConsumingEnumerable()
+                                        item()
+                                    Next
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            UiWork = work
+        End If
         Dim failure As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    failure = ex
-                                End Try
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.IsBackground = True
-        t.Start()
+        Dim done As New ManualResetEventSlim
+        UiWork.Add(Sub()
+                       Try
+                           body()
+                       Catch ex As Exception
+                           failure = ex
+                       Finally
+                           done.Set()
+                       End Try
+                   End Sub)
         ' A modal message box would block the thread for good: such a test fails after two minutes.
-        If Not t.Join(120000) Then
+        If Not done.Wait(120000) Then
+            UiWork = Nothing
             Throw New TimeoutException("the UI thread is blocked (a message box?); open: " &
                                        String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'")))
         End If
