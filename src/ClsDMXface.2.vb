@@ -109,8 +109,10 @@ Partial Public Class ClsDMXface
 
                 COPY_TIMELINE(FromID, ToID)
                 SAVE_TIMELINE(ToID)
+                SAVE_TIMELINE_TEXT(ToID, TIMELINE(ToID).Text)
                 TIMELINE(FromID).Initialize(-1)
                 SAVE_TIMELINE(FromID)
+                SAVE_TIMELINE_TEXT(FromID, "")
                 AddObjectToArray(FromObject, AffectedObjects)
                 AddObjectToArray(ToObject, AffectedObjects)
 

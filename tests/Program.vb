@@ -54,10 +54,28 @@ Public Module Program
         If Not done.Wait(120000) Then
             UiWork = Nothing
             Throw New TimeoutException("the UI thread is blocked (a message box?); open: " &
-                                       String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'")))
+                                       String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'")) &
+                                       vbLf & ThreadDump())
         End If
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
+
+    Private Declare Function dup Lib "libc" (fd As Integer) As Integer
+    Private Declare Function dup2 Lib "libc" (fd As Integer, fd2 As Integer) As Integer
+
+    ''' <summary>The frames of the program and of Windows Forms in each thread, from Mono's thread dump (SIGQUIT, written to standard output).</summary>
+    Private Function ThreadDump() As String
+        Dim file As String = Path.GetTempFileName()
+        Using fs As New FileStream(file, FileMode.Create)
+            Console.Out.Flush()
+            Dim saved As Integer = dup(1)
+            dup2(CInt(fs.SafeFileHandle.DangerousGetHandle()), 1)
+            Diagnostics.Process.Start("kill", "-QUIT " & Diagnostics.Process.GetCurrentProcess().Id).WaitForExit()
+            Thread.Sleep(2000)
+            dup2(saved, 1)
+        End Using
+        Return String.Join(vbLf, IO.File.ReadAllLines(file).Where(Function(l) l.StartsWith("""") OrElse l.Contains("VelvaLin") OrElse l.Contains("Forms.") OrElse l.Contains("Monitor")))
+    End Function
 
     Public Sub Pump(ms As Integer)
         Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
