@@ -96,35 +96,30 @@ Public Class EditorsTests
 
     <Fact>
     Public Sub J18_InportChangedBeforeACallFieldIsLeft_NameChangedWithData_BothReadBackAfterReconnecting()
-        Dim dev = StartDevice()
-        Try
-            OnUi(Sub()
-                     Dim main = StartOnline(dev)
-                     main.mnuINPORTTrigger.PerformClick()
-                     Dim f = main.TRIGGEReditor
-                     f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
-                     f.cmbINPORTS.Text = "IN.DIG2" : Raise(f.cmbINPORTS, "OnLeave")
-                     Raise(f.txtCALL1, "OnLeave")
-                     f.cmdSAVE.PerformClick()
-                     f.lstTRIGGER.SelectedIndex = 2 : Raise(f.lstTRIGGER, "OnClick")
-                     f.cmbINPORTS.Text = "IN.DIG3" : Raise(f.cmbINPORTS, "OnLeave")
-                     f.txtTRGname.Text = "Door" : Raise(f.txtTRGname, "OnLeave")
-                     f.cmdSAVE.PerformClick()
-                     main.TRIGGEReditor = Nothing
-                     CloseMain(main)
+        WithDevice(Sub(dev)
+                       Dim main = StartOnline(dev)
+                       main.mnuINPORTTrigger.PerformClick()
+                       Dim f = main.TRIGGEReditor
+                       f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
+                       f.cmbINPORTS.Text = "IN.DIG2" : Raise(f.cmbINPORTS, "OnLeave")
+                       Raise(f.txtCALL1, "OnLeave")
+                       f.cmdSAVE.PerformClick()
+                       f.lstTRIGGER.SelectedIndex = 2 : Raise(f.lstTRIGGER, "OnClick")
+                       f.cmbINPORTS.Text = "IN.DIG3" : Raise(f.cmbINPORTS, "OnLeave")
+                       f.txtTRGname.Text = "Door" : Raise(f.txtTRGname, "OnLeave")
+                       f.cmdSAVE.PerformClick()
+                       main.TRIGGEReditor = Nothing
+                       CloseMain(main)
 
-                     main = StartOnline(dev)
-                     main.mnuINPORTTrigger.PerformClick()
-                     f = main.TRIGGEReditor
-                     Assert.Equal("T3 (Door)", f.lstTRIGGER.Items(2))
-                     f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
-                     Assert.Equal("IN.Dig:2", f.cmbINPORTS.Text)
-                     main.TRIGGEReditor = Nothing
-                     CloseMain(main)
-                 End Sub)
-        Finally
-            dev.Stop()
-        End Try
+                       main = StartOnline(dev)
+                       main.mnuINPORTTrigger.PerformClick()
+                       f = main.TRIGGEReditor
+                       Assert.Equal("T3 (Door)", f.lstTRIGGER.Items(2))
+                       f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
+                       Assert.Equal("IN.Dig:2", f.cmbINPORTS.Text)
+                       main.TRIGGEReditor = Nothing
+                       CloseMain(main)
+                   End Sub)
     End Sub
 
     <Fact>
@@ -158,23 +153,18 @@ Public Class EditorsTests
 
     <Fact>
     Public Sub J21_BusStepCallReadsBackFromTheDeviceAsEntered()
-        Dim dev = StartDevice()
-        Try
-            OnUi(Sub()
-                     Dim main = StartOnline(dev)
-                     Dim bus = EditStep(Of frmEDITbusCMD)(OpenSequences(main), 1, "BUS COMMAND")
-                     bus.cmbADR.Text = "Bus Adr: 3" : bus.cmbPAR1.Text = "S25"
-                     bus.cmdOK.PerformClick()
-                     NameIt("Bus")
-                     CloseMain(main)
+        WithDevice(Sub(dev)
+                       Dim main = StartOnline(dev)
+                       Dim bus = EditStep(Of frmEDITbusCMD)(OpenSequences(main), 1, "BUS COMMAND")
+                       bus.cmbADR.Text = "Bus Adr: 3" : bus.cmbPAR1.Text = "S25"
+                       bus.cmdOK.PerformClick()
+                       NameIt("Bus")
+                       CloseMain(main)
 
-                     main = StartOnline(dev)
-                     Assert.Equal("Send call S25 to Busadr: 3", SeqRow(Of TextBox)(OpenSequences(main), 1).Text)
-                     CloseMain(main)
-                 End Sub)
-        Finally
-            dev.Stop()
-        End Try
+                       main = StartOnline(dev)
+                       Assert.Equal("Send call S25 to Busadr: 3", SeqRow(Of TextBox)(OpenSequences(main), 1).Text)
+                       CloseMain(main)
+                   End Sub)
     End Sub
 
     <Fact>
@@ -205,30 +195,25 @@ Public Class EditorsTests
 
     <Fact>
     Public Sub J21_IrStepCapturedFromTheDeviceCutSavedAndReadBack()
-        Dim dev = StartDevice()
-        Try
-            OnUi(Sub()
-                     Dim main = StartOnline(dev)
-                     Dim dmx = DMXFACEconsole.DMXface
-                     Dim ir = EditStep(Of FrmIRcapture)(OpenSequences(main), 0, "INFRARED CAPTURE")
-                     ir.cmdCAPTURE1.PerformClick()
-                     Assert.Equal("Waiting for IR data", ir.cmdCAPTURE1.Text)
-                     Assert.True(dev.State.Input("ir d3 69 0d 0d 0d 28 0d 0d"))   ' an IR signal, as typed at the stand-in's console
-                     Assert.True(WaitFor(Function() ir.cmdCAPTURE1.Text = "Start capture", 3000))
-                     ' 50 us a pixel from x 50: edges at 387 (falling) and 398 (rising); a click between marks
-                     ' both, and Cut right ends the code after the rising one.
-                     Raise(ir.picCAPTURE1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 392, 60, 0))
-                     Assert.StartsWith("Timepoint:17.", ir.lbTIME1.Text)
-                     ir.cmdCUT1.PerformClick()
-                     ir.cmdSAVE.PerformClick()
-                     NameIt("Tv")
-                     Assert.Equal(COMM_ERRORS.OK, dmx.LOAD_SEQUENCE(0))
-                     Assert.Equal({CUShort(SEQtype.IR_CODE), 7US, 211US, 105US, 13US, 13US, 13US, 40US, 13US}, dmx.SEQUENCE(0).Data)
-                     CloseMain(main)
-                 End Sub)
-        Finally
-            dev.Stop()
-        End Try
+        WithDevice(Sub(dev)
+                       Dim main = StartOnline(dev)
+                       Dim dmx = DMXFACEconsole.DMXface
+                       Dim ir = EditStep(Of FrmIRcapture)(OpenSequences(main), 0, "INFRARED CAPTURE")
+                       ir.cmdCAPTURE1.PerformClick()
+                       Assert.Equal("Waiting for IR data", ir.cmdCAPTURE1.Text)
+                       Assert.True(dev.State.Input("ir d3 69 0d 0d 0d 28 0d 0d"))   ' an IR signal, as typed at the stand-in's console
+                       Assert.True(WaitFor(Function() ir.cmdCAPTURE1.Text = "Start capture", 3000))
+                       ' 50 us a pixel from x 50: edges at 387 (falling) and 398 (rising); a click between marks
+                       ' both, and Cut right ends the code after the rising one.
+                       Raise(ir.picCAPTURE1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 392, 60, 0))
+                       Assert.StartsWith("Timepoint:17.", ir.lbTIME1.Text)
+                       ir.cmdCUT1.PerformClick()
+                       ir.cmdSAVE.PerformClick()
+                       NameIt("Tv")
+                       Assert.Equal(COMM_ERRORS.OK, dmx.LOAD_SEQUENCE(0))
+                       Assert.Equal({CUShort(SEQtype.IR_CODE), 7US, 211US, 105US, 13US, 13US, 13US, 40US, 13US}, dmx.SEQUENCE(0).Data)
+                       CloseMain(main)
+                   End Sub)
     End Sub
 
     <Fact>

@@ -161,6 +161,16 @@ Public Module Device
         Return dev
     End Function
 
+    ''' <summary>Runs body on the UI thread with the device stand-in started, and stops the stand-in after it.</summary>
+    Public Sub WithDevice(body As Action(Of DeviceStandIn.DeviceServer))
+        Dim dev = StartDevice()
+        Try
+            OnUi(Sub() body(dev))
+        Finally
+            dev.Stop()
+        End Try
+    End Sub
+
     ''' <summary>Starts the program with lastCONNECTION.txt pointing at the stand-in, and waits until it has loaded the controller's data.</summary>
     Public Function StartOnline(dev As DeviceStandIn.DeviceServer, Optional data As String = Nothing) As FrmDMXFACE
         If data Is Nothing Then data = NewDataPath(LanConnection(dev.Port))

@@ -100,52 +100,42 @@ Public Class ProgramEditorTests
 
     <Fact>
     Public Sub J19_ProgramsLoadedFromTheDevice_StepSavedReloadedTestedAndCopied()
-        Dim dev = StartDevice()
-        dev.State.Programs(3) = New Byte(47) {}
-        dev.State.Programs(3)(0) = 2 : dev.State.Programs(3)(1) = 9 : dev.State.Programs(3)(2) = 33
-        Try
-            OnUi(Sub()
-                     Dim main = StartOnline(dev)
-                     Dim ed = OpenEditor(main)
-                     Assert.Equal("SET DMXout", Box(ed, 3, 0, 0).Text)
-                     Assert.Equal("to value 33", Box(ed, 3, 0, 2).Text.ToLower())
-                     EditSaveReloadTestCopy(main, dev)
-                     CloseMain(main)
-                 End Sub)
-        Finally
-            dev.Stop()
-        End Try
+        WithDevice(Sub(dev)
+                       dev.State.Programs(3) = New Byte(47) {}
+                       dev.State.Programs(3)(0) = 2 : dev.State.Programs(3)(1) = 9 : dev.State.Programs(3)(2) = 33
+                       Dim main = StartOnline(dev)
+                       Dim ed = OpenEditor(main)
+                       Assert.Equal("SET DMXout", Box(ed, 3, 0, 0).Text)
+                       Assert.Equal("to value 33", Box(ed, 3, 0, 2).Text.ToLower())
+                       EditSaveReloadTestCopy(main, dev)
+                       CloseMain(main)
+                   End Sub)
     End Sub
 
     <Fact>
     Public Sub J19_StepThatDoesNotCompileIsReportedAndNotSaved()
-        Dim dev = StartDevice()
-        Try
-            OnUi(Sub()
-                     Dim main = StartOnline(dev)
-                     Dim ed = OpenEditor(main)
-                     For Each bad In {({"SET DMXout", "DMX.Out:9999"}, "Illegal DMX.Out channel number"), ({"NO SUCH STEP"}, "Command not found")}
-                         TypeStep(ed, bad.Item1)
-                         Dim said As String = Nothing
-                         Dim t As New Windows.Forms.Timer With {.Interval = 50}
-                         AddHandler t.Tick, Sub()
-                                                Dim m = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal AndAlso x.Visible)
-                                                If m Is Nothing Then Return
-                                                t.Stop()
-                                                said = Field(Of String)(m, "msgbox_text")
-                                                m.Close()
-                                            End Sub
-                         t.Start()
-                         Field(Of Button())(ed, "cmdSAVE")(0).PerformClick()
-                         Assert.StartsWith(bad.Item2 & " Program:1 Line:1", said)
-                         Assert.False(dev.State.Programs.ContainsKey(0))
-                         Assert.Empty(Application.OpenForms.OfType(Of frmTEXTinput)())
-                     Next
-                     CloseMain(main)
-                 End Sub)
-        Finally
-            dev.Stop()
-        End Try
+        WithDevice(Sub(dev)
+                       Dim main = StartOnline(dev)
+                       Dim ed = OpenEditor(main)
+                       For Each bad In {({"SET DMXout", "DMX.Out:9999"}, "Illegal DMX.Out channel number"), ({"NO SUCH STEP"}, "Command not found")}
+                           TypeStep(ed, bad.Item1)
+                           Dim said As String = Nothing
+                           Dim t As New Windows.Forms.Timer With {.Interval = 50}
+                           AddHandler t.Tick, Sub()
+                                                  Dim m = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                                                  If m Is Nothing Then Return
+                                                  t.Stop()
+                                                  said = Field(Of String)(m, "msgbox_text")
+                                                  m.Close()
+                                              End Sub
+                           t.Start()
+                           Field(Of Button())(ed, "cmdSAVE")(0).PerformClick()
+                           Assert.StartsWith(bad.Item2 & " Program:1 Line:1", said)
+                           Assert.False(dev.State.Programs.ContainsKey(0))
+                           Assert.Empty(Application.OpenForms.OfType(Of frmTEXTinput)())
+                       Next
+                       CloseMain(main)
+                   End Sub)
     End Sub
 
     Private Shared Function EditTasks(ed As FrmPROGRAMMEDITOR, ParamArray progTime As String()) As FrmTASKproEDIT
@@ -161,27 +151,22 @@ Public Class ProgramEditorTests
 
     <Fact>
     Public Sub J20_TaskSavedToTheDeviceShownAndReadBack()
-        Dim dev = StartDevice()
-        Try
-            OnUi(Sub()
-                     Dim main = StartOnline(dev)
-                     Dim ed = OpenEditor(main)
-                     EditTasks(ed, "P2", "1.5 Sec.").cmdSAVE.PerformClick()
-                     Assert.Equal(&H1010, CInt(DMXFACEconsole.DMXface.SETUP.TASK_OBJECT(0)))
-                     Assert.Equal(1500, DMXFACEconsole.DMXface.SETUP.TASK_TIME(0))
-                     Assert.Equal("TASK1: 1.5 Sec. - P2", Field(Of Label())(ed, "lbTASKpro")(0).Text)
-                     Assert.Equal({0, 60, 225}, dev.State.Settings("3").Take(3).Select(Function(b) CInt(b)))
-                     Dim tk = EditTasks(ed)
-                     Assert.Equal("P2", Field(Of TextBox())(tk, "txtPROG")(0).Text)
-                     Assert.Equal("1.5 Sec.", Field(Of TextBox())(tk, "txtTIME")(0).Text)
-                     ' saved again unchanged, what the form shows stays the same time
-                     tk.cmdSAVE.PerformClick()
-                     Assert.Equal("1.5 Sec.", Field(Of TextBox())(EditTasks(ed), "txtTIME")(0).Text)
-                     CloseMain(main)
-                 End Sub)
-        Finally
-            dev.Stop()
-        End Try
+        WithDevice(Sub(dev)
+                       Dim main = StartOnline(dev)
+                       Dim ed = OpenEditor(main)
+                       EditTasks(ed, "P2", "1.5 Sec.").cmdSAVE.PerformClick()
+                       Assert.Equal(&H1010, CInt(DMXFACEconsole.DMXface.SETUP.TASK_OBJECT(0)))
+                       Assert.Equal(1500, DMXFACEconsole.DMXface.SETUP.TASK_TIME(0))
+                       Assert.Equal("TASK1: 1.5 Sec. - P2", Field(Of Label())(ed, "lbTASKpro")(0).Text)
+                       Assert.Equal({0, 60, 225}, dev.State.Settings("3").Take(3).Select(Function(b) CInt(b)))
+                       Dim tk = EditTasks(ed)
+                       Assert.Equal("P2", Field(Of TextBox())(tk, "txtPROG")(0).Text)
+                       Assert.Equal("1.5 Sec.", Field(Of TextBox())(tk, "txtTIME")(0).Text)
+                       ' saved again unchanged, what the form shows stays the same time
+                       tk.cmdSAVE.PerformClick()
+                       Assert.Equal("1.5 Sec.", Field(Of TextBox())(EditTasks(ed), "txtTIME")(0).Text)
+                       CloseMain(main)
+                   End Sub)
     End Sub
 
     <Fact>

@@ -164,40 +164,35 @@ Public Class TimelineLcdTests
 
     <Fact>
     Public Sub J32_MoveATimelineAndAnLcdPageRewritesReferences()
-        Dim dev = StartDevice()
-        Try
-            OnUi(Sub()
-                     Dim main = StartOnline(dev)
-                     Dim dmx = DMXFACEconsole.DMXface
-                     dmx.TIMELINE(1).ENTRY(0).EVENT_TIME = 60 : dmx.TIMELINE(1).ENTRY(0).CALL_OBJECTS0 = ObjectNr.SCENE + 5
-                     dmx.SAVE_TIMELINE_TEXT(1, "Intro")
-                     dmx.LCD_DATA.LCDpage(1).OBJ(2).TEXT = "Go"
-                     dmx.SAVE_LCDPAGE_TEXT(1, "Menu")
-                     dmx.LCD_DATA.LCDpage(0).OBJ(0).OBJ_CONTROL = ObjectNr.LCDPAGE + 1
-                     For Each saved In {dmx.SAVE_TIMELINE(1), dmx.SAVE_LCDPAGE(1), dmx.SAVE_LCDPAGE(0)}
-                         Assert.Equal(COMM_ERRORS.OK, saved)
-                     Next
-                     main.MnuObjectMove.PerformClick()
-                     Dim f As FrmObjectMove = Application.OpenForms.OfType(Of FrmObjectMove)().First()
-                     For Each m In {({ObjectNr.TIMELINE + 1, ObjectNr.TIMELINE + 3}), ({ObjectNr.LCDPAGE + 1, ObjectNr.LCDPAGE + 4})}
-                         f.DG.Rows.Add(DMXfaceLIB.OBJECTtoTEXT(m(0), False, "", False), DMXfaceLIB.OBJECTtoTEXT(m(1), False, "", False))
-                     Next
-                     f.CmdExecuteMove.PerformClick()
-                     Assert.Equal(60, dmx.TIMELINE(3).ENTRY(0).EVENT_TIME)
-                     Assert.Equal(ObjectNr.SCENE + 5, dmx.TIMELINE(3).ENTRY(0).CALL_OBJECTS0)
-                     Assert.Equal("Intro", dmx.TIMELINE(3).Text)
-                     Assert.StartsWith("Intro", Text.Encoding.ASCII.GetString(dev.State.GetText(ObjectNr.TIMELINE + 3)))
-                     Assert.Equal(0, dev.State.GetText(ObjectNr.TIMELINE + 1)(0))
-                     Assert.Equal(65535, dmx.TIMELINE(1).ENTRY(0).EVENT_TIME)
-                     Assert.Equal("Go", dmx.LCD_DATA.LCDpage(4).OBJ(2).TEXT)
-                     Assert.Equal("Menu", dmx.LCD_DATA.LCDpage(4).TEXT)
-                     Assert.Equal("", dmx.LCD_DATA.LCDpage(1).TEXT)
-                     Assert.Equal(CInt(ObjectNr.LCDPAGE + 4), CInt(dmx.LCD_DATA.LCDpage(0).OBJ(0).OBJ_CONTROL))
-                     CloseMain(main)
-                 End Sub)
-        Finally
-            dev.Stop()
-        End Try
+        WithDevice(Sub(dev)
+                       Dim main = StartOnline(dev)
+                       Dim dmx = DMXFACEconsole.DMXface
+                       dmx.TIMELINE(1).ENTRY(0).EVENT_TIME = 60 : dmx.TIMELINE(1).ENTRY(0).CALL_OBJECTS0 = ObjectNr.SCENE + 5
+                       dmx.SAVE_TIMELINE_TEXT(1, "Intro")
+                       dmx.LCD_DATA.LCDpage(1).OBJ(2).TEXT = "Go"
+                       dmx.SAVE_LCDPAGE_TEXT(1, "Menu")
+                       dmx.LCD_DATA.LCDpage(0).OBJ(0).OBJ_CONTROL = ObjectNr.LCDPAGE + 1
+                       For Each saved In {dmx.SAVE_TIMELINE(1), dmx.SAVE_LCDPAGE(1), dmx.SAVE_LCDPAGE(0)}
+                           Assert.Equal(COMM_ERRORS.OK, saved)
+                       Next
+                       main.MnuObjectMove.PerformClick()
+                       Dim f As FrmObjectMove = Application.OpenForms.OfType(Of FrmObjectMove)().First()
+                       For Each m In {({ObjectNr.TIMELINE + 1, ObjectNr.TIMELINE + 3}), ({ObjectNr.LCDPAGE + 1, ObjectNr.LCDPAGE + 4})}
+                           f.DG.Rows.Add(DMXfaceLIB.OBJECTtoTEXT(m(0), False, "", False), DMXfaceLIB.OBJECTtoTEXT(m(1), False, "", False))
+                       Next
+                       f.CmdExecuteMove.PerformClick()
+                       Assert.Equal(60, dmx.TIMELINE(3).ENTRY(0).EVENT_TIME)
+                       Assert.Equal(ObjectNr.SCENE + 5, dmx.TIMELINE(3).ENTRY(0).CALL_OBJECTS0)
+                       Assert.Equal("Intro", dmx.TIMELINE(3).Text)
+                       Assert.StartsWith("Intro", Text.Encoding.ASCII.GetString(dev.State.GetText(ObjectNr.TIMELINE + 3)))
+                       Assert.Equal(0, dev.State.GetText(ObjectNr.TIMELINE + 1)(0))
+                       Assert.Equal(65535, dmx.TIMELINE(1).ENTRY(0).EVENT_TIME)
+                       Assert.Equal("Go", dmx.LCD_DATA.LCDpage(4).OBJ(2).TEXT)
+                       Assert.Equal("Menu", dmx.LCD_DATA.LCDpage(4).TEXT)
+                       Assert.Equal("", dmx.LCD_DATA.LCDpage(1).TEXT)
+                       Assert.Equal(CInt(ObjectNr.LCDPAGE + 4), CInt(dmx.LCD_DATA.LCDpage(0).OBJ(0).OBJ_CONTROL))
+                       CloseMain(main)
+                   End Sub)
     End Sub
 
     <Fact>
