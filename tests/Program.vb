@@ -50,8 +50,8 @@ Public Module Program
                            done.Set()
                        End Try
                    End Sub)
-        ' A modal message box would block the thread for good: such a test fails after two minutes.
-        If Not done.Wait(120000) Then
+        ' A modal message box would block the thread for good: such a test fails after a minute.
+        If Not done.Wait(60000) Then
             UiWork = Nothing
             Throw New TimeoutException("the UI thread is blocked (a message box?); open: " &
                                        String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'")) &
