@@ -77,17 +77,18 @@ Public Module Program
         Return String.Join(vbLf, IO.File.ReadAllLines(file).Where(Function(l) l.StartsWith("""") OrElse l.Contains("VelvaLin") OrElse l.Contains("Forms.") OrElse l.Contains("Monitor")))
     End Function
 
+    ' Waits are timed by a Stopwatch, not the wall clock, which a machine may set forward while the tests run.
     Public Sub Pump(ms As Integer)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While DateTime.Now < until
+        Dim clock = Diagnostics.Stopwatch.StartNew()
+        While clock.ElapsedMilliseconds < ms
             Application.DoEvents()
             Thread.Sleep(5)
         End While
     End Sub
 
     Public Function WaitFor(cond As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While DateTime.Now < until
+        Dim clock = Diagnostics.Stopwatch.StartNew()
+        While clock.ElapsedMilliseconds < ms
             Application.DoEvents()
             If cond() Then Return True
             Thread.Sleep(5)
