@@ -416,8 +416,9 @@ Partial Public Class FrmTRIGGERnew
         VAL = 0
 
         POBJ = TEXTtoOBJECT(cmbINPORTS.Text, PIbuf, "", ALLOW_INPORTandBUSPORT, "IN.DIG", False)
-        ' Port numbers are stored one-based, so 0 means no input port is set.
-        PI_NR = ObjectToPortOld(POBJ) + 1
+        ' Port numbers are stored one-based, so 0 means no input port is set. Anything that is not
+        ' a port gives 255, which wraps to 0.
+        PI_NR = (ObjectToPortOld(POBJ) + 1) And 255
         cmbINPORTS.Text = PIbuf
 
 

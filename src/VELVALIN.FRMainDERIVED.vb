@@ -509,7 +509,7 @@ nachzaehlen:
             If S > 0 And S < DMXFACEconsole.DMXface.SCENE.Count Then
                 ' An earlier scene of this run that lies within the deviations is reused. S is
                 ' then stepped back so that SCENE(S) is free for the next group.
-                For J = firstSCENEnr To S - 1
+                For J = firstSCENEnr - 1 To S - 1
                     If CHECKsimilarSCENE(BufferScene, DMXFACEconsole.DMXface.SCENE(J), channelABWEICHUNG, fadeABWEICHUNG) Then
                         ZIEL = J
                         Exit For

@@ -100,28 +100,28 @@ Public Class DeviceJobsTests
                        frm.txtDMXchannels.Text = "16"
                        frm.cmdSTART.PerformClick()
                        Pump(300)
-                       ' DMX IN as typed at the stand-in's console
-                       Assert.True(dev.State.Input("dmx 1 200") And dev.State.Input("dmx 2 144"))
-                       Pump(1100)
-                       Assert.True(dev.State.Input("dmx 5 255"))
-                       Pump(1100)
+                       ' DMX IN as typed at the stand-in's console: the looks A, B, A, B
+                       For Each look In {"200", "0", "200", "0"}
+                           Assert.True(dev.State.Input("dmx 1 " & look) And dev.State.Input("dmx 2 " & If(look = "0", "0", "144")))
+                           Pump(1100)
+                       Next
                        frm.cmdSTOP.PerformClick()
-                       Assert.Equal(3, frm.DG.Rows.Count)
+                       Assert.Equal(8, frm.DG.Rows.Count)
                        frm.txtFIRSTscene.Text = "20"
                        frm.txtTIMELINE.Text = "2"
                        frm.cmdSZENES.PerformClick()
                        frm.cmdWRITE.PerformClick()
                        Assert.Equal("Data written", frm.lbSTATUS.Text)
-                       ' scene 20: channels 1 and 2, scene 21: channel 5, on the controller
+                       ' scene 20: channels 1 and 2 up, scene 21: both down, on the controller
                        Dim s20 = dev.State.GetObject(19), s21 = dev.State.GetObject(20)
                        Assert.Equal({200, &H90}, {CInt(s20(238)), CInt(s20(239))})
                        Assert.Equal(3, s20(110) And &H1F)
-                       Assert.Equal(&H10, s21(110) And &H1F)
-                       Assert.Equal(&HFF, CInt(s21(242)))
-                       ' timeline 2 calls scene 20, then scene 21 about a second later
+                       Assert.Equal(3, s21(110) And &H1F)
+                       Assert.Equal({0, 0}, {CInt(s21(238)), CInt(s21(239))})
+                       ' timeline 2 calls scene 20, then scene 21 about a second later; the looks that come back reuse them
                        Dim tl = dev.State.GetObject(&H4001)
-                       Assert.Equal({20, 0}, {CInt(tl(2)), CInt(tl(3))})
-                       Assert.Equal({21, 0}, {CInt(tl(6)), CInt(tl(7))})
+                       Assert.Equal({20, 21, 20, 21}, {CInt(tl(2)), CInt(tl(6)), CInt(tl(10)), CInt(tl(14))})
+                       Assert.Equal({0, 0}, {CInt(tl(3)), CInt(tl(7))})
                        Dim t0 = tl(0) * 256 + tl(1), t1 = tl(4) * 256 + tl(5)
                        Assert.InRange(t1 - t0, 17, 27)
                        CloseMain(main)

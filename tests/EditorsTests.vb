@@ -95,7 +95,7 @@ Public Class EditorsTests
     End Sub
 
     <Fact>
-    Public Sub J18_InportChangedBeforeACallFieldIsLeft_NameChangedWithData_BothReadBackAfterReconnecting()
+    Public Sub J18_InportChangedBeforeACallFieldIsLeft_NameChangedWithData_PortRemoved_AllReadBackAfterReconnecting()
         WithDevice(Sub(dev)
                        Dim main = StartOnline(dev)
                        main.mnuINPORTTrigger.PerformClick()
@@ -108,6 +108,14 @@ Public Class EditorsTests
                        f.cmbINPORTS.Text = "IN.DIG3" : Raise(f.cmbINPORTS, "OnLeave")
                        f.txtTRGname.Text = "Door" : Raise(f.txtTRGname, "OnLeave")
                        f.cmdSAVE.PerformClick()
+                       ' a trigger whose port is removed is saved with no port and keeps its call
+                       f.lstTRIGGER.SelectedIndex = 3 : Raise(f.lstTRIGGER, "OnClick")
+                       f.txtCALL1.Text = "S5" : Raise(f.txtCALL1, "OnLeave")
+                       f.cmbINPORTS.Text = "IN.DIG4" : Raise(f.cmbINPORTS, "OnLeave")
+                       f.cmdSAVE.PerformClick()
+                       f.cmdCLEARinport.PerformClick()
+                       f.cmdSAVE.PerformClick()
+                       Assert.Equal(0, dev.State.Triggers(3)(0))
                        main.TRIGGEReditor = Nothing
                        CloseMain(main)
 
@@ -117,6 +125,8 @@ Public Class EditorsTests
                        Assert.Equal("T3 (Door)", f.lstTRIGGER.Items(2))
                        f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
                        Assert.Equal("IN.Dig:2", f.cmbINPORTS.Text)
+                       f.lstTRIGGER.SelectedIndex = 3 : Raise(f.lstTRIGGER, "OnClick")
+                       Assert.Equal({"", "S5"}, {f.cmbINPORTS.Text, f.txtCALL1.Text})
                        main.TRIGGEReditor = Nothing
                        CloseMain(main)
                    End Sub)
