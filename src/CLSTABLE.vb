@@ -60,6 +60,7 @@ Public Class ClsTABLE 'uses 128 Bytes
         Public Function READtoSTRING() As String
             ' Gives exactly 10 chars only while TEXT has at most 8 chars, since PadRight never
             ' shortens.
+            If Not USED Then Return New String(Chr(255), 10)
             Return Chr(WERT >> 8) & Chr(WERT And 255) & TEXT.PadRight(8, Chr(0))
         End Function '(10 chars)
 
