@@ -466,18 +466,23 @@ Public Class COMM_CHANNEL
 
       RECEIVEdata = ""
       frame = DevRECEIVE()  'versucht event. empfangene Bytes zu lesen
-      If frame = COMM_ERRORS.OK Then rxBUF &= RECEIVEdata
+      If Not frame = COMM_ERRORS.OK Then
+        DevRETURNCODE = frame
+        SCANBUS = frame
+        Exit Function
+      End If
+      rxBUF &= RECEIVEdata
 
       Do While rxBUF.Length > 0   'solange alle Bytes aus rxBuf abarbeiten bis kein Byte mehr vorhanden ist
         Select Case RXTState
           Case TX_STATUS.waitSTX
-            If rxBUF.Chars(0) = Chr(2) Then      '<STX>
+            If rxBUF.Chars(0) = Chr(2) AndAlso anzBUSdevices < toADDRESS Then      '<STX>
               ' anzBUSdevices starts at -1, so the first STX or SOH stores into index 0. The +1
               ' after the loop turns the last index into a count.
               anzBUSdevices += 1
               rxBUF = Mid(rxBUF, 2)
               RXTState = TX_STATUS.waitLEN8
-            ElseIf rxBUF.Chars(0) = Chr(1) Then '<SOH>
+            ElseIf rxBUF.Chars(0) = Chr(1) AndAlso anzBUSdevices < toADDRESS Then '<SOH>
               anzBUSdevices += 1
               rxBUF = Mid(rxBUF, 2)
               RXTState = TX_STATUS.waitLEN16low
@@ -528,6 +533,7 @@ Public Class COMM_CHANNEL
       For i = 0 To anzBUSdevices - 1
         BUSdevices.BUSADDRESS(i) = CInt(BUSFromADR(i))
         MODELDEFerror = False
+        If BUSdatabuf(i) Is Nothing Then BUSdatabuf(i) = ""
         If BUSdatabuf(i).Length >= 2 Then
           Dim STRINGend As String = Mid(BUSdatabuf(i), BUSdatabuf(i).Length - 1, 1)
           MODELcode = Mid(BUSdatabuf(i), BUSdatabuf(i).Length, 1)
@@ -814,11 +820,15 @@ Public Class COMM_CHANNEL
               i += 1
               RXLeN -= 1
             Case TX_STATUS.waitDATA
-              RXDATA.DATA = RXDATA.DATA & RECEIVEdata.Chars(i)
-              If RXDATA.DATA.Length >= RXLeN Then
+              If RXLeN <= 0 Then
                 RXTState = TX_STATUS.waitETX
+              Else
+                RXDATA.DATA = RXDATA.DATA & RECEIVEdata.Chars(i)
+                If RXDATA.DATA.Length >= RXLeN Then
+                  RXTState = TX_STATUS.waitETX
+                End If
+                i += 1
               End If
-              i += 1
             Case TX_STATUS.waitETX
               If RECEIVEdata.Chars(i) = Chr(3) Then
                 ' i points at the ETX with a zero-based index, while Mid counts from 1, so i + 2
@@ -1032,27 +1042,35 @@ Public Class COMM_CHANNEL
         ' any failure leaves CLOSED_ERR.
         h = CType(FT_ResetDevice(usbHANDLE), COMM_ERRORS)
         If Not h = COMM_ERRORS.OK Then
+          FT_Close(usbHANDLE)
+          usbHANDLE = -1
           CONN_STATUS = G_STATUS.CLOSED_ERR
           DevRETURNCODE = h
           Return h
         End If
         h = CType(FT_SetBaudRate(usbHANDLE, ComBAUDRATE), COMM_ERRORS)
         If Not h = COMM_ERRORS.OK Then
+          FT_Close(usbHANDLE)
+          usbHANDLE = -1
           CONN_STATUS = G_STATUS.CLOSED_ERR
           DevRETURNCODE = h
           Return h
         End If
         h = CType(FT_SetFlowControl(usbHANDLE, FT_FLOW_NONE, 0, 0), COMM_ERRORS)
         If Not h = COMM_ERRORS.OK Then
+          FT_Close(usbHANDLE)
+          usbHANDLE = -1
           CONN_STATUS = G_STATUS.CLOSED_ERR
           DevRETURNCODE = h
           Return h
 
         End If
-        ComSTOPBITS = FT_STOP_BITS_1
-        If ComSTOPBITS = StopBits.Two Then ComSTOPBITS = StopBits.Two
-        h = CType(FT_SetDataCharacteristics(usbHANDLE, ComDATABITS, ComSTOPBITS, ComPARITY), COMM_ERRORS)
+        Dim FTstopBITS As Integer = FT_STOP_BITS_1
+        If ComSTOPBITS = StopBits.Two Then FTstopBITS = FT_STOP_BITS_2
+        h = CType(FT_SetDataCharacteristics(usbHANDLE, ComDATABITS, FTstopBITS, ComPARITY), COMM_ERRORS)
         If Not h = COMM_ERRORS.OK Then
+          FT_Close(usbHANDLE)
+          usbHANDLE = -1
           CONN_STATUS = G_STATUS.CLOSED_ERR
           DevRETURNCODE = h
           Return h
