@@ -386,14 +386,16 @@ Partial Public Class ClsDMXface
         For xx = 0 To 7
             INPORT(xx).ANALOG = Asc(nResp(16 + xx))
         Next
-        BUSPORT(0).ANALOG = Asc(nResp(24))
-        BUSPORT(1).ANALOG = Asc(nResp(25))
-        BUSPORT(8).ANALOG = Asc(nResp(26))
-        BUSPORT(9).ANALOG = Asc(nResp(27))
-        BUSPORT(16).ANALOG = Asc(nResp(28))
-        BUSPORT(17).ANALOG = Asc(nResp(29))
-        BUSPORT(24).ANALOG = Asc(nResp(30))
-        BUSPORT(25).ANALOG = Asc(nResp(31))
+        If BUSPORT.Length > 0 Then
+            BUSPORT(0).ANALOG = Asc(nResp(24))
+            BUSPORT(1).ANALOG = Asc(nResp(25))
+            BUSPORT(8).ANALOG = Asc(nResp(26))
+            BUSPORT(9).ANALOG = Asc(nResp(27))
+            BUSPORT(16).ANALOG = Asc(nResp(28))
+            BUSPORT(17).ANALOG = Asc(nResp(29))
+            BUSPORT(24).ANALOG = Asc(nResp(30))
+            BUSPORT(25).ANALOG = Asc(nResp(31))
+        End If
 
         'OK, now channelvalues
         For xx = 0 To NRofCHANNELS - 1
