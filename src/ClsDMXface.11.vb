@@ -100,12 +100,13 @@ Partial Public Class ClsDMXface
         Select Case TYP
             Case 8192
                 Try
-                    ' A short answer throws here and is swallowed, leaving RETURNvalue and
-                    ' RETURNstring as the caller passed them while OK is still returned.
+                    ' A short answer throws here and returns OTHERerror, leaving RETURNvalue and
+                    ' RETURNstring as the caller passed them.
                     VAL = Asc(ANS(2))   ' get VAL
                     RETURNvalue = VAL
                     RETURNstring = Mid$(ANS, 4)
                 Catch ex As Exception
+                    Return COMM_ERRORS.OTHERerror
                 End Try
             Case 32768, 33280, 34816, 35328
                 Try
@@ -113,6 +114,7 @@ Partial Public Class ClsDMXface
                     RETURNvalue = VAL
                     RETURNstring = Mid$(ANS, 3)
                 Catch ex As Exception
+                    Return COMM_ERRORS.OTHERerror
                 End Try
 
         End Select
@@ -610,10 +612,10 @@ Partial Public Class ClsDMXface
         'set Name
         '
         If Not OnlyChangeBits Or Source_Setup.ChangeBits And ClsSETUP.SetupBits.DMXfaceName Then
-            ' The name is taken from this instance's SETUP, not Source_Setup, and an empty
+            ' The name is taken from Source_Setup, and an empty
             ' name is sent as a single null character.
-            If SETUP.DMXfaceName = "" Then SETUP.DMXfaceName = New String(vbNullChar, 1)
-            If MyCOMM.SEND("M" & Chr(1) & SETUP.DMXfaceName, Answer, 200, MyBUSADDRESS) Then
+            If Source_Setup.DMXfaceName = "" Then Source_Setup.DMXfaceName = New String(vbNullChar, 1)
+            If MyCOMM.SEND("M" & Chr(1) & Source_Setup.DMXfaceName, Answer, 200, MyBUSADDRESS) Then
                 ERROR_MASK += ClsSETUP.SetupBits.DMXfaceName
             End If
         End If
