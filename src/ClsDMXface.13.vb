@@ -148,7 +148,7 @@ Partial Public Class ClsDMXface
                 For sockNR As Integer = 0 To 6
                     ' Socket blocks start at field 12; each SOCKn tag is followed by mode, data
                     ' destination, IP and port.
-                    For n As Integer = 12 To MyStringArray.Length
+                    For n As Integer = 12 To MyStringArray.Length - 5
                         If MyStringArray(n) = "SOCK" & CStr(sockNR) Then
                             .NW_SOCKET_MODE(sockNR) = Val(MyStringArray(n + 1))
                             .NW_SOCKET_DATADEST(sockNR) = Val(MyStringArray(n + 2))
@@ -409,9 +409,9 @@ Partial Public Class ClsDMXface
             If MyRXstring.Length >= 32 Then
                 DATA_ARRAY.BUS_NAME = TrimAndRemoveCHR0(Mid(MyRXstring, 1, 32))
                 MyRXstring = Mid(MyRXstring, 32 + 1)
-                ' A single trailing byte is never parsed because the loop needs two. CInt rounds
-                ' half to even, so 5 bytes size the array for 2 elements and 7 bytes for 4.
-                Dim ElementsCount As Integer = CInt(MyRXstring.Length / 2)
+                ' A single trailing byte is never parsed because the loop needs two. Integer
+                ' division drops it, so 5 bytes size the array for 2 elements and 7 bytes for 3.
+                Dim ElementsCount As Integer = MyRXstring.Length \ 2
                 If ElementsCount = 0 Then
                     DATA_ARRAY.IS_AVAILABLE = True
                     Return COMM_ERRORS.OK
