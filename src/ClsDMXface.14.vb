@@ -545,7 +545,7 @@ Partial Public Class ClsDMXface
         Dim S As COMM_ERRORS
         ' The two halves carry entries 0..127 and 128..255, matching the two blocks that
         ' LOAD_TIMELINE reads.
-        If (Version < 5.4F) Then
+        If (Version < 5.41F) Then
             Dim CMDlo As String = Chr(&H19) & Chr(1) & Chr(INDEX * 2)
             Dim CMDhi As String = Chr(&H19) & Chr(1) & Chr(INDEX * 2 + 1)
             CMDlo &= TIMELINE(INDEX).TimelineToTxString(0, 127)
