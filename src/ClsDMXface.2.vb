@@ -512,7 +512,7 @@ Partial Public Class ClsDMXface
         ' trailer fields. With DMX_LIMIT_SCENE = 224, RECVDlen is 448 and the fade byte sits at
         ' offset 448.
         Dim RECVDlen As Integer = (DMX_LIMIT_SCENE * 2)
-        If (RetSTR.Length < (RECVDlen + 11)) Then
+        If (RetSTR.Length < (RECVDlen + 17)) Then
             Return COMM_ERRORS.Non_Expected_Data_Received
         End If
         ' The ANSI code page of Chr/Asc is used. The byte offsets below assume one byte
