@@ -160,6 +160,8 @@ Partial Public Class ClsDMXface
         If IsNothing(FromScene) Then
             Return INVALID_INDEX
         End If
+        If OfflineMode Then Return OK
+        If IsNothing(MyCOMM) Then Return INVALID_INDEX
         With FromScene
             Dim INT2 As UShort = CUShort(.MyIndex)
             COMMAND = "(" & Chr(160) & Chr(INT2 >> 8) & Chr(INT2 And &HFF) ' command <INT_1
@@ -326,6 +328,7 @@ Partial Public Class ClsDMXface
             ' encoding Load_Scene_Object uses to unpack them.
             COMMAND += System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetString(DATAout)
             response = MyCOMM.SEND(COMMAND, Data, 500, MyBUSADDRESS)
+            If response = COMM_ERRORS.OK Then .HasChanged = False
             Return response
 
         End With
@@ -345,6 +348,7 @@ Partial Public Class ClsDMXface
             Dim result As COMM_ERRORS
             result = MyCOMM.SEND("c" & Chr(index), RESPONSE, 250, MyBUSADDRESS)
             If result <> COMM_ERRORS.OK Then Return result
+            If Len(RESPONSE) < 9 Then Return NON_EXPECTED_DATA_RECEIVED
 
             'check complete dataset is received
             If RESPONSE.Length >= 324 Then big_scene_flags = True
