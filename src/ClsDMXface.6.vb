@@ -305,6 +305,7 @@ Partial Public Class ClsDMXface
             OFFLINE.IO_CALL_TRIGGER_EVENT(TRIGGER_IDX)
             Return COMM_ERRORS.OK
         End If
+        If IsNothing(MyCOMM) Then Return COMM_ERRORS.Invalid_Index
         Dim ReadString As String = ""
         Return MyCOMM.SEND(ChrW(&H16) & Chr(TRIGGER_IDX), ReadString, 100, MyBUSADDRESS)
     End Function
