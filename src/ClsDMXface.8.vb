@@ -183,7 +183,7 @@ Partial Public Class ClsDMXface
             Loop
             E = Me.MyCOMM.SEND(SENDtext, REC, 1000, MyBUSADDRESS)
             If E <> COMM_ERRORS.OK Then Return E
-            If displayIndex >= maxCOUNT Then Exit Do
+            If displayIndex >= maxCOUNT And SourceChangeDone = False Then Exit Do
             Startobject += 1
         Loop
         Return COMM_ERRORS.OK
@@ -306,10 +306,13 @@ Partial Public Class ClsDMXface
             Dim Objectnr As UInt16 = &H1000 + (PROGindex << 4) 'each program has a start-object, therefore objects are in blocks of 0x0f (15 objects) for the text plus one block for the icon
             Return Me.SAVE_OBJECT_TEXT(Objectnr, PROGRAM(PROGindex).TEXT)
 
+        ElseIf Me.Version >= 5.4 Then
+            Return Me.SAVE_TEXTPAGE_OBJECT(&HB819US, Me.PROGRAM, 0, -1, Nothing)
+
         Else
-            'only for version < 5.5
+            'only for version < 5.4
             Dim LCMindex As Integer = 200
-            ' Before 5.5, program texts sit four to a 128-character page starting at page 200. For
+            ' Before 5.4, program texts sit four to a 128-character page starting at page 200. For
             ' example, program 6 goes to page 201 together with programs 4 to 7, so the whole
             ' group is rewritten.
             Dim TextPageIndex As Integer = (PROGindex >> 2) + LCMindex
@@ -409,9 +412,9 @@ Partial Public Class ClsDMXface
     End Function
 
     Public Function CreateSetupStringFromProgram(ByRef FromProgram As ClsPROGRAM, Optional WithText As Boolean = False) As String
-        ' The prefix is "PRG", four hex digits of MyIndex and ":", 8 characters in all, which
-        ' CreateProgramfromSetupString relies on when it reads from position 4 and 9. For example,
-        ' index 10 gives "PRG000A:".
+        ' The prefix is "PRG", four hex digits of MyIndex and ":", 8 characters in all;
+        ' CreateProgramfromSetupString reads the index from position 4 and the data after the ":".
+        ' For example, index 10 gives "PRG000A:".
         Dim SETUPstring As String = "PRG" + DMXfaceLIB.INTtoHEX16(FromProgram.MyIndex) + ":"
 
         With FromProgram
@@ -481,7 +484,7 @@ Partial Public Class ClsDMXface
             End If
         End If
 
-        DMXfaceLIB.ARRAYfromHEXstring(Mid(FILESTRING, 9), RES, -1)
+        DMXfaceLIB.ARRAYfromHEXstring(Mid(FILESTRING, InStr(FILESTRING, ":") + 1), RES, -1)
 
         RESindex = 0
         ' 16 bytes means 4 lines of 4 bytes, 24 bytes means 6 lines of 4, and 48 bytes follows the
