@@ -107,7 +107,7 @@ Partial Public Class ClsDMXface
                 ' Here the pattern covers only ports 8..15, one bit each in options 0 and 1. Both
                 ' the old and the new port must lie in that range, otherwise the pattern is left
                 ' as it is.
-                If oldTYPE = &H8000 AndAlso (n < 16 And nullOBJECT < 16 And (n > 7 And nullOBJECT > 7)) Then
+                If oldTYPE = &H7000 AndAlso (n < 16 And nullOBJECT < 16 And (n > 7 And nullOBJECT > 7)) Then
                     Dim inPattern As UInteger = CUInt(GetPortValueFromOPoption(PgLine, 0, -1, -1, -1))     ' port merge pattern
                     Dim inValue As UInteger = CUInt(GetPortValueFromOPoption(PgLine, 1, -1, -1, -1))       ' port values
                     Dim inPatternNEW As UInteger = inPattern
