@@ -288,7 +288,7 @@ Partial Public Class ClsDMXface
 
                 ' Case 5.11F matches only that exact value. Examples: 5.11 gives 4 bytes and 6
                 ' lines, 5.2 gives 8 and 6, 5.0 gives 4 and 4.
-                Select Case DMXFACEconsole.DMXface.Version 'DMXFACEconsole.DMXface.Version
+                Select Case Me.Version 'DMXFACEconsole.DMXface.Version
                     Case 5.11F '...bis 5.12
                         Me.PROGRAM_BYTES = 4
                         Me.PROGRAM_LINES = 6
@@ -307,7 +307,7 @@ Partial Public Class ClsDMXface
 
                 ' From 5.4 on there are 12 buffers of 32 characters. Below that the 8 buffers set
                 ' above keep the current CHARBUFFER_LENGTH.
-                If DMXFACEconsole.DMXface.Version >= 5.4F Then
+                If Me.Version >= 5.4F Then
                     ReDim Me.CHARbuffer(11)
                     Me.CHARBUFFER_LENGTH = 32
                 End If
