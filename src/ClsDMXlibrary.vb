@@ -79,9 +79,10 @@ Public Class ClsDMXlibrary
     End Sub
 
     Public Function SAVEdevicesTOfile(ByVal FileName As String) As DMXlibSTATES
+        Dim FS As System.IO.StreamWriter = Nothing
         Try
 
-            Dim FS As New System.IO.StreamWriter(FileName, False)
+            FS = New System.IO.StreamWriter(FileName, False)
             For i As Integer = 0 To DEVICElist.Count - 1
                 FS.WriteLine("#newDEVICE:" & DEVICElist(i).DEVICEname)
                 For o As Integer = 0 To DEVICElist(i).CHANNELfunction.Count - 1
@@ -91,6 +92,13 @@ Public Class ClsDMXlibrary
             FS.Close()
             Return DMXlibSTATES.OK
         Catch
+            If FS IsNot Nothing Then
+                Try
+                    FS.Close()
+                Catch
+
+                End Try
+            End If
             Return DMXlibSTATES.FILEwriteERROR
         End Try
     End Function
@@ -510,9 +518,9 @@ scanTXTLINES:
         Dim not_overlap As Boolean
         Dim chkDMXstart As Integer
 
-        ' First fit from channel 1 upward. Starts tried run from 1 to 512 minus the required
-        ' count, so for 4 channels the last start tried is 508.
-        For i As Integer = 1 To 512 - DMXspacerequired
+        ' First fit from channel 1 upward. Starts tried run from 1 to 513 minus the required
+        ' count, so for 4 channels the last start tried is 509.
+        For i As Integer = 1 To 513 - DMXspacerequired
             chkDMXstart = i
             Dim free_CHANNEL As Boolean = True
             For o As Integer = 0 To DMXpatch.Count - 1
@@ -542,8 +550,10 @@ scanTXTLINES:
         ' This does not check for overlaps. Callers use CheckDEVICEtoPATCH or
         ' CheckPatchForFreeChannels before calling it.
         Dim idxPATCHLIST As Integer
+        Dim chkNAME As String = newNAME
+        If chkNAME = "" Then chkNAME = DEVICElist(DEVICEidx).DEVICEname
         For i As Integer = 0 To DMXpatch.Count - 1
-            If DMXpatch(i).FIXTUREname = newNAME Then
+            If DMXpatch(i).FIXTUREname = chkNAME Then
                 Return DMXlibSTATES.PATCHnameEXISTS
             End If
         Next
