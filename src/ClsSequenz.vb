@@ -215,10 +215,10 @@ Public Class ClsSEQUENZ
                         Case SEQcommands.DMXfromTABLE_1, SEQcommands.DMXfromTABLEnoLEAD_1
                             DMXbyteValue = Me.Data(Cnt + 1) - 8192
                             If DMXbyteValue >= 512 Then
-                                SendData = SendData & Chr(&H15)
+                                SendData = SendData & Chr(If(CMD = SEQcommands.DMXfromTABLEnoLEAD_1, CInt(SEQcommands.DMXfromTABLEnoLEAD_513), &H15))
                                 SendData = SendData & Chr(DMXbyteValue - 512)
                             ElseIf DMXbyteValue >= 256 Then
-                                SendData = SendData & Chr(&H14)
+                                SendData = SendData & Chr(If(CMD = SEQcommands.DMXfromTABLEnoLEAD_1, CInt(SEQcommands.DMXfromTABLEnoLEAD_257), &H14))
                                 SendData = SendData & Chr(DMXbyteValue - 256)
                             Else
                                 SendData = SendData & Chr(CMD)
@@ -527,7 +527,14 @@ Public Class ClsSEQUENZ
                 For Cnt As Integer = 0 To Counter - 1
                     Me.AddByte(Asc(SEQ.Chars(Cnt + 2)))
                 Next
-                If Me.SequenceType = SEQtype.BUS_COMMAND Then Me.Data(2) = CallOldToObject(Me.Data(2))
+                ' The four-byte bus layout carries the object number itself big-endian in its last two
+                ' bytes; the three-byte layout carries an old call number.
+                If Me.SequenceType = SEQtype.BUS_COMMAND AndAlso Counter = 4 Then
+                    Me.Data(2) = (Me.Data(2) << 8) Or Me.Data(3)
+                    ReDim Preserve Data(2)
+                ElseIf Me.SequenceType = SEQtype.BUS_COMMAND Then
+                    Me.Data(2) = CallOldToObject(Me.Data(2))
+                End If
             Case SEQtype.IR_CODE
                 For Cnt As Integer = 0 To SEQ.Length - 1
                     Me.AddByte(Asc(SEQ.Chars(Cnt)))
@@ -560,7 +567,9 @@ Public Class ClsSEQUENZ
                             Counter -= 3
                         Case Else
                             MsgBox("CREATEfromNEWstring: unsupported CMD:" & CMD.ToString, MsgBoxStyle.OkOnly)
-                            Ptr += 1
+                            ' The encoders write two data bytes for every command outside the one-byte list.
+                            Ptr += 3
+                            Counter -= 3
                     End Select
                 Loop
         End Select
