@@ -80,7 +80,8 @@ Public Class ClsTRIGGER
         If (OPORT >= 255) Then Return REPLACED
         OPORT = OPORT + 1
         If (INPORTnumber = OPORT) Then
-            INPORTnumber = DMXfaceLIB.ObjectToPortOld(newOBJECT) + 1
+            Dim NPORT As Integer = DMXfaceLIB.ObjectToPortOld(newOBJECT)
+            If (NPORT >= 255) Then INPORTnumber = 0 Else INPORTnumber = NPORT + 1
             REPLACED = True
         End If
         Return REPLACED
