@@ -127,10 +127,10 @@ Module DMXFACEconsole
         COMM_THREAD_CTRL = _COMM_THREAD_CONTROL.STOP_EXIT
         ' Waits up to 500 ms, pumping messages, for the comm thread to report STOP_EXIT. On
         ' timeout the status is forced so later waits do not block.
-        ZEIT = Now.TimeOfDay.TotalMilliseconds + 500
+        ZEIT = Now.Ticks / 10000.0 + 500
 
         While COMM_THREAD_STATUS <> _COMM_THREAD_CONTROL.STOP_EXIT
-            If Now.TimeOfDay.TotalMilliseconds > ZEIT Then
+            If Now.Ticks / 10000.0 > ZEIT Then
                 DBG_WRITE("endTIMER: Notausstieg nach 500ms")
                 COMM_THREAD_STATUS = _COMM_THREAD_CONTROL.STOP_EXIT
                 Exit Sub
