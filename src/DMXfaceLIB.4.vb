@@ -594,7 +594,7 @@ Partial Module DMXfaceLIB
                         Catch
                         End Try
                     ElseIf HEX_TMP.Length < 6 And HEX_TMP.Length > 2 Then
-                        AUS_tmp = ToInteger(HEX_TMP)
+                        AUS_tmp = ToInteger(HEX_TMP, -1)
                         If AUS_tmp >= 0 And AUS_tmp <= 255 Then
                             AUS = Replace(AUS, HEX_TMP, Chr(AUS_tmp))
                         End If
