@@ -6,6 +6,7 @@ Public Class DMXfaceOFFLINE
     Dim FADING() As _FADING                 'fade data TEMP (values that fade need for ever channel temp values)
     Dim TIMER() As _TIMER                   'used for saving and executing timer programming
     Dim SCENE_TIMER_SET As Integer           'if timers renew from scene with timer renew function this set an other timer
+    Dim SCENE_LOCK As New Object             'serializes scene calls and their one-shot settings
     Dim DMX_FLAGS() As Integer               'to imprint the flag bits on the DMX channel's DMX value.
     Public FADE_OVERRIDE As Integer
     Public SCENE_SUBMASTER As Integer
@@ -63,13 +64,14 @@ Public Class DMXfaceOFFLINE
     End Sub
 #Region "SCENE"
     ''' <summary>
-    ''' Called from the timer, timeline and trigger threads as well as from outside, so scenes can
-    ''' start concurrently. Number 0 switches everything off, and numbers outside 0..scene count do
+    ''' Called from the timer, timeline and trigger threads as well as from outside; calls run one
+    ''' at a time under SCENE_LOCK. Number 0 switches everything off, and numbers outside 0..scene count do
     ''' nothing.
     ''' </summary>
     Public Sub CALL_SCENE(ByVal SCENE_NUMBER As Integer)
         'find and execute a SCENE
         Dim SCENE_INDIX As Integer = SCENE_NUMBER - 1
+        SyncLock SCENE_LOCK
 
         With DMXfaceREFERERENCE
 
@@ -156,6 +158,7 @@ Public Class DMXfaceOFFLINE
             End Select
 
         End With
+        End SyncLock
 
     End Sub
 
@@ -311,6 +314,7 @@ Public Class DMXfaceOFFLINE
                             ' advances and the timer still reloads.
                             If .STATUS.TIMERblock = False Then
                                 .STATUS.LAST_SCENE_TMR = DMXfaceLIB.OBJECTtoCALLold(TIMER(i).TIMER_CALL_OBJECTS(TIMER(i).TIMER_PTR), 0) 'give to console what scene has run last
+                                SyncLock SCENE_LOCK
                                 If (TIMER(i).TIMER_BUFF_CTRL And 4) <> 0 Then 'change fade time bit;
                                     FADE_OVERRIDE = TIMER(i).TIMER_BUFF_FADE + 256
                                 End If
@@ -323,6 +327,7 @@ Public Class DMXfaceOFFLINE
                                 ' The called scene reprogrammed this same timer, so the code below
                                 ' must not advance its fresh pointer, time and run count.
                                 If SCENE_TIMER_SET = i Then GoTo SKIP_THIS_TIMER
+                                End SyncLock
 
                             End If
 
@@ -374,7 +379,7 @@ SKIP_THIS_TIMER:
     End Sub
 
     Private Function GET_TIMER_TIME(ByVal TIMER_TIME_VALUE As Integer) As Integer
-        'converts value to a time in 100 * mS
+        'converts value to a time in counts of 50 mS
         Dim TIMETIME As Integer
         ' Values below 251<<8 (64256) are used as counts directly. Otherwise the high byte picks a
         ' multiplier and the low byte a DMX channel index, which must be below the channel count.
@@ -559,7 +564,8 @@ SKIP_THIS_TIMER:
 
             ' Only a change since the last poll is handled. A pin that changes and changes back
             ' within one 50 ms poll is not seen.
-            If IO_INPORT <> IO_INPORTbuff Then
+            Dim IO_INPORTnow As ULong = IO_INPORT
+            If IO_INPORTnow <> IO_INPORTbuff Then
                 'trigger pins can start functions
                 With DMXfaceREFERERENCE
 
@@ -568,7 +574,7 @@ SKIP_THIS_TIMER:
                         'IO_PIN_NUMBER 1 to 16 (up to 128) must be set from SETUP utility
                         If .TRIGGER(i).INPORTnumber Then
                             Dim MASK As ULong = (1UL << (.TRIGGER(i).INPORTnumber - 1)) 'set a mask to the IOPINS (for the NEW value)
-                            If (IO_INPORTbuff Xor IO_INPORT) And MASK Then 'is there a change
+                            If (IO_INPORTbuff Xor IO_INPORTnow) And MASK Then 'is there a change
                                 'no more check needed: IO_PORT_LONGCLICK checks if value is long enough.
                                 'LEVEL (immediate) needs level check and delay time.
                                 If (.TRIGGER(i).INPORTtime And &H40) Or (.TRIGGER(i).INPORTtime <= 0) Then ' this is NOT the long click mode
@@ -582,7 +588,7 @@ SKIP_THIS_TIMER:
                                     ' The pin is not at the active level. In delay mode the
                                     ' trigger fires now only if an earlier active level armed the
                                     ' flag, so it fires on release.
-                                    If (IO_INPORT And MASK) <> IOAV Then
+                                    If (IO_INPORTnow And MASK) <> IOAV Then
 
                                         '####################### SECOND IF
                                         '#######################
@@ -611,7 +617,7 @@ SKIP_THIS_TRIG:
                     Next
                     ' The buffer is updated after all triggers are checked, so every trigger
                     ' compares against the same old value.
-                    IO_INPORTbuff = IO_INPORT
+                    IO_INPORTbuff = IO_INPORTnow
                 End With
             End If
             System.Threading.Thread.Sleep(50)
