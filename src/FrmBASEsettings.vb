@@ -69,7 +69,7 @@ Public Class FrmBASEsettings
         ' 4094 is what gets stored when no start object could be read from the text.
         If OBJNR = 65535 Then OBJNR = 4094  'NO INPUT 
         With DMXFACEconsole.DMXface.SETUP
-            If .StartObject <> OBJNR Then .StartObject = OBJNR : .ChangeBits += ClsSETUP.SetupBits.StartObject
+            If .StartObject <> OBJNR Then .StartObject = OBJNR : .ChangeBits = .ChangeBits Or ClsSETUP.SetupBits.StartObject
             Dim N As Integer
             For N = 0 To 7
                 XDMX = GET_DMXvalue(TXTREF_OUTPORT(N))
@@ -78,7 +78,7 @@ Public Class FrmBASEsettings
 
             XDMX = 0
             If rbTRIGTIMEon.Checked Then XDMX = 1
-            If .TriggerSetup <> XDMX Then .TriggerSetup = XDMX : .ChangeBits += ClsSETUP.SetupBits.TriggerSetup
+            If .TriggerSetup <> XDMX Then .TriggerSetup = XDMX : .ChangeBits = .ChangeBits Or ClsSETUP.SetupBits.TriggerSetup
 
             If DMXFACEconsole.DMXface.XRGB Then
                 INTdata = ToInteger(txtRGBCHANNEL.Text, 0, Integer.MaxValue, 0, True)
@@ -90,7 +90,7 @@ Public Class FrmBASEsettings
                 ' A channel above 0 is stored offset by 8191, so channel 1 is stored as 8192. 0 is
                 ' stored as 65535, which SHOWDATA shows as "OFF".
                 If INTdata > 0 Then INTdata += 8191 Else INTdata = 65535
-                If (INTdata <> .RGBstartDMX) Or (INTFREQ <> .RGBclkDIVIDER) Then .RGBstartDMX = INTdata : .RGBclkDIVIDER = INTFREQ : .ChangeBits += ClsSETUP.SetupBits.LEDsetup
+                If (INTdata <> .RGBstartDMX) Or (INTFREQ <> .RGBclkDIVIDER) Then .RGBstartDMX = INTdata : .RGBclkDIVIDER = INTFREQ : .ChangeBits = .ChangeBits Or ClsSETUP.SetupBits.LEDsetup
             End If
 
             XDMX = STRtoLED(cmbLEDGREEN.Text) : If XDMX <> .LEDgreen Then .LEDgreen = XDMX : .ChangeBits = .ChangeBits Or ClsSETUP.SetupBits.LEDsetup
@@ -558,7 +558,7 @@ Public Class FrmBASEsettings
 
         ' These lines write the mode into SETUP itself, not only the display. MIDI is assigned
         ' last, so it wins when both are present.
-        If DMXFACEconsole.DMXface.DALI Then DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = MODE.DALI_SENDCHANNEL
+        If DMXFACEconsole.DMXface.DALI Then If DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE <> MODE.DALI_SENDGROUP Then DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = MODE.DALI_SENDCHANNEL
         If DMXFACEconsole.DMXface.MIDI Then DMXFACEconsole.DMXface.SETUP.SerialPort2_MODE = MODE.MIDI_MODE
         Call SHOW_SERIAL_PORT_2()
 
