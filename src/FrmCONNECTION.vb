@@ -70,7 +70,7 @@ Public Class FrmCONNECTION
 
         lbOWN_IP.Text = "IP this device:" & vbCrLf
         For i = 0 To IP_ADR_DIESES_GERÄT.Count - 1
-            lbOWN_IP.Text += IP_ADR_DIESES_GERÄT(i)
+            lbOWN_IP.Text += IP_ADR_DIESES_GERÄT(i) & vbCrLf
         Next
     End Sub
 
@@ -527,6 +527,7 @@ Public Class FrmCONNECTION
 
     Public Sub SHOW_COMM_CHANNEL_DATA(ByVal ChannelIDX As Integer)
         SelectedCommChannel = ChannelIDX
+        CurrentConfigMode = CONFIG_MODE.SELECT_NODE
         With DMXfaceconsole.COMM.CHANNEL(ChannelIDX)
             txtIP_ADDRESS.Text = .IPADDRESS
             txtSUBNET.Text = .WizSUBNET
