@@ -37,7 +37,7 @@ Public Class FrmDATAdisplay
             .Columns(i).Width = 110
             .Columns(i).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
-            .Columns(0).ReadOnly = True
+            .Columns(i).ReadOnly = True
             i = 2
             .Columns(i).Name = "Name"
             .Columns(i).Width = 250
