@@ -21,6 +21,7 @@ Public Class FrmDATAtranslation
     Dim ALLOW_OBJECTS() As UShort = {8192, 35328, 33280}
     Dim rbTABLE() As RadioButton
     Dim TBLstring As String
+    Dim NameFromTable As Boolean = False      'set while the name box is filled from a table, not typed
 
 
     Private Sub FrmDATAtranslation_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -200,7 +201,7 @@ Public Class FrmDATAtranslation
             End If
 
 
-            If DMXFACEconsole.DMXface.DATA_TABLE(i).HasChanged Then
+            If Not IsNothing(DMXFACEconsole.DMXface.DATA_TABLE(i)) AndAlso DMXFACEconsole.DMXface.DATA_TABLE(i).HasChanged Then
                 rbTABLE(i).ForeColor = Color.Orange
             Else
                 rbTABLE(i).ForeColor = Color.White
@@ -234,7 +235,9 @@ Public Class FrmDATAtranslation
                 Case Else
                     rbNOTused.Checked = True
             End Select
+            NameFromTable = True
             txtNAME.Text = .TEXT
+            NameFromTable = False
 
             txtKOMMASTELLEN.Text = .KOMMAS.ToString
             ' The unit and range texts are cut to 8 characters to fit the MaxLength of 8 on their
@@ -339,7 +342,7 @@ Public Class FrmDATAtranslation
         Dim n As Integer
 
         With DEStable
-            ' CheckINPUTS rewrites the text boxes (masks and sorts them) before they are read.
+            ' CheckINPUTS rewrites the text boxes (limits and sorts them) before they are read.
             ' Saving or copying therefore also changes what the window shows. With no table
             ' selected it returns early and leaves the boxes untouched.
             CheckINPUTS()
@@ -421,8 +424,8 @@ Public Class FrmDATAtranslation
             Dim WERT As Integer
 
             WERT = ToInteger(txtVALUE(i).Text, 0, Integer.MaxValue, 0, True)
-            ' Masking keeps only the low 8 bits, so 300 becomes 44 (300 - 256), not 255.
-            WERT = WERT And 255
+            ' Values above 255 are limited to 255, so 300 becomes 255.
+            If WERT > 255 Then WERT = 255
             txtVALUE(i).Text = WERT.ToString
 
             If rbINTERPOLATE.Checked Then
@@ -620,7 +623,9 @@ Public Class FrmDATAtranslation
                         rbNOTused.Checked = True
                     End If
                 Case "TBL_NAME:"
+                    NameFromTable = True
                     txtNAME.Text = VALUE
+                    NameFromTable = False
                 Case "DEZ_PLAC:"
                     txtKOMMASTELLEN.Text = VALUE
                 Case "DISPUNIT:"
@@ -730,9 +735,9 @@ Public Class FrmDATAtranslation
     End Sub
 
     Private Sub TxtNAME_TextChanged(sender As Object, e As EventArgs) Handles txtNAME.TextChanged
-        ' This also fires when DISPLAYdata or Read_Table_String set the name, so a named table
-        ' loaded as Not used switches to Interpolate.
-        If rbNOTused.Checked Then rbINTERPOLATE.Checked = True
+        ' Only a name typed into the box switches a Not used table to Interpolate; one that
+        ' DISPLAYdata or Read_Table_String fill in leaves the function as loaded.
+        If Not NameFromTable AndAlso rbNOTused.Checked Then rbINTERPOLATE.Checked = True
 
         HasChanges(True)
     End Sub
