@@ -73,12 +73,12 @@ Public Class FrmDISPLAY_FX
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles cmdOK.Click
         FX_WORD = 0
-        Dim iVALUE As Integer = CInt(Val(txtCOLOR.Text))
+        Dim iVALUE As Integer = CInt(Math.Max(0, Math.Min(100, Val(txtCOLOR.Text))))
         If iVALUE < 0 Then iVALUE = 0
         If iVALUE > 100 Then iVALUE = 100
         If rbINCREASEcolor.Checked Then iVALUE = iVALUE Or FLAG_BOTTOM
         FX_WORD = iVALUE
-        iVALUE = CInt(Val(txtAREA.Text))
+        iVALUE = CInt(Math.Max(0, Math.Min(100, Val(txtAREA.Text))))
         If iVALUE < 0 Then iVALUE = 0
         If iVALUE > 100 Then iVALUE = 100
         ' CInt rounds halves to even, so 45 gives 4 and 35 gives 4.
