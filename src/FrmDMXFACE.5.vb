@@ -54,10 +54,13 @@ Partial Public Class FrmDMXFACE
             ' The timer is stopped before LOAD_ALL and restarted only after the file is closed.
             DMXFACEconsole.EndTIMER()
 
+            Dim MyStreamWriter As StreamWriter = Nothing
+            Dim Saved As Boolean = False
+            Try
             DMXFACEconsole.DMXface.LOAD_ALL(AddressOf SHOW_PROGRESS)
 
             ' False overwrites an existing file instead of appending to it.
-            Dim MyStreamWriter As New StreamWriter(PATH, False)
+            MyStreamWriter = New StreamWriter(PATH, False)
             MyStreamWriter.WriteLine("Created:" & Now.ToString)
             MyStreamWriter.WriteLine("DMXface:" & DMXFACEconsole.DMXface.DMXfaceModell.ToString)
 
@@ -312,11 +315,18 @@ Partial Public Class FrmDMXFACE
             txtINFO.Text = "Setup saved:" & PATH
 
             MyStreamWriter.Close()
+            Saved = True
 
             DMXFACEconsole.DMXface.LCD_SEND_SHUTUP(5)
             DMXFACEconsole.DMXface.LCD_SEND_SHUTUP(5)
 
-            DMXFACEconsole.StartTIMER()
+            Finally
+                If MyStreamWriter IsNot Nothing Then
+                    MyStreamWriter.Dispose()
+                    If Not Saved Then File.Delete(PATH)
+                End If
+                DMXFACEconsole.StartTIMER()
+            End Try
 
         End If
 
