@@ -36,12 +36,12 @@ Public Class FrmDMXPATCH_ADDDEV
       Dim ST_DMXaddr As Integer
 
       ' Val gives 0 for non-numeric text, which is clamped to 1.
-      ANZ = Val(txtCOUNT.Text)
+      ANZ = CInt(Math.Max(1, Math.Min(512, Val(txtCOUNT.Text))))
       If ANZ < 1 Then ANZ = 1
       If ANZ > 512 Then ANZ = 512
       txtCOUNT.Text = ANZ.ToString
 
-      ST_DMXaddr = Val(txtDMX.Text)
+      ST_DMXaddr = CInt(Math.Max(1, Math.Min(512, Val(txtDMX.Text))))
       If ST_DMXaddr < 1 Then ST_DMXaddr = 1
       ' Clamp the start so the device's last channel stays within 512, e.g. a 6-channel device can
       ' start at 507 at most (507..512).
