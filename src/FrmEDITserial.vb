@@ -253,7 +253,7 @@ Public Class FrmEDITserial
 
             End Select
 
-            If IDX > MAX_LINES Then Exit For
+            If IDX >= MAX_LINES Then Exit For
 
         Next CMD_idx
 
@@ -652,6 +652,7 @@ Public Class FrmEDITserial
     Private Sub CmdCANCEL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCANCEL.Click
 
         'close window
+        Call FrmEDITserial_FormClosing(Nothing, Nothing)
         MyBase.Dispose()
 
     End Sub
@@ -680,6 +681,7 @@ Public Class FrmEDITserial
             'convert data
             Dim idx_out As Integer = 0
             For idx_in = 0 To RET.Length - 1
+                If idx_out + 1 > SEQ_DATA.Length - 1 Then Exit For
                 SEQ_DATA(idx_out) = SEQcommands.ADD_ASCII
                 SEQ_DATA(idx_out + 1) = Asc(RET(idx_in))
                 idx_out += 2
@@ -885,6 +887,7 @@ Public Class FrmEDITserial
                 lstSELECT.Items.Add("Enter Character")
                 lstSELECT.Items.Add("Character number as dezimal with three digits")
                 lstSELECT.Items.Add("Character number as dHexCode format 0x.. e.g. 0x3A")
+                LAST_LISTBOX_SENDER = Nothing
 
             Case SEQcommands.ADasBYTE, SEQcommands.ADfromTABLE
                 Call DMXfaceLIB.OBJECTStoLISTBOX(lstSELECT, DMXfaceLIB.ALLOW_INPORT_ADandBUSPORT_AD, "", "", Nothing)
@@ -908,9 +911,11 @@ Public Class FrmEDITserial
 
             Case SEQcommands.InsertXORchecksum, SEQcommands.InsertMODBUSchecksum
                 lstSELECT.Items.Add("Enter position from 1 to n where the checksum calculation starts")
+                LAST_LISTBOX_SENDER = Nothing
 
             Case SEQcommands.FillToPositionPrevious, SEQcommands.FillToPositionX00, SEQcommands.FillToPositionBlank
                 lstSELECT.Items.Add("Enter the position up to which the data should be filled")
+                LAST_LISTBOX_SENDER = Nothing
 
         End Select
 
