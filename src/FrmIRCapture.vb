@@ -215,6 +215,12 @@ Public Class FrmIRcapture
 
             GRAFICbereich.DrawString(text, f1, sb, p1)
             picCAPTURE(SEQtoSHOW).Image = PICbild
+            f1.Dispose()
+            sb.Dispose()
+            GRAFICbereich.Dispose()
+            schwarz.Dispose()
+            blau.Dispose()
+            griun.Dispose()
             Exit Sub
         End If
         GRAFICbereich.DrawLine(griun, 0, BITpos1, POS_START, BITpos1)
@@ -230,6 +236,8 @@ Public Class FrmIRcapture
             Dim text As String = CStr(IRdata(SEQtoSHOW).SKALA / 10000 * i) & "ms"
 
             GRAFICbereich.DrawString(text, f1, sb, p1)
+            f1.Dispose()
+            sb.Dispose()
         Next
 
         SKIP = False
@@ -285,16 +293,22 @@ Public Class FrmIRcapture
             End If
 
         Next
-        If JDX = 253 Then
+        If JDX > 253 Then
             Dim f1 As New Font("Arial", 8)
             Dim sb As New SolidBrush(Color.Yellow)
             Dim p1 As New Point(POS + POS_START + 5, 75)
             Dim text As String = "End, buffer full"
 
             GRAFICbereich.DrawString(text, f1, sb, p1)
+            f1.Dispose()
+            sb.Dispose()
         End If
 
         picCAPTURE(SEQtoSHOW).Image = PICbild
+        GRAFICbereich.Dispose()
+        schwarz.Dispose()
+        blau.Dispose()
+        griun.Dispose()
 
     End Sub
 
@@ -397,6 +411,8 @@ Public Class FrmIRcapture
             ElseIf IRdata(STARTindex).DATEN(JDX).POS_X > e.Location.X Then
                 FIND_DATEN = JDX - 1
                 Exit For
+            ElseIf IRdata(STARTindex).DATEN(JDX).POS_X > 0 Then
+                FIND_DATEN = JDX
             End If
         Next
 
@@ -429,6 +445,10 @@ Public Class FrmIRcapture
             Next
         End If
         picCAPTURE(STARTindex).Image = PICbild
+        GRAFICbereich.Dispose()
+        griun.Dispose()
+        rot.Dispose()
+        blau.Dispose()
 
     End Sub
 
@@ -473,7 +493,7 @@ Public Class FrmIRcapture
             IDX = 0
             ' Shifts every entry after the marked edge down to index 0, dropping that edge and
             ' everything before it.
-            For IDX2 As Integer = JDX + 1 To 253
+            For IDX2 As Integer = JDX + 1 To 254
                 IRdata(STARTindex).DATEN(IDX).ZEIT = IRdata(STARTindex).DATEN(IDX2).ZEIT
                 IDX += 1
             Next
