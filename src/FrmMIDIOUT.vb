@@ -300,11 +300,11 @@ Public Class FrmMIDIOUT
                     cmbMIDICH(tINDEX).Visible = True
                     cmbMIDICH(tINDEX).Text = "Channel:" & tCH
                     tPoT += 1
-                    If MIDI_DATA(tPoT) > 127 Then Continue While
+                    If tPoT >= MIDI_DATA.Length OrElse MIDI_DATA(tPoT) > 127 Then Continue While
                     cmbMIDIval1(tINDEX).Visible = True
                     cmbMIDIval1(tINDEX).Text = "Data:" & MIDI_DATA(tPoT).ToString
                     tPoT += 1
-                    If MIDI_DATA(tPoT) > 127 Then Continue While
+                    If tPoT >= MIDI_DATA.Length OrElse MIDI_DATA(tPoT) > 127 Then Continue While
                     cmbMIDIval2(tINDEX).Visible = True
                     cmbMIDIval2(tINDEX).Text = "Data:" & MIDI_DATA(tPoT).ToString
                     tPoT += 1
