@@ -254,7 +254,7 @@ Public Class FrmModBus
         Try
             Value = CUInt(DATA)
         Catch
-            Value = 0
+            Return False
         End Try
         If Value < 0 Then Return False
         Select Case DataFormat
@@ -308,7 +308,7 @@ Public Class FrmModBus
             Else
                 Output &= ((DATA(Pos) << 8) + DATA(Pos + 2)).ToString
             End If
-            Pos = Pos + 2
+            Pos = Pos + 4
         Next
         Return Output
     End Function
