@@ -408,12 +408,12 @@ Public Class FrmNETWORKsetup
         cmdAPPLY(NB).BackgroundImage = My.Resources.Button_Gelb
     End Sub
 
-    Private Sub TxtIPADDRESS_Leave(sender As Object, e As EventArgs) Handles txtSUBNET.Leave, txtIPADDRESS.Leave
+    Private Sub TxtIPADDRESS_Leave(sender As Object, e As EventArgs) Handles txtSUBNET.Leave, txtIPADDRESS.Leave, txtGATEWAY.Leave
 
 
         ' The text is compared with the last loaded or saved values, so a field that is left
         ' unchanged does not mark the button yellow.
-        If DMXFACEconsole.DMXface.NETWORK_SETUP.NW_IPADRESS <> txtIPADDRESS.Text Or DMXFACEconsole.DMXface.NETWORK_SETUP.NW_SUBNET <> txtSUBNET.Text Then
+        If DMXFACEconsole.DMXface.NETWORK_SETUP.NW_IPADRESS <> txtIPADDRESS.Text Or DMXFACEconsole.DMXface.NETWORK_SETUP.NW_SUBNET <> txtSUBNET.Text Or DMXFACEconsole.DMXface.NETWORK_SETUP.NW_GATEWAY <> txtGATEWAY.Text Then
             cmdAPPLYnetwork.BackgroundImage = My.Resources.Button_Gelb
         End If
 
