@@ -33,7 +33,9 @@ Partial Public Class FrmPROGRAMMEDITOR
                 ' The colour mark is a square (Height - 4) pixels wide at the left edge. The text
                 ' starts 10 pixels to its right.
                 Dim R As New Rectangle(0, e.Bounds.Top, e.Bounds.Height - 4, e.Bounds.Height - 4)
-                e.Graphics.FillRectangle(New SolidBrush(markColor), R)
+                Using markBrush As New SolidBrush(markColor)
+                    e.Graphics.FillRectangle(markBrush, R)
+                End Using
 
                 e.Graphics.DrawString(STR, tFont, Brushes.White, New RectangleF(e.Bounds.X + R.Width + 10, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
 
