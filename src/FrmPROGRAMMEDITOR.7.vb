@@ -452,6 +452,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                 For x = OPCODES.EXIT_PROGRAM To 5
                     If CHECKcode(COMMAND_OPTS(x), TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text) = COMPARE_RESULT.FULL_MATCH Then Exit For
                 Next
+                If x > 5 Then x = OPCODES.EXIT_PROGRAM
                 CurrentLine.OPcode = CurrentLine.OPcode + x
                 TEXT_BUFFER(PGNR).TEXT(LINENR, 2).Text = COMMAND_OPTS(x)
 
