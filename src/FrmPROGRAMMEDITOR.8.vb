@@ -50,7 +50,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                         s9b = s9b << 8
                         s9a = s9a + mPROG.LINE(CNT).OPoption(2)
                         s9a = s9a << 8 'high byte
-                        s9b = mPROG.LINE(CNT).OPoption(3)
+                        s9b = s9b + mPROG.LINE(CNT).OPoption(3)
                         s9b = s9b << 8
                     End If
                     s9a = s9a + mPROG.LINE(CNT).OPoption(0)
@@ -865,7 +865,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                             TEXT_BUFFER(Index).TEXT(CNT, 1).Text = FX_SUBCOMMANDS(FX_idx_START)
                         Case FX_IDX_MIRROR
                             TEXT_BUFFER(Index).TEXT(CNT, 1).Text = FX_SUBCOMMANDS(FX_IDX_MIRROR)
-                            TEXT_BUFFER(Index).TEXT(CNT, 2).Text = "0x" & Hex(CByte(CByte(mPROG.LINE(CNT).OPoption(1) << 8) + mPROG.LINE(CNT).OPoption(2)))
+                            TEXT_BUFFER(Index).TEXT(CNT, 2).Text = "0x" & Hex((CInt(mPROG.LINE(CNT).OPoption(1)) << 8) + mPROG.LINE(CNT).OPoption(2))
                         Case FX_IDX_COPY_SCENE
                             TEXT_BUFFER(Index).TEXT(CNT, 1).Text = FX_SUBCOMMANDS(FX_IDX_COPY_SCENE)
                             objNR = CallOldToObject(mPROG.LINE(CNT).OPoption(2), ObjectNr.ALLOFF)
@@ -913,15 +913,15 @@ Partial Public Class FrmPROGRAMMEDITOR
                             TEXT_BUFFER(Index).TEXT(CNT, 1).Text = FX_SUBCOMMANDS(FX_IDX_COPY_CHANNEL)
                             objNR = GETdmxOBJECTfromCODE(mPROG, CNT, 3, 2, False, False)
                             TEXT_BUFFER(Index).TEXT(CNT, 2).Text = OBJECTtoTEXT(objNR, False, "Start Ch:", False)
-                            Dim mych As Byte = CByte((mPROG.LINE(CNT).OPoption(3)) << ((8 + mPROG.LINE(CNT).OPoption(4)) And 7))
+                            Dim mych As Integer = (CInt(mPROG.LINE(CNT).OPoption(3)) << 8) + mPROG.LINE(CNT).OPoption(4)
                             TEXT_BUFFER(Index).TEXT(CNT, 3).Text = ("Layer CH:") & (mych + 1).ToString()
-                            mych = CByte(CByte(mPROG.LINE(CNT).OPoption(5) << 8) + mPROG.LINE(CNT).OPoption(6))
+                            mych = (CInt(mPROG.LINE(CNT).OPoption(5)) << 8) + mPROG.LINE(CNT).OPoption(6)
                             TEXT_BUFFER(Index).TEXT(CNT, 4).Text = "Channel count:" & mych.ToString()
 
                     End Select
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.RTC_correction
-                    Dim myTime As Integer = CType(CByte(mPROG.LINE(CNT).OPoption(1) << 8) + mPROG.LINE(CNT).OPoption(2), Integer)
+                    Dim myTime As Integer = CType((CInt(mPROG.LINE(CNT).OPoption(1)) << 8) + mPROG.LINE(CNT).OPoption(2), Integer)
                     ' Any nonzero OPoption(0) turns the correction negative; the seconds come from
                     ' options 1 and 2.
                     If mPROG.LINE(CNT).OPoption(0) > 0 Then
@@ -964,9 +964,9 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End If
                     objNR = GETdmxOBJECTfromCODE(mPROG, CNT, 2, 1, False, False)
                     TEXT_BUFFER(Index).TEXT(CNT, 1).Text = OBJECTtoTEXT(objNR, False, "Start:", False)
-                    ' The window size is built from options 3 and 4, and the start channel from
-                    ' options 2 and 1.
-                    Dim ARGS As Integer = CByte(mPROG.LINE(CNT).OPoption(3) << 8) + mPROG.LINE(CNT).OPoption(4)
+                    ' The window size is built from options 3 (high) and 4 (low), counted from 1 as
+                    ' SETdmxCHANNELnew does, and the start channel from options 2 and 1.
+                    Dim ARGS As Integer = (CInt(mPROG.LINE(CNT).OPoption(2)) << 8) + mPROG.LINE(CNT).OPoption(3)
                     TEXT_BUFFER(Index).TEXT(CNT, 2).Text = "Window size:" & ARGS
                     TEXT_EXIT(mPROG, CNT)
 
