@@ -199,7 +199,7 @@ Partial Public Class FrmPROGRAMMEDITOR
 
             If ABC = False Then Continue For
             ReDim Preserve COMMAND_ABC(COMMAND_ABC.Count)
-            COMMAND_ABC(COMMAND_ABC.Count - 1) = COMMAND_LIST(Z)
+            COMMAND_ABC(COMMAND_ABC.Count - 1) = COMMAND_LIST(COMMAND_LIST.Count - 1)
         Next
         Array.Sort(COMMAND_ABC)
 
@@ -516,6 +516,9 @@ Partial Public Class FrmPROGRAMMEDITOR
             TEXT_BUFFER(PRG2).TEXT(STP2, N).Boxaction = TEMP.Boxaction
 
         Next
+        Dim TEMPCMD = TEXT_BUFFER(PRG1).COMMAND(STP1)
+        TEXT_BUFFER(PRG1).COMMAND(STP1) = TEXT_BUFFER(PRG2).COMMAND(STP2)
+        TEXT_BUFFER(PRG2).COMMAND(STP2) = TEMPCMD
         TEXT_BUFFER(PRG1).HasChanged = True
         TEXT_BUFFER(PRG2).HasChanged = True
         SHOW_PROGRAM_BLOCK()
