@@ -1,7 +1,7 @@
 Public Class FrmSCENElink
     Private SZarray() As Integer
     ''' <summary>
-    ''' Holds 31 entries, so one copy run can take at most 31 scenes.
+    ''' Resized at each copy run to hold one entry per copied scene.
     ''' </summary>
     Private SZposNEW(30) As Integer 'new positions of the copied scenes
     Private Vfade As Integer
@@ -201,6 +201,7 @@ Public Class FrmSCENElink
             End If
 
             ReDim ARRAYofCOPIED(SZarray.Count - 1)
+            ReDim SZposNEW(SZarray.Count - 1)
             For cnt = 0 To SZarray.Count - 1
                 DMXFACEconsole.DMXface.COPY_SCENE(DMXFACEconsole.DMXface.SCENE(SZarray(cnt) - 1), DMXFACEconsole.DMXface.SCENE(POSnew + cnt - 1))
                 ARRAYofCOPIED(cnt) = POSnew + cnt
@@ -222,6 +223,7 @@ Public Class FrmSCENElink
                                 If DMXFACEconsole.DMXface.SCENE(SZposNEW(cnt) - 1).TIMER_CALL_OBJECTS(cntTMR) = CUShort(CallOldToObject(CByte(SZarray(cnt2)), ObjectNr.ALLOFF)) Then
                                     DMXFACEconsole.DMXface.SCENE(SZposNEW(cnt) - 1).TIMER_CALL_OBJECTS(cntTMR) = CallOldToObject(CByte(SZposNEW(cnt2)), ObjectNr.ALLOFF)       'replace with linked scene number or NEWscene number
                                     If cntTMR = 0 Then DMXFACEconsole.DMXface.SCENE(SZposNEW(cnt) - 1).TIMER_CALL_OBJECTS(0) = CallOldToObject(CByte(SZposNEW(cnt2)), ObjectNr.ALLOFF)
+                                    Exit For
                                 End If
                             Next
                         Next
@@ -263,10 +265,9 @@ Public Class FrmSCENElink
     End Sub
 
     Private Sub CmdTRANSFER_Click(sender As Object, e As EventArgs) Handles cmdTRANSFER.Click
-        ' Before any copy the array is Nothing and the click does nothing. It is empty only after
-        ' a copy run over an empty list.
-        If IsNothing(ARRAYofCOPIED) = False Then
-            If ARRAYofCOPIED.Length = 0 Then
+        ' Before any copy the array is Nothing, and after a copy run over an empty list it is
+        ' empty. Both cases show the first-copy hint.
+            If IsNothing(ARRAYofCOPIED) OrElse ARRAYofCOPIED.Length = 0 Then
                 lbINFOb.Text = "First copy scenes"
                 Timer1.Interval = 3000
                 Timer1.Enabled = True
@@ -281,7 +282,6 @@ Public Class FrmSCENElink
                 Timer1.Interval = 3000
                 Timer1.Enabled = True
             End If
-        End If
     End Sub
 
 End Class
