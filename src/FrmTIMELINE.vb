@@ -150,7 +150,7 @@ Public Class FrmTIMELINE
 			IDX_SELECTED = 0
 		End If
 		If IDX_SELECTED > (maxTIMELINE - 1) Then
-			IDX_SELECTED = maxTIMELINE
+			IDX_SELECTED = maxTIMELINE - 1
 		End If
 		Label1.Text = "Timeline " & IDX_SELECTED + 1.ToString & " selected"
 
@@ -330,7 +330,7 @@ Public Class FrmTIMELINE
 		SEC = Int(SEC * 20)
 
 		' 65520 and above is reserved for unused entries, so parsed times stop at 65519.
-		If SEC > 65520 Then SEC = 65519
+		If SEC >= 65520 Then SEC = 65519
 
 		Return SEC
 
@@ -548,9 +548,9 @@ Public Class FrmTIMELINE
 		Else
 			' The polled position is in 1/20 s units. While playing, the time since the last
 			' successful poll, minus the click offset, is added in. Example: position 200, delay
-			' 80 ms, offset 20 ms gives (4000 + 80 - 20) / 20 = 203.
-			DMXfaceNEWtime = (DMXfaceREQtime * 20)
-			DMXfaceNEWtime = (DMXfaceNEWtime + TIMERdelay - TIMERclickOFFSET) / 20
+			' 80 ms, offset 20 ms gives (10000 + 80 - 20) / 50 = 201.2.
+			DMXfaceNEWtime = (DMXfaceREQtime * 50)
+			DMXfaceNEWtime = (DMXfaceNEWtime + TIMERdelay - TIMERclickOFFSET) / 50
 		End If
 
 		' SEARCH FOR EMPTY LINE
@@ -669,7 +669,11 @@ Public Class FrmTIMELINE
 		Offset = InputBox("Enter time (msek) offset to apply", "Move timeline", "0")
 		If Offset = "" Then Exit Sub
 
-		IOFFSET = CSng(Offset)
+		Try
+			IOFFSET = CSng(Offset)
+		Catch ex As Exception
+			Exit Sub
+		End Try
 
 		SetOFFSETtoSELECTED(IOFFSET)
 
@@ -861,6 +865,7 @@ Public Class FrmTIMELINE
 					End If
 				Next
 			Next
+			SHOWCHANGED(True)
 
 		End If
 
@@ -1023,12 +1028,13 @@ Public Class FrmTIMELINE
 
 					NEWROW = CURRENT_ROW
 
-					For JJ = 1 To MAXCOUNT Step 2
+					For JJ = 1 To MAXCOUNT - 1 Step 2
 						If NEWROW >= DG.Rows.Count Then Exit For
 						DG.Rows(NEWROW).Cells(1).Value = indata(JJ)
 						DG.Rows(NEWROW).Cells(2).Value = indata(JJ + 1)
 						NEWROW += 1
 					Next
+					SHOWCHANGED(True)
 
 				End If
 
