@@ -287,7 +287,9 @@ Partial Public Class FrmTRIGGERnew
 			rectBullet = New Rectangle(2, e.Bounds.Top + 2, e.Bounds.Height + 2, e.Bounds.Height - 4)
 
 			' Draw the bullet using the FillRectangle method.
-			e.Graphics.FillRectangle(New SolidBrush(yellowBrush), rectBullet)
+			Using bulletBrush As New SolidBrush(yellowBrush)
+				e.Graphics.FillRectangle(bulletBrush, rectBullet)
+			End Using
 			Dim stFont As Font = lstTRIGGER.Font
 
 			' Draw the text of each item using the DrawString method.
@@ -733,7 +735,7 @@ Partial Public Class FrmTRIGGERnew
 			If fullTEXT Then
 				routetoTRG = WorkBuff(Triggernr).TRIG_ROUTING
 				' If the target is out of range, CALLS(0) stays Nothing, yet 1 is still returned.
-				If WorkBuff.Count > routetoTRG Then
+				If WorkBuff.Count >= routetoTRG Then
 					CALLS(0) = "Route to Trigger " & (routetoTRG).ToString
 					CALLS(0) &= " (" & WorkBuff(WorkBuff(Triggernr).TRIG_ROUTING - 1).TEXT & ")"
 				End If
