@@ -78,7 +78,7 @@ Partial Public Class FrmTRIGGERnew
 
         WorkBuff(toNUMBER).IRCODE = IRCODE
         SHOW_TRIGGER_DATA(currINDEX) 'check and ensure that the EDIT pane shows right data
-        WorkBuff(currINDEX).HasChanged = True
+        WorkBuff(toNUMBER).HasChanged = True
         SHOW_TRIGGER_LIST()
     End Sub
 
@@ -151,6 +151,7 @@ Partial Public Class FrmTRIGGERnew
             chkDAYS(I).Checked = False
         Next
         COMPILE_RTC_DATA()
+        If currINDEX = -1 Then Exit Sub
 
         ' A cleared timer is eight zero bytes, written after COMPILE_RTC_DATA so it replaces
         ' whatever that call encoded.
@@ -322,6 +323,8 @@ Partial Public Class FrmTRIGGERnew
         ' Cleared MIDI data is three zero bytes, which ShowMIDI_DATA and MIDI_TO_STRING read as
         ' empty.
         WorkBuff(currINDEX).MIDI = New String(Chr(0), 3)
+        WorkBuff(currINDEX).HasChanged = True
+        SHOW_TRIGGER_LIST()
         OBJECTdisable(pnlMIDI)
         cmbMIDIvalueA.Text = ""
         cmbMIDIchannel.Text = ""
@@ -491,8 +494,8 @@ Partial Public Class FrmTRIGGERnew
 
     Private Sub ChkSERIALboxesCANGED()
         If CheckMSG() Then Exit Sub
-        WorkBuff(currINDEX).HasChanged = _
-            GET_SOCKET_BYTES(WorkBuff(currINDEX).COM_SELECT, WorkBuff(currINDEX).LAN_SOCKET)
+        If GET_SOCKET_BYTES(WorkBuff(currINDEX).COM_SELECT, WorkBuff(currINDEX).LAN_SOCKET) Then _
+            WorkBuff(currINDEX).HasChanged = True
         SHOW_TRIGGER_LIST()
     End Sub
 
@@ -538,6 +541,7 @@ Partial Public Class FrmTRIGGERnew
     End Sub
 
     Private Sub DtxtRS232_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dtxtRS232.KeyDown
+        If currINDEX = -1 Then Exit Sub
         If My.Computer.Keyboard.CtrlKeyDown Then
             ' Ctrl+C and Ctrl+V use the form's own RS232clipboard string, not the Windows
             ' clipboard.
@@ -547,6 +551,8 @@ Partial Public Class FrmTRIGGERnew
                 If RS232clipboard <> "" Then
                     Clipboard.Clear()
                     WorkBuff(currINDEX).SERIAL = RS232clipboard
+                    WorkBuff(currINDEX).HasChanged = True
+                    SHOW_TRIGGER_LIST()
                     SHOW_SERIAL_DATA()
                 End If
             End If
