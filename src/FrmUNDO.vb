@@ -116,6 +116,7 @@ Public Class FrmUNDO
             If MsgBox("Add file to current undo list", vbYesNo) = MsgBoxResult.No Then
                 UNDO_CLEAR_ALL()
                 HasEntries = False
+                SHOW_UNDO()
             End If
         End If
         Odlg.FileName = ""
