@@ -79,6 +79,10 @@ Public Class INTERFACES
                             If FT_GetDeviceString(i, DEVICE_STRING, FT_LIST_BY_INDEX Or FT_OPEN_BY_DESCRIPTION) = 0 Then
                                 DEVICE_STRING = Replace(Trim(DEVICE_STRING), vbNullChar, "")
                                 If DEVICE_STRING = "" Then Continue For
+                                If CountALL >= CHANNEL.Length Then
+                                    MsgBox("Es können nicht alle Geräte angezeigt werden, zuviele Verbindungen!")
+                                    Return COMM_ERRORS.OK
+                                End If
                                 CHANNEL(CountALL).DEVICEname = DEVICE_STRING
                                 '
                                 DEVICE_STRING = Space(16)
@@ -90,10 +94,6 @@ Public Class INTERFACES
                                 CHANNEL(CountALL).UsbINDEX = i
                                 USB_COUNT = USB_COUNT + 1
                                 '
-                                If CountALL > CHANNEL.Count Then
-                                    MsgBox("Es können nicht alle Geräte angezeigt werden, zuviele Verbindungen!")
-                                    Return COMM_ERRORS.OK
-                                End If
                             End If
                         Next
                     End If
