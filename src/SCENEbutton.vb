@@ -196,6 +196,8 @@ Public Class SCENEbutton
     Protected Overrides Sub OnResize(e As EventArgs)
         MyBase.OnResize(e)
         ' Height up to 40 gets small fonts, 41 to 47 medium, and taller buttons large.
+        If SCENE_TEXT_FONT IsNot Nothing Then SCENE_TEXT_FONT.Dispose()
+        If NUMMER_FONT IsNot Nothing Then NUMMER_FONT.Dispose()
         Select Case Me.Height
 
             Case Is <= 40
@@ -259,6 +261,7 @@ Public Class SCENEbutton
                 Dim myRect As New Rectangle(Pixelläge * piont + 1, Me.Height - (AREA_PIXEL_UNTEN - 2), Pixelläge, PixelHöhe)
                 'zeichnen
                 e.Graphics.FillRectangle(SolidBrushColor, myRect)
+                SolidBrushColor.Dispose()
             Next
         End If
         ' anzeigen welche send ereigniss
@@ -269,6 +272,7 @@ Public Class SCENEbutton
             Dim myRect As New Rectangle(Pixelläge * 8 + 1, Me.Height - (AREA_PIXEL_UNTEN - 2), Pixelläge, PixelHöhe)
             'zeichnen
             e.Graphics.FillRectangle(SolidBrushColor, myRect)
+            SolidBrushColor.Dispose()
         End If
     End Sub
 End Class
@@ -301,5 +305,7 @@ Public Class VertikalesLabel
                 InFont = New Drawing.Font("Arial", 10)
         End Select
         e.Graphics.DrawString(Me.Text, InFont, Brushes.Yellow, 0, 0, Stringformat)
+        InFont.Dispose()
+        Stringformat.Dispose()
     End Sub
 End Class
