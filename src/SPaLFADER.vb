@@ -54,6 +54,8 @@ Public Class SPaLFADER
 
         End If
         e.Graphics.DrawString(Text, letterfont, Brushes.Yellow, Width - textoffset, 20, fdf)
+        letterfont.Dispose()
+        fdf.Dispose()
 
         MyBase.OnPaint(e)
 
