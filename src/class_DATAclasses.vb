@@ -357,7 +357,7 @@ Public Class ClsSCENE
             End If
         End If
         'TIMERs
-        If DMXfaceLIB.TYPEofOBJECT(OldObject) = ObjectNr.TIMER Then
+        If DMXfaceLIB.TYPEofOBJECT(OldObject) = ObjectNr.TIMER And DMXfaceLIB.TYPEofOBJECT(NewObject) = ObjectNr.TIMER Then
             Dim TT_oldNR As UInt16 'relative TT nr
             TT_oldNR = CUShort(OldObject - &H9000)
             If DMXfaceLIB.BitGet(TIMERnumber, TT_oldNR) Then
