@@ -228,8 +228,8 @@ Partial Public Class ClsDMXface
             ToIndex = Val("&H" & Mid(FILEstring, 4, 4)) 'A char buffer in the object array, read AFTER the index in the FILE
             If ToIndex < 0 Then Return COMM_ERRORS.Invalid_Index
             If ToIndex >= CHARbuffer.Length Then Return COMM_ERRORS.DMXFACE_PRO_REQUIRED
+            tmpTimer = CHARbuffer(ToIndex)
         End If
-        tmpTimer = CHARbuffer(ToIndex)
 
         ' Text after ";" goes to SetupText when the caller passes one, otherwise into TEXT.
         ' FILEstring is cut back to the part before ";" only when there is exactly one ";".
@@ -363,8 +363,8 @@ Partial Public Class ClsDMXface
             ToIndex = Val("&H" & Mid(FILEstring, 4, 4)) 'A Timer in the IN-Object-Array, read AFTER the index in the FILE
             If ToIndex < 0 Then Return COMM_ERRORS.Invalid_Index
             If ToIndex >= TIMER.Length Then Return COMM_ERRORS.DMXFACE_PRO_REQUIRED
+            tmpTimer = TIMER(ToIndex)
         End If
-        tmpTimer = TIMER(ToIndex)
 
         If InStr(FILEstring, ";") > 0 Then
             Dim TMP As String() = FILEstring.Split(";")
