@@ -121,8 +121,8 @@ Public Class frmDISPLAY_FONT
         ' bold/transparent are ORed into bits 4 and 5.
         fontVALUE = (fontVALUE And 15) + ((fontVALUE And 48) << 2)
         'EVALUATE CHECKBOXES
-        If chkBOLD.Checked = True Then fontVALUE = fontVALUE Or 16
-        If chkTRANSPARENT.Checked = True Then fontVALUE = fontVALUE Or 32
+        If fontVALUE <> 0 AndAlso chkBOLD.Checked = True Then fontVALUE = fontVALUE Or 16
+        If fontVALUE <> 0 AndAlso chkTRANSPARENT.Checked = True Then fontVALUE = fontVALUE Or 32
         RaiseEvent FONT_SELECTED(DMXfaceLIB.GET_FONT_STRING_FROM_VALUE(fontVALUE), RETURNcol, RETURNrow)
         ' The form is disposed right after the event, so handlers must take the string inside the
         ' event.
