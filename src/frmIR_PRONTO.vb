@@ -82,7 +82,7 @@ Public Class frmIR_PRONTO
                 VALUE = Math.Round(DATAint(x + 3) * TIME, 0)
                 ' Timings too large for one byte are sent as 0xF0 with a count of 0 to 15 in the
                 ' low nibble.
-                If VALUE > &HF1 Then
+                If VALUE >= &HF0 Then
                     Dim SEC As Integer = Math.Round(DATAint(x + 3) * FREQ * 100, 0)
                     If SEC > &HF Then SEC = &HF
                     VALUE = SEC Or &HF0
