@@ -33,8 +33,12 @@ Public Class frmSEQUENZ_IMPORT
 
         If Filename = "" Then lbINFO.Text = ("No file selected") : Exit Sub
 
+        Dim sr As StreamReader = Nothing
         Try
-            Dim sr As StreamReader = New StreamReader(Filename) 'Datei zum lesen öffnen
+            sr = New StreamReader(Filename) 'Datei zum lesen öffnen
+            Array.Clear(SEQ_TEXTE, 0, SEQ_TEXTE.Length)
+            Array.Clear(SEQ_DATEN, 0, SEQ_DATEN.Length)
+            Me.lstSEQUENCES.Items.Clear()
             Dim line As String
             Dim offset As Integer = &H360
             Dim ZW_Value As Integer
@@ -73,16 +77,14 @@ Public Class frmSEQUENZ_IMPORT
             sr.Close()
 
 
-            Me.lstSEQUENCES.Items.Clear()
-
             Valid_Sequence_Count = 0
 
             For ZW_INT = 0 To SEQ_DATEN.Count - 1
 
-                If IsNothing(SEQ_DATEN(ZW_INT)) Then Exit Sub
+                If IsNothing(SEQ_DATEN(ZW_INT)) Then Continue For
 
                 ' ungleich null makieren
-                If Asc(SEQ_DATEN(ZW_INT)(0)) > 0 And SEQ_TEXTE(ZW_INT).Trim <> "" Then
+                If Asc(SEQ_DATEN(ZW_INT)(0)) > 0 AndAlso Trim(SEQ_TEXTE(ZW_INT)) <> "" Then
 
                     ' Valid_Sequence_Count never exceeds ZW_INT, so copying down never overwrites
                     ' an unread entry; afterwards list item n matches SEQ_DATEN(n).
@@ -96,6 +98,7 @@ Public Class frmSEQUENZ_IMPORT
             Next
 
         Catch
+            If sr IsNot Nothing Then sr.Close()
             lbINFO.Text = ("Error reading file")
             Exit Sub
         End Try
