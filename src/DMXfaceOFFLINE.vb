@@ -475,7 +475,7 @@ SKIP_THIS_TIMER:
         'TIMELINE: time checker for starting scenes based on time & timers, make a range from 0 to 66 sec, range >= 10 & <=.50.000S
         Dim TIMELINE_X As Integer
 
-        TIMELINE_THREAD_TIMECOUNT = Now.TimeOfDay.TotalMilliseconds
+        TIMELINE_THREAD_TIMECOUNT = Now.Ticks / 10000.0
 
         Do While THREAD_STOP = False
 
@@ -520,7 +520,7 @@ SKIP_THIS_TIMER:
 
 
             'Measure if there is a other program that flows better (to use more CPU) else wait
-            Do While Now.TimeOfDay.TotalMilliseconds < TIMELINE_THREAD_TIMECOUNT
+            Do While Now.Ticks / 10000.0 < TIMELINE_THREAD_TIMECOUNT
                 '10 mS the real-time but this is windows
                 System.Threading.Thread.Sleep(10)
             Loop

@@ -484,8 +484,8 @@ Partial Public Class FrmDMXFACE
                         ' second, before the network status is requested.
                         txtINFO.Text = "Wait, reconnecting "
                         For i As Integer = 0 To 3
-                            Dim jetzt As Double = Now().TimeOfDay.TotalMilliseconds + 1000
-                            While (jetzt > Now().TimeOfDay.TotalMilliseconds)
+                            Dim jetzt As Double = Now().Ticks / 10000.0 + 1000
+                            While (jetzt > Now().Ticks / 10000.0)
                                 Application.DoEvents()
                             End While
                             txtINFO.Text &= "*"

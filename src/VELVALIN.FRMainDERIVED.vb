@@ -145,7 +145,7 @@ Public Class FrmDMXINtoSCENE
         tmrREAD.Enabled = True
         dataPTR = 0
         lbSTATUS.Text = "Recording"
-        dataDISPLAYtmr = Now.TimeOfDay.TotalMilliseconds
+        dataDISPLAYtmr = Now.Ticks / 10000.0
         STARTtimeFRAMEberechnung = dataDISPLAYtmr
     End Sub
     Private Sub CmdSTOP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSTOP.Click
@@ -178,9 +178,9 @@ Public Class FrmDMXINtoSCENE
             dataPTR += 1
         End If
         ' The label is refreshed at most once per second.
-        If Now.TimeOfDay.TotalMilliseconds > dataDISPLAYtmr Then
+        If Now.Ticks / 10000.0 > dataDISPLAYtmr Then
             lbSTATUS.Text = "Records:" & dataPTR
-            dataDISPLAYtmr = Now.TimeOfDay.TotalMilliseconds + 1000
+            dataDISPLAYtmr = Now.Ticks / 10000.0 + 1000
         End If
         ' This check comes after the increment, so the last write went to index 50000, the top of
         ' dataTIMES and dataCHANNELS.
