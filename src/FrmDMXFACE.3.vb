@@ -392,7 +392,7 @@ Partial Public Class FrmDMXFACE
             If ret.Trim <> "" Then
                 ' Val gives 0 for text that is not a number and a Double for decimals. The Integer
                 ' conversion rounds it, for example "127.6" becomes 128.
-                Dim retVal As Integer = Val(ret)
+                Dim retVal As Integer = CInt(Math.Max(0, Math.Min(255, Val(ret))))
                 FADER(FADERnr).VALUE_FORCED = retVal
             End If
 

@@ -423,7 +423,7 @@ Partial Public Class FrmTRIGGERnew
 
 
         'ONOFFTIMEWERT
-        ONOFFTIME = CInt(Microsoft.VisualBasic.Conversion.Val(Replace(txtINPORTtime.Text, ",", ".")) * 10.0)
+        ONOFFTIME = CInt(Math.Max(Integer.MinValue, Math.Min(Integer.MaxValue, Microsoft.VisualBasic.Conversion.Val(Replace(txtINPORTtime.Text, ",", ".")) * 10.0)))
         ' The time field holds tenths of a second in the low six bits, 0 to 63, so the most it can
         ' hold is 6.3 s. Larger entries wrap around: 7 s gives 70 And 63 = 6.
         ONOFFTIME = (ONOFFTIME) And 63

@@ -131,7 +131,7 @@ Public Class FrmDMXINtoSCENE
         ReDim IGNORE_CHANNELS(0 To recordCHANNELS - 1)
         Dim txt() As String = txtIGNORE_CHANNELS.Text.Split(",")
         For I = 0 To txt.Length - 1
-            Dim IP As Integer = CInt(Val(txt(I)))
+            Dim IP As Integer = CInt(Math.Max(0, Math.Min(65535, Val(txt(I)))))
             ' Channel numbers are 1-based. 0, text (Val gives 0) and numbers above the channel
             ' count are ignored.
             If IP > 0 And IP <= IGNORE_CHANNELS.Length Then
