@@ -228,6 +228,7 @@ Public Class SCENEbutton
         stringformate.Alignment = StringAlignment.Near
         stringformate.FormatFlags = StringFormatFlags.DirectionRightToLeft
         e.Graphics.DrawString(Me.Text, NUMMER_FONT, Brushes.White, rec1, stringformate)
+        stringformate.Dispose()
         ' Zeichnen
         Dim rec2 As New RectangleF(1, 1, Me.Width - 1, Me.Height - (AREA_PIXEL_UNTEN + 1))
         e.Graphics.DrawString(SCENE_TEXT, SCENE_TEXT_FONT, Brushes.Yellow, rec2)
