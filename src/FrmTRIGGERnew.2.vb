@@ -330,6 +330,7 @@ Partial Public Class FrmTRIGGERnew
 	Private Sub CmdCOPY_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCOPY.Click
 		Dim TRIGGERtext As String
 
+		If currINDEX < 0 Then Exit Sub
 		TRIGGERtext = DMXFACEconsole.DMXface.CreateSetupStringFromTrigger(WorkBuff(currINDEX), True)
 
 		Clipboard.Clear()
