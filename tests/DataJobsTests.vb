@@ -171,6 +171,17 @@ Public Class DataJobsTests
                  link.cmdCOPY.PerformClick()
                  Assert.Equal({10US, 11US, 9US}, {9, 10, 11}.Select(Function(i) dmx.SCENE(i).TIMER_CALL_OBJECTS(0)).ToArray())
                  Assert.Equal("Linked to Scene 3", dmx.SCENE(9).TEXT)
+
+                 ' The list takes more than 31 scenes, and all of them are copied.
+                 link.Close()
+                 main.cmdSZlink.PerformClick()
+                 For b = 41 To 73 : Press(Find(Of SCENEbutton)(main, "CHB" & b)) : Next
+                 main.cmdSZlink.PerformClick()
+                 link = Application.OpenForms.OfType(Of FrmSCENElink)().Single()
+                 Assert.Equal(33, link.lstSCENES.Items.Count)
+                 link.txtNEWPOS.Text = "100"
+                 link.cmdCOPY.PerformClick()
+                 Assert.Equal("Copy of Scene 132", dmx.SCENE(131).TEXT)
                  CloseMain(main)
              End Sub)
     End Sub

@@ -259,6 +259,13 @@ Public Class EditorsTests
                  f.cmdSAVE.PerformClick()
                  Assert.Equal("Temp", dmx.DATA_TABLE(2).TEXT)
                  Assert.Equal(10, dmx.DATA_TABLE(2).TABELLE(3).WERT)
+
+                 ' A value above 255 is kept as 255, not wrapped to 44.
+                 f.rbTABLE0.PerformClick()
+                 f.txtNAME.Text = "Big"
+                 f.dtxtVALUE0.Text = "300" : f.dtxtOUT0.Text = "1"
+                 f.cmdSAVE.PerformClick()
+                 Assert.Equal(255, dmx.DATA_TABLE(0).TABELLE(4).WERT)
                  CloseMain(main)
              End Sub)
     End Sub

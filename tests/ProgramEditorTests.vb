@@ -95,6 +95,17 @@ Public Class ProgramEditorTests
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
                  EditSaveReloadTestCopy(main, Nothing)
                  CloseMain(main)
+
+                 ' A window size above 255 (a Pro model has 544 channels) is shown again as typed.
+                 main = StartMain(NewDataPath())
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXHpro)
+                 Dim ed = OpenEditor(main)
+                 TypeStep(ed, "SET DMXout changeflags", "DMX.Out:1", "300")
+                 Field(Of Button())(ed, "cmdSAVE")(0).PerformClick()
+                 NameIt("Window")
+                 ed.mnuRELOAD.PerformClick()
+                 Assert.Equal("Window size:300", Box(ed, 0, 0, 2).Text)
+                 CloseMain(main)
              End Sub)
     End Sub
 

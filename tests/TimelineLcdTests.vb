@@ -217,6 +217,12 @@ Public Class TimelineLcdTests
                  End With
                  Assert.Equal({"0001.05", p2, "0005.00", DMXfaceLIB.OBJECTtoTEXT(2, False, "", False), ""},
                               {f.DG.Rows(0).Cells(1).Value, f.DG.Rows(0).Cells(2).Value, f.DG.Rows(1).Cells(1).Value, f.DG.Rows(1).Cells(2).Value, f.DG.Rows(2).Cells(1).Value})
+
+                 ' The longest time, 3276 s, is kept as the last used one and stays shown.
+                 f.DG.Rows(2).Cells(1).Value = "3276" : f.DG.Rows(2).Cells(2).Value = "S1"
+                 f.cmdSAVE.PerformClick()
+                 Assert.Equal(65519, dmx.TIMELINE(0).ENTRY(2).EVENT_TIME)
+                 Assert.Equal("3275.95", f.DG.Rows(2).Cells(1).Value)
                  CloseMain(main)
              End Sub)
     End Sub
