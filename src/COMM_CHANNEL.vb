@@ -1029,7 +1029,7 @@ Public Class COMM_CHANNEL
         End If
         ' A serial number takes precedence over UsbINDEX.
         If Not SERIALnumber = "" Then
-          myret = CType(FT_OpenBGETDEVICEySerialNumber(SERIALnumber, FT_OPEN_BY_SERIAL_NUMBER, usbHANDLE), COMM_ERRORS)
+          myret = CType(FT_OpenBySerialNumber(SERIALnumber, FT_OPEN_BY_SERIAL_NUMBER, usbHANDLE), COMM_ERRORS)
         Else
           myret = CType(FT_OpenByIndex(UsbINDEX, usbHANDLE), COMM_ERRORS)
         End If
@@ -1475,7 +1475,7 @@ Public Class COMM_CHANNEL
   Private Declare Function FT_GetDeviceString Lib "FTD2XX.DLL" Alias "FT_ListDevices" (ByVal lngDeviceIndex As Integer, ByVal lpszDeviceString As String, ByVal lngFlags As Integer) As Integer
   Private Declare Function FT_GetDeviceInfo Lib "FTD2XX.DLL" (ByVal lngHandle As Integer, ByRef lngFT_Type As Integer, ByRef lngID As Integer, ByVal pucSerialNumber As String, ByVal pucDescription As String, ByRef pvDummy As Byte) As Integer
   Private Declare Function FT_OpenByIndex Lib "FTD2XX.DLL" Alias "FT_Open" (ByVal intDeviceNumber As Integer, ByRef lngHandle As Integer) As Integer
-  Private Declare Function FT_OpenBGETDEVICEySerialNumber Lib "FTD2XX.DLL" Alias "FT_OpenEx" (ByVal SerialNumber As String, ByVal lngFlags As Integer, ByRef lngHandle As Integer) As Integer
+  Private Declare Function FT_OpenBySerialNumber Lib "FTD2XX.DLL" Alias "FT_OpenEx" (ByVal SerialNumber As String, ByVal lngFlags As Integer, ByRef lngHandle As Integer) As Integer
   Private Declare Function FT_Close Lib "FTD2XX.DLL" (ByVal lngHandle As Integer) As Integer
   ''' <summary>
   ''' Declare passes ByVal String as an ANSI buffer, so FT_Read fills the preallocated string in

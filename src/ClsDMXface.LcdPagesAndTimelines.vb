@@ -252,7 +252,7 @@ Partial Public Class ClsDMXface
     Public Function TIMELINE_SETTIME(ByVal NEWtime As Integer) As COMM_ERRORS
         ' The time counts in 1/20 s and goes high byte first.
         If (NEWtime < 0 Or NEWtime > 65535) Then Return COMM_ERRORS.INVALID_ARGS
-        If OfflineMode Then OFFLINE.TIMELINE_SETTTIME(NEWtime) : Return COMM_ERRORS.OK
+        If OfflineMode Then OFFLINE.TIMELINE_SETTIME(NEWtime) : Return COMM_ERRORS.OK
         Return TIMELINE_PLAYER_CMD(ObjectNr.TIMELINE_PLAY, Chr(NEWtime >> 8) & Chr(NEWtime And 255))
     End Function
     '=========================================================================================================

@@ -243,7 +243,7 @@ Partial Public Class ClsDMXface
         '
         'Get Output values
         '
-        Dim LEONT As UInt16
+        Dim RXword As UInt16
         If MyCOMM.SEND("p" & Chr(0), ANS, 100, MyBUSADDRESS) = 0 Then
             If Len(ANS) = 10 Then
 
@@ -274,8 +274,8 @@ Partial Public Class ClsDMXface
             ' the low 11 bits; for example the bytes &H80,&H05 give 32773.
             If Len(ANS) = 18 Then
                 For CNT = 0 To 7
-                    LEONT = (Asc(ANS(CNT * 2)) << 8) + Asc(ANS(CNT * 2 + 1))
-                    Dest_Setup.OutportToDMX(CNT) = LEONT And 34815
+                    RXword = (Asc(ANS(CNT * 2)) << 8) + Asc(ANS(CNT * 2 + 1))
+                    Dest_Setup.OutportToDMX(CNT) = RXword And 34815
                 Next
             End If
 

@@ -134,7 +134,7 @@ Public Class ClsSETUP
         Dim IX As Integer
         Dim I1 As UShort
         Dim I2 As Integer
-        Dim OLANS As MsgBoxResult
+        Dim ANSWER As MsgBoxResult
         Dim REPLACED As Boolean = False
         Dim OPORT As Integer
 
@@ -152,8 +152,8 @@ Public Class ClsSETUP
         Next
         '
         If (RGBstartDMX = oldOBJECT) Then
-            OLANS = MsgBox("Should I also change the value in the setup 'RGB outputs PWM - DMX address'", MsgBoxStyle.YesNo)
-            If (OLANS = MsgBoxResult.Yes) Then
+            ANSWER = MsgBox("Should I also change the value in the setup 'RGB outputs PWM - DMX address'", MsgBoxStyle.YesNo)
+            If (ANSWER = MsgBoxResult.Yes) Then
                 RGBstartDMX = newOBJECT
                 REPLACED = True
             End If
@@ -174,8 +174,8 @@ Public Class ClsSETUP
                 ' The low 15 bits of an OutportToDMX entry hold the output number; bit 15 (32768)
                 ' is kept unchanged on replace.
                 If ((OutportToDMX(IX) And 32767) = OPORT) Then
-                    OLANS = MsgBox("Should I also change the value in the setup 'Control Outport " & IX + 1.ToString & " by DMX'", MsgBoxStyle.YesNo)
-                    If (OLANS = MsgBoxResult.Yes) Then
+                    ANSWER = MsgBox("Should I also change the value in the setup 'Control Outport " & IX + 1.ToString & " by DMX'", MsgBoxStyle.YesNo)
+                    If (ANSWER = MsgBoxResult.Yes) Then
                         OutportToDMX(IX) = (OutportToDMX(IX) And 32768) + I1
                         REPLACED = True
                     End If
@@ -183,15 +183,15 @@ Public Class ClsSETUP
             Next
             '
             If SerialPort1_DMXSTART = OPORT Then
-                OLANS = MsgBox("Should I also change the value in the setup 'Serial PORT 1 setup , DMX start'", MsgBoxStyle.YesNo)
-                If (OLANS = MsgBoxResult.Yes) Then
+                ANSWER = MsgBox("Should I also change the value in the setup 'Serial PORT 1 setup , DMX start'", MsgBoxStyle.YesNo)
+                If (ANSWER = MsgBoxResult.Yes) Then
                     SerialPort1_DMXSTART = I1
                     REPLACED = True
                 End If
             End If
             If SerialPort2_DMXSTART = OPORT Then
-                OLANS = MsgBox("Should I also change the value in the setup 'Serial PORT 2 setup , DMX start'", MsgBoxStyle.YesNo)
-                If (OLANS = MsgBoxResult.Yes) Then
+                ANSWER = MsgBox("Should I also change the value in the setup 'Serial PORT 2 setup , DMX start'", MsgBoxStyle.YesNo)
+                If (ANSWER = MsgBoxResult.Yes) Then
                     SerialPort2_DMXSTART = I1
                     REPLACED = True
                 End If

@@ -2,7 +2,7 @@ Imports System.Threading
 
 Public Class DMXfaceOFFLINE
 
-    Public DMXfaceREFERERENCE As ClsDMXface     'WITHOUT DMXface', console can't run (common FUNCTIONS)
+    Public DMXfaceREFERENCE As ClsDMXface     'WITHOUT DMXface', console can't run (common FUNCTIONS)
     Dim FADING() As _FADING                 'fade data TEMP (values that fade need for ever channel temp values)
     Dim TIMER() As _TIMER                   'used for saving and executing timer programming
     Dim SCENE_TIMER_SET As Integer           'if timers renew from scene with timer renew function this set an other timer
@@ -24,17 +24,17 @@ Public Class DMXfaceOFFLINE
 
     Public Sub New(ByVal ConnectToDMXface As ClsDMXface)
 
-        DMXfaceREFERERENCE = ConnectToDMXface
+        DMXfaceREFERENCE = ConnectToDMXface
         ' Arrays are sized from the channel and trigger counts at construction, so those counts
         ' must not grow afterwards.
-        ReDim FADING(DMXfaceREFERERENCE.DMX_Channels.Count - 1) 'make room for DMX channels
-        ReDim DMX_FLAGS(DMXfaceREFERERENCE.DMX_Channels.Count - 1) 'needed to save the channel bits in DMX stream
+        ReDim FADING(DMXfaceREFERENCE.DMX_Channels.Count - 1) 'make room for DMX channels
+        ReDim DMX_FLAGS(DMXfaceREFERENCE.DMX_Channels.Count - 1) 'needed to save the channel bits in DMX stream
         ReDim TIMER(7)
         For i = 0 To TIMER.Count - 1
             TIMER(i).INITIALIZE()
         Next
-        ReDim TRIG_COUNT(DMXfaceREFERERENCE.TRIGGER.Count - 1)
-        ReDim TRIG_IOtime(DMXfaceREFERERENCE.TRIGGER.Count - 1)
+        ReDim TRIG_COUNT(DMXfaceREFERENCE.TRIGGER.Count - 1)
+        ReDim TRIG_IOtime(DMXfaceREFERENCE.TRIGGER.Count - 1)
         TIMELINE_CTR = 0 'timing signal generation
         TIMELINE_CTRL = 0
         TIMELINE_STARTbyPG = False
@@ -70,17 +70,17 @@ Public Class DMXfaceOFFLINE
     ''' </summary>
     Public Sub CALL_SCENE(ByVal SCENE_NUMBER As Integer)
         'find and execute a SCENE
-        Dim SCENE_INDIX As Integer = SCENE_NUMBER - 1
+        Dim SCENE_INDEX As Integer = SCENE_NUMBER - 1
         SyncLock SCENE_LOCK
 
-        With DMXfaceREFERERENCE
+        With DMXfaceREFERENCE
 
             Select Case SCENE_NUMBER
 
                 Case 0 'CALL SCENE 0 switch all OFF
                     'DMX
                     OUTPORT = 0
-                    For i = 0 To DMXfaceREFERERENCE.DMX_Channels.Count - 1
+                    For i = 0 To DMXfaceREFERENCE.DMX_Channels.Count - 1
                         SET_DMXOUT_FADESTOP(i, 0)       'disable all channels
                     Next
                     'TIMERS
@@ -96,46 +96,46 @@ Public Class DMXfaceOFFLINE
 
                 Case 1 To DMXfaceCONSOLE.DMXface.SCENE.Count 'scene available, set channel values and start timers
                     'DMX
-                    CALC_FADES(SCENE_INDIX)
+                    CALC_FADES(SCENE_INDEX)
 
                     ' Only bits set in the 16-bit mask change OUTPORT. Mask &H00FF with value
                     ' &H0012 sets the low byte to &H12 and keeps the high byte.
-                    Dim m As Integer = (.SCENE(SCENE_INDIX).OUTPORT2_mask << 8) + .SCENE(SCENE_INDIX).OUTPORT1_mask
-                    Dim v As Integer = (.SCENE(SCENE_INDIX).OUTPORT2_value << 8) + .SCENE(SCENE_INDIX).OUTPORT1_value
+                    Dim m As Integer = (.SCENE(SCENE_INDEX).OUTPORT2_mask << 8) + .SCENE(SCENE_INDEX).OUTPORT1_mask
+                    Dim v As Integer = (.SCENE(SCENE_INDEX).OUTPORT2_value << 8) + .SCENE(SCENE_INDEX).OUTPORT1_value
                     v = v And m
                     OUTPORT = OUTPORT And Not m
                     OUTPORT = OUTPORT Or v
                     'TIMERS
-                    If .SCENE(SCENE_INDIX).TIMERnumber <> 0 Then
+                    If .SCENE(SCENE_INDEX).TIMERnumber <> 0 Then
                         For I = 0 To 7
                             ' TIMERnumber selects the timers this scene touches. The matching
                             ' TIMERaction bit programs the timer when set and stops it when clear.
-                            If .SCENE(SCENE_INDIX).TIMERnumber And (1 << I) Then
-                                If .SCENE(SCENE_INDIX).TIMERaction And (1 << I) Then
+                            If .SCENE(SCENE_INDEX).TIMERnumber And (1 << I) Then
+                                If .SCENE(SCENE_INDEX).TIMERaction And (1 << I) Then
                                     SCENE_TIMER_SET = I 'scene sets timer
 
-                                    TIMER(I).TIMER_AUDIO = .SCENE(SCENE_INDIX).AUDIOtrigger
+                                    TIMER(I).TIMER_AUDIO = .SCENE(SCENE_INDEX).AUDIOtrigger
                                     TIMER(I).TIMER_BUFF_AUDIO = TIMER(I).TIMER_AUDIO
-                                    TIMER(I).TIMER_BUFF_FADE = .SCENE(SCENE_INDIX).FADEtime
-                                    TIMER(I).TIMER_BUFF_TIME = .SCENE(SCENE_INDIX).TIMERholdtime
+                                    TIMER(I).TIMER_BUFF_FADE = .SCENE(SCENE_INDEX).FADEtime
+                                    TIMER(I).TIMER_BUFF_TIME = .SCENE(SCENE_INDEX).TIMERholdtime
                                     ' A DMX based hold time is read from the channel now, and
                                     ' again at each reload.
                                     TIMER(I).TIMER_TIME = GET_TIMER_TIME(TIMER(I).TIMER_BUFF_TIME)
-                                    TIMER(I).TIMER_CALL_OBJECTS(0) = .SCENE(SCENE_INDIX).TIMER_CALL_OBJECTS(0) 'first call, every timer has it
+                                    TIMER(I).TIMER_CALL_OBJECTS(0) = .SCENE(SCENE_INDEX).TIMER_CALL_OBJECTS(0) 'first call, every timer has it
                                     TIMER(I).TIMER_PTR = 0
                                     TIMER(I).TIMER_RUNS = 1 'run one time normal
                                     TIMER(I).TIMER_BUFF_CTRL = 0
                                     ' In TIMER_CTRL, bit 0 cycles through the call list, bit 1
                                     ' starts at once, and bit 2 applies the stored fade time at
                                     ' every step. Values above 7 leave the timer as a single run.
-                                    If .SCENE(SCENE_INDIX).TIMER_CTRL <= 7 Then
-                                        If .SCENE(SCENE_INDIX).TIMER_CTRL And 1 Then 'cycle ON
-                                            TIMER(I).TIMER_BUFF_CTRL = .SCENE(SCENE_INDIX).TIMER_CTRL
-                                            TIMER(I).TIMER_RUNS = .SCENE(SCENE_INDIX).TIMER_RUNS
-                                            For cc = 1 To (.SCENE(SCENE_INDIX).TIMER_CALLS_LEN - 1)
-                                                TIMER(I).TIMER_CALL_OBJECTS(cc) = .SCENE(SCENE_INDIX).TIMER_CALL_OBJECTS(cc)  'this timer is played one time, copy (try to) all next calls.
+                                    If .SCENE(SCENE_INDEX).TIMER_CTRL <= 7 Then
+                                        If .SCENE(SCENE_INDEX).TIMER_CTRL And 1 Then 'cycle ON
+                                            TIMER(I).TIMER_BUFF_CTRL = .SCENE(SCENE_INDEX).TIMER_CTRL
+                                            TIMER(I).TIMER_RUNS = .SCENE(SCENE_INDEX).TIMER_RUNS
+                                            For cc = 1 To (.SCENE(SCENE_INDEX).TIMER_CALLS_LEN - 1)
+                                                TIMER(I).TIMER_CALL_OBJECTS(cc) = .SCENE(SCENE_INDEX).TIMER_CALL_OBJECTS(cc)  'this timer is played one time, copy (try to) all next calls.
                                             Next
-                                            If .SCENE(SCENE_INDIX).TIMER_CTRL And 2 Then 'bit 1, start 1 time immediately 
+                                            If .SCENE(SCENE_INDEX).TIMER_CTRL And 2 Then 'bit 1, start 1 time immediately 
                                                 TIMER(I).TIMER_TIME = 1
                                                 ' &H20 lets this first expiry skip the audio wait in
                                                 ' EXECUTE_TIMERS, and TIMER_TIME 1 makes it fire on
@@ -165,7 +165,7 @@ Public Class DMXfaceOFFLINE
     Private Sub CALC_FADES(ByVal Scene_INDEX As Integer)
         'fade is a function that helps the light operator to setup a scene that fades in from a schene or black or any pre set DMX value.
         Dim f, i, fadetime As Integer
-        With DMXfaceREFERERENCE.SCENE(Scene_INDEX)
+        With DMXfaceREFERENCE.SCENE(Scene_INDEX)
             ' A nonzero high byte marks an override and the low byte replaces the scene's fade
             ' time, so an override of 256 forces an instant switch.
             If FADE_OVERRIDE And &HFF00 Then
@@ -209,8 +209,8 @@ Public Class DMXfaceOFFLINE
                         End If
 
                         FADING(I).VALUE_FINAL = f  ' final value end of fade
-                        FADING(I).VALUE_CURRENT = DMXfaceREFERERENCE.DMX_Channels(I).VALUE << (8) 'set fade to value start of fade
-                        Dim VALUE_ADD As Integer = f - DMXfaceREFERERENCE.DMX_Channels(I).VALUE
+                        FADING(I).VALUE_CURRENT = DMXfaceREFERENCE.DMX_Channels(I).VALUE << (8) 'set fade to value start of fade
+                        Dim VALUE_ADD As Integer = f - DMXfaceREFERENCE.DMX_Channels(I).VALUE
                         If VALUE_ADD = 0 Then
                             FADING(I).VALUE_ADD = 0
                         Else
@@ -245,7 +245,7 @@ Public Class DMXfaceOFFLINE
         Do While THREAD_STOP = False
 
 
-            With DMXfaceREFERERENCE
+            With DMXfaceREFERENCE
 
                 For I = 0 To FADING.Count - 1
                     If FADING(I).VALUE_ADD <> 0 Then
@@ -277,7 +277,7 @@ Public Class DMXfaceOFFLINE
         Dim i As Integer
         Do While THREAD_STOP = False
 
-            With DMXfaceREFERERENCE
+            With DMXfaceREFERENCE
 
                 .STATUS.TIMER_STATUS = 0
                 For i = 0 To TIMER.Count - 1
@@ -393,7 +393,7 @@ SKIP_THIS_TIMER:
             Dim DMXCHANNEL As Integer = TIMER_TIME_VALUE And &HFF 'DMX channel
             Dim DMVALUE As Integer
             Dim TIMETYPE As Integer = TIMER_TIME_VALUE >> 8
-            DMVALUE = DMXfaceREFERERENCE.DMX_Channels(DMXCHANNEL).VALUE
+            DMVALUE = DMXfaceREFERENCE.DMX_Channels(DMXCHANNEL).VALUE
             ' A channel at 0 counts as 1, so a DMX based time never yields 0. The largest result,
             ' 255 x 200 = 51000, stays below the 65535 stop marker.
             If DMVALUE = 0 Then DMVALUE = 1
@@ -437,7 +437,7 @@ SKIP_THIS_TIMER:
         'all channels are fading every 25mS, so if this channel is fading stop the fade, it executes now.
         'IMPORTANT DMXvalue is on average higher of the light, dimmer are on a higher value. A value of 186 can be ON 186 > 0 == ON
 
-        With DMXfaceREFERERENCE
+        With DMXfaceREFERENCE
 
             ' Stopping the channel's fade first keeps the fade thread from overwriting the value
             ' set here.
@@ -488,7 +488,7 @@ SKIP_THIS_TIMER:
 
                 ' TIMELINE_CTRL is 1 based, and 0 means no timeline runs.
                 Dim TIMELINE_ACTIVE As Integer = TIMELINE_CTRL - 1
-                With DMXfaceREFERERENCE
+                With DMXfaceREFERENCE
                     'TIMELINE active, there is only LOGIC, the calls need startup
                     For TIME_LINE_SLOT = 0 To .TIMELINE(TIMELINE_ACTIVE).ENTRY.Count - 1
                         'timeeach occures
@@ -496,7 +496,7 @@ SKIP_THIS_TIMER:
                         ' Entries must be sorted by EVENT_TIME. The scan stops at the first entry
                         ' later than the counter, and 65535 ends the list.
                         If .TIMELINE(TIMELINE_ACTIVE).ENTRY(TIME_LINE_SLOT).EVENT_TIME > TIMELINE_CTR Then Exit For
-                        ' Only an exact match fires, so entries that TIMELINE_SETTTIME jumps over
+                        ' Only an exact match fires, so entries that TIMELINE_SETTIME jumps over
                         ' are never called.
                         If .TIMELINE(TIMELINE_ACTIVE).ENTRY(TIME_LINE_SLOT).EVENT_TIME = TIMELINE_CTR Then
                             TIMELINE_LINE = TIME_LINE_SLOT
@@ -535,7 +535,7 @@ SKIP_THIS_TIMER:
         STATUS = TIMELINE_CTRL
     End Sub
 
-    Public Sub TIMELINE_SETTTIME(ByVal newtime As Integer)
+    Public Sub TIMELINE_SETTIME(ByVal newtime As Integer)
         'set time
         TIMELINE_CTR = newtime
     End Sub
@@ -567,7 +567,7 @@ SKIP_THIS_TIMER:
             Dim IO_INPORTnow As ULong = IO_INPORT
             If IO_INPORTnow <> IO_INPORTbuff Then
                 'trigger pins can start functions
-                With DMXfaceREFERERENCE
+                With DMXfaceREFERENCE
 
                     For i = 0 To .TRIGGER.Count - 1
                         'check if trigger is assigned to an input PIN
@@ -628,7 +628,7 @@ SKIP_THIS_TRIG:
 
     Public Sub IO_CALL_TRIGGER_EVENT(ByVal TRIGGER_IDX)
         'use of an IO SW trigger or a IO long click SW or HW key
-        With DMXfaceREFERERENCE
+        With DMXfaceREFERENCE
             If .TRIGGER(TRIGGER_IDX).TRIG_ROUTING > 0 Then
                 If .TRIGGER(TRIGGER_IDX).TRIG_ROUTING <= .TRIGGER.Count Then
                     ' TRIG_ROUTING 1..Count forwards to that trigger (1 based). Its objects and
@@ -657,7 +657,7 @@ SKIP_THIS_TRIG:
 
         Do While THREAD_STOP = False
 
-            With DMXfaceREFERERENCE
+            With DMXfaceREFERENCE
                 For i = 0 To .TRIGGER.Count - 1
                     If .TRIGGER(i).INPORTtime > 0 Then
                         If .TRIGGER(i).INPORTnumber > 0 Then ' add 

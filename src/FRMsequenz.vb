@@ -28,7 +28,7 @@ Public Class FrmSEQUENZ
     Private DragSourceIDX As Integer
     Private DragDestIDX As Integer
     Private isSHOWN As Boolean = False
-    Private WithEvents INPUTboxIXDATIA As frmTEXTinput
+    Private WithEvents NAMEinputBOX As frmTEXTinput
     Private Sub FrmSEQUENZ_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim I As Integer
         ' SEQcode and SEQtext are parallel lists. Entry 0 is the unused type with empty text,
@@ -449,18 +449,18 @@ Public Class FrmSEQUENZ
     Private Sub SEQUENCE_NAME_CHANGE(ByVal IDX As Integer)
         ' Only one name dialog exists at a time. It is modeless and answers through INPUTBOX_DONE
         ' with the row index.
-        If Not IsNothing(INPUTboxIXDATIA) Then INPUTboxIXDATIA.Dispose()
-        INPUTboxIXDATIA = New frmTEXTinput("Change sequence name", "Enter new name", IDX, DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT)
-        INPUTboxIXDATIA.Show()
+        If Not IsNothing(NAMEinputBOX) Then NAMEinputBOX.Dispose()
+        NAMEinputBOX = New frmTEXTinput("Change sequence name", "Enter new name", IDX, DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT)
+        NAMEinputBOX.Show()
     End Sub
-    Private Sub INPUTBOX_DONE(ByVal newTEXT As String, ByVal IDX As Integer, ByVal Cancelled As Boolean) Handles INPUTboxIXDATIA.INPUT_DONE
+    Private Sub INPUTBOX_DONE(ByVal newTEXT As String, ByVal IDX As Integer, ByVal Cancelled As Boolean) Handles NAMEinputBOX.INPUT_DONE
         'Input done
         If newTEXT <> DMXFACEconsole.DMXface.SEQUENCE(IDX).TEXT Then
             DMXFACEconsole.DMXface.SAVE_SEQUENCE_TEXT(IDX, newTEXT)
             lbNAME(IDX).Text = OBJECTtoTEXT(IDX + &H5000, False, "", False)
             FrmDMXFACE.SEQUENCEStoCOMBO()
         End If
-        INPUTboxIXDATIA.Dispose()
+        NAMEinputBOX.Dispose()
     End Sub
 
     Private Sub OPEN_EDITOR_WHEN_CLICKED(ByVal IDX As Integer)

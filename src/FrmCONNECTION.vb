@@ -45,7 +45,7 @@ Public Class FrmCONNECTION
     End Sub
 
     Private Sub CmdSCAN_Click(sender As Object, e As EventArgs) Handles cmdSCAN.Click
-        SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+        SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
         SCAN_CONNECTIONS()
     End Sub
 
@@ -189,7 +189,7 @@ Public Class FrmCONNECTION
         Select Case Mid(e.Node.Name, 1, 3)
             Case "IDX"
                 If InStr(e.Node.Text.ToUpper, "USB:DMXFACE") Then
-                    SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+                    SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
                     ' A USB DMXface connects at once, even when configuration mode was open, and
                     ' closes that mode.
                     DMXfaceconsole.COMM.CHANNEL(_IDX).PROTOCOLL = COMM_CHANNEL._PROTOCOL.ECP_DEFAULT
@@ -236,7 +236,7 @@ Public Class FrmCONNECTION
                 End If
                 Return
             Case "ADR"
-                SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+                SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
                 ' A bus device node sits under its channel node, so the channel index comes from
                 ' the parent's name, and _IDX here is the bus address.
                 Dim PORTIDX = e.Node.Parent.Name.ToInteger(0, Integer.MaxValue, 0, True)
@@ -253,7 +253,7 @@ Public Class FrmCONNECTION
                 Me.Hide()
                 System.Windows.Forms.Application.DoEvents()
             Case "OFL"
-                SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+                SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
                 DMXfaceconsole.DMXface.OfflineMode = True
                 DMXfaceconsole.DMXface.MyCOMM = Nothing
                 ' The digit after OFL, 1 to 4, is assigned directly as the model.
@@ -345,7 +345,7 @@ Public Class FrmCONNECTION
 
     Private Sub BtnOFFLINEINFO_Click(sender As Object, e As EventArgs) Handles BtnOFFLINEINFO.Click
 
-        SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+        SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
         ' The info box is created on first use and laid over the tree view; each click toggles
         ' between the two.
         If IsNothing(txtINFO) Then
@@ -381,9 +381,9 @@ Public Class FrmCONNECTION
     Private Sub cmdSENDCONFIG_Click(sender As Object, e As EventArgs) Handles cmdSENDCONFIG.Click
 
         If CurrentConfigMode = CONFIG_MODE.CLOSED Then
-            SET_CONFIGIGRUATION_MODE(CONFIG_MODE.SELECT_NODE)
+            SET_CONFIGURATION_MODE(CONFIG_MODE.SELECT_NODE)
         Else
-            SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+            SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
         End If
     End Sub
 
@@ -391,7 +391,7 @@ Public Class FrmCONNECTION
     ''' CLOSED and SELECT_NODE swap the two groups into the same place and resize the form; the
     ''' other modes only adjust controls inside GrpConfigure.
     ''' </summary>
-    Public Sub SET_CONFIGIGRUATION_MODE(ByVal NewMode As CONFIG_MODE)
+    Public Sub SET_CONFIGURATION_MODE(ByVal NewMode As CONFIG_MODE)
         CurrentConfigMode = NewMode
         Select Case CurrentConfigMode
             Case CONFIG_MODE.CLOSED
@@ -481,7 +481,7 @@ Public Class FrmCONNECTION
 
     Private Sub CmdAddNonListedIp_Click(sender As Object, e As EventArgs) Handles CmdAddNonListedIp.Click
 
-        SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+        SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
         ' Shown as the default when no address was saved before.
         Dim IPIN = "0.0.0.0:5000"
 
@@ -521,7 +521,7 @@ Public Class FrmCONNECTION
 
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
-        SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+        SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
     End Sub
 
 
@@ -541,12 +541,12 @@ Public Class FrmCONNECTION
 
             ' Order matters: a DMXface name wins over any baud rate check.
             If InStr(.DEVICEname.ToUpper, "DMXFACE") Then
-                SET_CONFIGIGRUATION_MODE(CONFIG_MODE.DMXFACE)
+                SET_CONFIGURATION_MODE(CONFIG_MODE.DMXFACE)
             ElseIf .ComBAUDRATE = 9600 Then
-                SET_CONFIGIGRUATION_MODE(CONFIG_MODE.MODBUS_9600)
+                SET_CONFIGURATION_MODE(CONFIG_MODE.MODBUS_9600)
             ElseIf .ComBAUDRATE = 115200 Then
-                If .WizOPERATIONMODE = 0 Then SET_CONFIGIGRUATION_MODE(CONFIG_MODE.LCD_LAN_CLIENT)
-                If .WizOPERATIONMODE = 1 Then SET_CONFIGIGRUATION_MODE(CONFIG_MODE.RS485_SERVER)
+                If .WizOPERATIONMODE = 0 Then SET_CONFIGURATION_MODE(CONFIG_MODE.LCD_LAN_CLIENT)
+                If .WizOPERATIONMODE = 1 Then SET_CONFIGURATION_MODE(CONFIG_MODE.RS485_SERVER)
             End If
 
 
@@ -554,7 +554,7 @@ Public Class FrmCONNECTION
         ' Reached only when no branch above matched: not a DMXface, a baud rate other than 9600 or
         ' 115200, or an operation mode other than 0 or 1. The user must then pick the module type.
         If CurrentConfigMode = CONFIG_MODE.SELECT_NODE Then
-            SET_CONFIGIGRUATION_MODE(CONFIG_MODE.MODE_NOT_FOUND)
+            SET_CONFIGURATION_MODE(CONFIG_MODE.MODE_NOT_FOUND)
         End If
 
         With DMXfaceconsole.COMM.CHANNEL(ChannelIDX)
@@ -755,7 +755,7 @@ Public Class FrmCONNECTION
     Private Sub tmrCLOSE_Configuration_Tick(sender As Object, e As EventArgs) Handles tmrCLOSE_Configuration.Tick
         ' Disabled first so the close and rescan run only once per send.
         tmrCLOSE_Configuration.Enabled = False
-        SET_CONFIGIGRUATION_MODE(CONFIG_MODE.CLOSED)
+        SET_CONFIGURATION_MODE(CONFIG_MODE.CLOSED)
         SCAN_CONNECTIONS()
     End Sub
 
@@ -774,13 +774,13 @@ Public Class FrmCONNECTION
         Select Case DMXfaceLIB.ToInteger(sender.name, 0, Integer.MaxValue, 0, True)
             Case 0
                 rbOPTION0.Checked = True
-                SET_CONFIGIGRUATION_MODE(CONFIG_MODE.MODBUS_9600)
+                SET_CONFIGURATION_MODE(CONFIG_MODE.MODBUS_9600)
             Case 1
                 rbOPTION1.Checked = True
-                SET_CONFIGIGRUATION_MODE(CONFIG_MODE.LCD_LAN_CLIENT)
+                SET_CONFIGURATION_MODE(CONFIG_MODE.LCD_LAN_CLIENT)
             Case 2
                 rbOPTION2.Checked = True
-                SET_CONFIGIGRUATION_MODE(CONFIG_MODE.RS485_SERVER)
+                SET_CONFIGURATION_MODE(CONFIG_MODE.RS485_SERVER)
         End Select
     End Sub
 End Class

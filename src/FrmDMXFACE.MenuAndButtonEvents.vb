@@ -423,34 +423,34 @@ Partial Public Class FrmDMXFACE
         TEXTmode = False
         ' Any previous box is disposed first, so only one exists. Assigning the WithEvents field
         ' moves INPUT_DONE to the new box.
-        If Not IsNothing(INPUTboxHUFI) Then INPUTboxHUFI.Dispose()
+        If Not IsNothing(NAMEinputBOX) Then NAMEinputBOX.Dispose()
         Select Case TYPEofOBJECT(OBJNR, 0)
             Case ObjectNr.DMXOUT
                 Dim DMX As UShort = OBJNR - 8192
-                INPUTboxHUFI = New frmTEXTinput("Change DMX channel name", "DMX " & (DMX + 1).ToString, OBJNR, DMXFACEconsole.DMXface.DMX_Channels(DMX).TEXT)
-                INPUTboxHUFI.Show()
+                NAMEinputBOX = New frmTEXTinput("Change DMX channel name", "DMX " & (DMX + 1).ToString, OBJNR, DMXFACEconsole.DMXface.DMX_Channels(DMX).TEXT)
+                NAMEinputBOX.Show()
             Case ObjectNr.SCENE
                 Dim B As UShort = OBJNR
-                INPUTboxHUFI = New frmTEXTinput("Change scene name", "Scene " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.SCENE(B).TEXT)
-                INPUTboxHUFI.Show()
+                NAMEinputBOX = New frmTEXTinput("Change scene name", "Scene " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.SCENE(B).TEXT)
+                NAMEinputBOX.Show()
             Case ObjectNr.OUTPORT
                 Dim B As UShort = OBJNR - 28672
-                INPUTboxHUFI = New frmTEXTinput("Change outport name", "Outport " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.OUTPORT(B).TEXT)
-                INPUTboxHUFI.Show()
+                NAMEinputBOX = New frmTEXTinput("Change outport name", "Outport " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.OUTPORT(B).TEXT)
+                NAMEinputBOX.Show()
             Case ObjectNr.PORTS
                 Dim B As UShort = OBJNR - 32768
-                INPUTboxHUFI = New frmTEXTinput("Change inport name", "Inport " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.INPORT(B).TEXT)
-                INPUTboxHUFI.Show()
+                NAMEinputBOX = New frmTEXTinput("Change inport name", "Inport " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.INPORT(B).TEXT)
+                NAMEinputBOX.Show()
             Case ObjectNr.TIMER
                 ' Timer names are only editable above version 5.5.
                 If DMXFACEconsole.DMXface.Version <= 5.5 Then Exit Sub
                 Dim B As UShort = OBJNR - 36864
-                INPUTboxHUFI = New frmTEXTinput("Change timer name", "Timer " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.TIMER(B).TEXT)
-                INPUTboxHUFI.Show()
+                NAMEinputBOX = New frmTEXTinput("Change timer name", "Timer " & (B + 1).ToString, OBJNR, DMXFACEconsole.DMXface.TIMER(B).TEXT)
+                NAMEinputBOX.Show()
         End Select
 
     End Sub
-    Private Sub INPUTBOX_DONE(ByVal newTEXT As String, ByVal OBJNR As UShort, ByVal Cancelled As Boolean) Handles INPUTboxHUFI.INPUT_DONE
+    Private Sub INPUTBOX_DONE(ByVal newTEXT As String, ByVal OBJNR As UShort, ByVal Cancelled As Boolean) Handles NAMEinputBOX.INPUT_DONE
         Select Case TYPEofOBJECT(OBJNR, 0)
             Case ObjectNr.DMXOUT
                 ' The undo entry is added before the new text is saved. Keep this order in every
@@ -481,7 +481,7 @@ Partial Public Class FrmDMXFACE
                 Dim B As Integer = OBJNR - 36864
                 DMXFACE.SAVE_TIMER_TEXT(B, newTEXT)
         End Select
-        INPUTboxHUFI.Dispose()
+        NAMEinputBOX.Dispose()
     End Sub
 
 

@@ -142,7 +142,7 @@ Partial Public Class FrmDMXFACE
     Private COL_NO_HARDWARE As Color = Color.Navy
     ' </COLORsettings>
 
-    Private WithEvents INPUTboxHUFI As frmTEXTinput
+    Private WithEvents NAMEinputBOX As frmTEXTinput
     ''' <summary>
     ''' WithEvents means Handles procedures for this form attach when an instance is assigned here
     ''' and detach when it is replaced or set to Nothing.

@@ -18,13 +18,13 @@ Public Class FrmObjectMove
       ' Set before ReplaceObject runs so _ShowProgress writes into the row being processed.
       CurrRow = currrow2
 
-      Dim XXXX As String = ""
+      Dim STATEtext As String = ""
       If Not IsNothing(DG.Rows(currrow2).Cells(2).Value) Then
-        XXXX = DG.Rows(currrow2).Cells(2).Value.ToString
+        STATEtext = DG.Rows(currrow2).Cells(2).Value.ToString
       End If
       ' Rows whose State already contains "OK done" are skipped, so running Execute again does not
       ' repeat finished moves. Both cells must be filled.
-      If InStr(XXXX, "OK done") = 0 And DG.Rows(currrow2).Cells(0).Value <> "" And DG.Rows(currrow2).Cells(1).Value <> "" Then
+      If InStr(STATEtext, "OK done") = 0 And DG.Rows(currrow2).Cells(0).Value <> "" And DG.Rows(currrow2).Cells(1).Value <> "" Then
 
         FromObject = TEXTtoOBJECT(DG.Rows(currrow2).Cells(0).Value, ERRORtext, "", ALLOW_MOVEABLE, "", False)
         DG.Rows(currrow2).Cells(0).Value = ERRORtext

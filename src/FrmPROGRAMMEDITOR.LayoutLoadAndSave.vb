@@ -4,7 +4,7 @@ Partial Public Class FrmPROGRAMMEDITOR
     Private WithEvents PORTinput As frmOUTPORT
 
     Public WithEvents FormTASKproSETUP As FrmTASKproEDIT
-    Private WithEvents InputBOXhufi As frmTEXTinput
+    Private WithEvents NAMEinputBOX As frmTEXTinput
     Private CACHE_INDEX_COUNT As Object
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The char buffer menu is hidden for versions below 5.12.
@@ -229,15 +229,15 @@ WEITER:
 
         If Not SUPRESS_NAME_REQUEST Then
             'er möchte einen neuen Namen geben
-            If Not IsNothing(InputBOXhufi) Then
-                InputBOXhufi.Dispose()
+            If Not IsNothing(NAMEinputBOX) Then
+                NAMEinputBOX.Dispose()
             End If
-            InputBOXhufi = New frmTEXTinput("Change program name", "Program " & (PGNR + 1).ToString, CUShort(PGNR), TEXT_BUFFER(PGNR).PG_TEXT)
-            InputBOXhufi.Show()
+            NAMEinputBOX = New frmTEXTinput("Change program name", "Program " & (PGNR + 1).ToString, CUShort(PGNR), TEXT_BUFFER(PGNR).PG_TEXT)
+            NAMEinputBOX.Show()
         End If
         Call PROGRAMM_LISTE_NEU(PGNR)
     End Sub
-    Private Sub INPUTBOX_DONE(ByVal newTEXT As String, ByVal IDX As Integer, ByVal Cancelled As Boolean) Handles InputBOXhufi.INPUT_DONE
+    Private Sub INPUTBOX_DONE(ByVal newTEXT As String, ByVal IDX As Integer, ByVal Cancelled As Boolean) Handles NAMEinputBOX.INPUT_DONE
         ' The name is stored only when it differs. The buffer then takes the name back from
         ' PROGRAM rather than from the typed text.
         If DMXFACEconsole.DMXface.PROGRAM(IDX).TEXT <> newTEXT Then
@@ -245,7 +245,7 @@ WEITER:
             TEXT_BUFFER(IDX).PG_TEXT = DMXFACEconsole.DMXface.PROGRAM(IDX).TEXT
             SHOW_PROGRAM_BLOCK()
         End If
-        InputBOXhufi.Dispose()
+        NAMEinputBOX.Dispose()
         Call PROGRAMM_LISTE_NEU(IDX)
     End Sub
 #End Region

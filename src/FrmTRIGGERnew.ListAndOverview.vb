@@ -400,7 +400,7 @@ Partial Public Class FrmTRIGGERnew
 	Private Sub SHOW_TRIGGER_DATA(ByVal BufferIndex As Integer)
 		Dim i As Integer
 		Dim wbTrigger As ClsTRIGGER
-		Dim TMDRobject(1) As ObjectNr
+		Dim INPORTobjects(1) As ObjectNr
 		Dim ARTnumber As Integer
 		Dim ARTwert As Integer
 		Dim ARTtime As Single
@@ -416,10 +416,10 @@ Partial Public Class FrmTRIGGERnew
 
 			cmbINPORTS.Items.Clear()
 
-			TMDRobject(0) = ObjectNr.PORTS
-			TMDRobject(1) = ObjectNr.PORTS + 2048
+			INPORTobjects(0) = ObjectNr.PORTS
+			INPORTobjects(1) = ObjectNr.PORTS + 2048
 
-			Call OBJECTStoLISTBOX(cmbINPORTS, TMDRobject, "", "", Nothing)
+			Call OBJECTStoLISTBOX(cmbINPORTS, INPORTobjects, "", "", Nothing)
 
 			ARTnumber = wbTrigger.INPORTnumber
 			ARTwert = wbTrigger.INPORTvalue
