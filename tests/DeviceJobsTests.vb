@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>J4, J27, J30's timelines and issue 11's bus scan / scene round trip, against the device stand-in.</summary>
+''' <summary>J4, J27, J30's timelines, J1's bus scan and J13's scene round trip, against the device stand-in.</summary>
 Public Class DeviceJobsTests
     Private Shared Sub AfterSelect(dlg As FrmCONNECTION, node As TreeNode)
         dlg.GetType().GetMethod("TvCONNECTIONS_AfterSelect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
@@ -43,7 +43,7 @@ Public Class DeviceJobsTests
     End Sub
 
     <Fact>
-    Public Sub Issue11_BusScanFindsTheControllerAndASceneRoundTripsByteForByte()
+    Public Sub J1_J13_BusScanFindsTheControllerAndASceneRoundTripsByteForByte()
         WithDevice(Sub(dev)
                        dev.State.BusAddress = 7
                        Dim data = NewDataPath()
