@@ -129,9 +129,7 @@ Partial Public Class ClsDMXface
 
         Dim DATA As String = ""
         Dim AddressLo As UShort = &HA000 + CharBufferIndex
-        Dim RET_VAL = MyCOMM.SEND(")" & Chr(1) & Chr(AddressLo >> 8) & Chr((AddressLo) And &HFF) & NewData, DATA, 100, MyBUSADDRESS)
-
-        Return RET_VAL
+        Return MyCOMM.SEND(")" & Chr(1) & Chr(AddressLo >> 8) & Chr((AddressLo) And &HFF) & NewData, DATA, 100, MyBUSADDRESS)
     End Function
 
     ''' <summary>

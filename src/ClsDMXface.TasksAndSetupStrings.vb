@@ -93,8 +93,7 @@ Partial Public Class ClsDMXface
         Next
 
         Dim ReturnString As String = ""
-        Dim ErrNum As COMM_ERRORS = MyCOMM.SEND("3" & Chr(1) & SerialSTRING, ReturnString, 200, Me.MyBUSADDRESS)
-        Return ErrNum
+        Return MyCOMM.SEND("3" & Chr(1) & SerialSTRING, ReturnString, 200, Me.MyBUSADDRESS)
     End Function
 
     Public Sub CLEAR_TASKS(ByRef ToSetup As ClsSETUP)
@@ -342,8 +341,8 @@ Partial Public Class ClsDMXface
                         ' start's high byte.
                         If Port2_string.Length >= 5 Then
                             .SerialPort2_MODE = Asc(Port2_string(2))
-                            .SerialPort2_DMXSTART = CInt(Asc(Port2_string(3)))
-                            .SerialPort2_DMX_WINDOW = CInt(Asc(Port2_string(4)))
+                            .SerialPort2_DMXSTART = Asc(Port2_string(3))
+                            .SerialPort2_DMX_WINDOW = Asc(Port2_string(4))
                         End If
                         If Port2_string.Length >= 6 Then
                             .SerialPort2_DMXSTART += (Asc(Port2_string(5)) << 8)

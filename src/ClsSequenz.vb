@@ -366,7 +366,7 @@ Public Class ClsSEQUENZ
         ' type needs a second character for the count.
         Me.SequenceType = Asc(SEQ.Chars(0))
         If Me.SequenceType = 0 Then Exit Sub
-        Dim Counter As Integer = CInt(Asc(SEQ.Chars(1)))
+        Dim Counter As Integer = Asc(SEQ.Chars(1))
         Select Case Me.SequenceType
             ' Type 255 is treated like an empty sequence and leaves it cleared.
             Case 255

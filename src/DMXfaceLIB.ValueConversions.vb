@@ -114,8 +114,7 @@ Partial Module DMXfaceLIB
     Public Function PROZENT(ByVal INVAL As Integer, Optional ByVal UNIT As String = "%") As String
         '##############################################################################
         INVAL = INVAL / (255 / 100)
-        Dim ret As String = INVAL.ToString + UNIT
-        Return ret
+        Return INVAL.ToString + UNIT
 
     End Function
 
@@ -329,9 +328,9 @@ Partial Module DMXfaceLIB
         Try
             For IDX = 0 To Args.Count - 1
                 If InputIsHEX Then
-                    RES = RES + CType(Chr(CInt("&H" + Args(IDX).Trim)), String)
+                    RES = RES + Chr(CInt("&H" + Args(IDX).Trim))
                 Else
-                    RES = RES + CType(Chr(CInt(Args(IDX).Trim)), String)
+                    RES = RES + Chr(CInt(Args(IDX).Trim))
                 End If
             Next
         Catch

@@ -204,7 +204,7 @@ Public Class FrmBASEsetup
                     ' stays yellow.
                     Exit Sub
                 Else        ' Adresse ernsthaft ändern, auch am DMXface Gerät wenn verlöangt!
-                    DMXFACEconsole.DMXface.SETUP.BUSaddress = CType(inVALUE5, Integer)
+                    DMXFACEconsole.DMXface.SETUP.BUSaddress = inVALUE5
                     DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.BusAddress
                     ' The stored connection gets the new address in the same step as the device
                     ' setup.
@@ -214,7 +214,7 @@ Public Class FrmBASEsetup
             Else        ' anderes Protokoll
                 ' Other protocols skip the duplicate check and leave the connection file
                 ' unchanged.
-                DMXFACEconsole.DMXface.SETUP.BUSaddress = CType(inVALUE5, Integer)
+                DMXFACEconsole.DMXface.SETUP.BUSaddress = inVALUE5
                 DMXFACEconsole.DMXface.SETUP.ChangeBits = DMXFACEconsole.DMXface.SETUP.ChangeBits Or ClsSETUP.SetupBits.BusAddress
             End If
         End If
@@ -506,7 +506,7 @@ Public Class FrmBASEsetup
         MODEnr(6) = 41 : MODEtxt(6) = "DALI MODE (send channels to group)"
         cmbSP2mode.Items.Clear()
         For n = 0 To MODEnr.Count - 1
-            cmbSP2mode.Items.Add(CType(MODEtxt(n), String))
+            cmbSP2mode.Items.Add(MODEtxt(n))
         Next
 
 

@@ -669,7 +669,7 @@ Partial Public Class FrmDMXFACE
         Dim tmp As Integer
         For i As Integer = 0 To FADER.Count - 1
             tmp = GetChannelIndex(i)
-            CType(FADER(i), UserControl).Text = DMXFACEconsole.DMXface.DMX_Channels(tmp).TEXT
+            FADER(i).Text = DMXFACEconsole.DMXface.DMX_Channels(tmp).TEXT
             ' A value the fader rejects is ignored, and the fader keeps its previous position.
             Try
                 FADER(i).Value = DMXFACEconsole.DMXface.currentSCENE.CHANNELvalue(tmp)

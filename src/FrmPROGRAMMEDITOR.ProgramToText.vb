@@ -362,7 +362,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                         Case OPCODES.IF_DMXin_value_o3
                             TEXT_BUFFER(Index).TEXT(CNT, 2).Text = "<"
                     End Select
-                    TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Value " & CType(mPROG.LINE(CNT).OPoption(1), String)
+                    TEXT_BUFFER(Index).TEXT(CNT, 3).Text = "Value " & mPROG.LINE(CNT).OPoption(1)
                     objNR = CallOldToObject(mPROG.LINE(CNT).OPoption(2), ObjectNr.ALLOFF)
                     TEXT_BUFFER(Index).TEXT(CNT, 4).Text = OBJECTtoTEXT(objNR, False, "", False)
                     TEXT_EXIT(mPROG, CNT)
@@ -921,7 +921,7 @@ Partial Public Class FrmPROGRAMMEDITOR
                     End Select
                     TEXT_EXIT(mPROG, CNT)
                 Case OPCODES.RTC_correction
-                    Dim myTime As Integer = CType((CInt(mPROG.LINE(CNT).OPoption(1)) << 8) + mPROG.LINE(CNT).OPoption(2), Integer)
+                    Dim myTime As Integer = (CInt(mPROG.LINE(CNT).OPoption(1)) << 8) + mPROG.LINE(CNT).OPoption(2)
                     ' Any nonzero OPoption(0) turns the correction negative; the seconds come from
                     ' options 1 and 2.
                     If mPROG.LINE(CNT).OPoption(0) > 0 Then

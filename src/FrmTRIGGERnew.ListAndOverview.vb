@@ -223,7 +223,7 @@ Partial Public Class FrmTRIGGERnew
 		origSIZE.Width = 1246
 		origSIZE.Height = 951
 
-		CheckDOWNSCALE(CType(Me, Form), origSIZE)
+		CheckDOWNSCALE(Me, origSIZE)
 
 		isSHOWN = True
 		StartTIMER()
