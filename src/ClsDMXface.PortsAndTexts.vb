@@ -331,7 +331,7 @@ Partial Public Class ClsDMXface
 
         FROM_OBJNR = TYPEofOBJECT(FROM_OBJNR, 0)
         Dim incridx As Integer = 1
-        If FROM_OBJNR = 4096 Then incridx = 16
+        If FROM_OBJNR = ObjectNr.PROGRAM Then incridx = 16
         Dim CO_IDX As Integer = 0
         Dim COUNT As Integer = DESTINATION.Length
         Dim CMD As String = ""
@@ -388,7 +388,7 @@ Partial Public Class ClsDMXface
 
         FROM_OBJNR = TYPEofOBJECT(FROM_OBJNR, 0)
         Dim incridx As Integer = 1
-        If FROM_OBJNR = 4096 Then incridx = 16
+        If FROM_OBJNR = ObjectNr.PROGRAM Then incridx = 16
 
         Dim CO_IDX As Integer = 0
         Dim COUNT As Integer = SOURCE.Length

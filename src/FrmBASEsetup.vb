@@ -136,10 +136,10 @@ Public Class FrmBASEsetup
         ' low resolution fading. Example: all three give 131. The value is rebuilt from zero, so
         ' other bits are cleared, and before 5.5 only bit 1 can be set.
         intVALUE = 0
-        If ChkInportHoldtimeStart.Checked Then intVALUE = intVALUE + 1
+        If ChkInportHoldtimeStart.Checked Then intVALUE = intVALUE + ClsSETUP.TriggerSetupBit_TIMECOUNT
         If DMXFACEconsole.DMXface.Version >= 5.5 Then
-            If ChkCallsAll.Checked Then intVALUE = intVALUE + 2
-            If ChkDMXfaceLOWResolution.Checked Then intVALUE = intVALUE + 128
+            If ChkCallsAll.Checked Then intVALUE = intVALUE + ClsSETUP.TriggerSetupBit_AllCalls
+            If ChkDMXfaceLOWResolution.Checked Then intVALUE = intVALUE + ClsSETUP.FadeSetupBit_LOWresolution
         End If
         If intVALUE <> DMXFACEconsole.DMXface.SETUP.TriggerSetup Then
             DMXFACEconsole.DMXface.SETUP.TriggerSetup = intVALUE
@@ -706,7 +706,7 @@ Public Class FrmBASEsetup
         ' SerialPort2_MODE.
         SHOW_ACTIVE_SEND()      ' Zeige Aktiv Senden in Oberfläche
 
-        ChkInportHoldtimeStart.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And 1) <> 0        ' zeigt ob die inporthohltezeiten die nach intervall starten
+        ChkInportHoldtimeStart.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And ClsSETUP.TriggerSetupBit_TIMECOUNT) <> 0        ' zeigt ob die inporthohltezeiten die nach intervall starten
         ChkInportHoldtimeChange.Checked = Not ChkInportHoldtimeStart.Checked
 
         If DMXFACEconsole.DMXface.Version < 5.5 Then
@@ -715,9 +715,9 @@ Public Class FrmBASEsetup
             ChkDMXfaceHighResolution.Checked = False
             ChkCallsSingle.Checked = False
         Else
-            ChkCallsAll.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And 2) <> 0        ' zeigt ob die ANFRAGEN alle oder nur eine pro Inport intervall kommen
+            ChkCallsAll.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And ClsSETUP.TriggerSetupBit_AllCalls) <> 0        ' zeigt ob die ANFRAGEN alle oder nur eine pro Inport intervall kommen
             ChkCallsSingle.Checked = Not ChkCallsAll.Checked
-            ChkDMXfaceLOWResolution.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And 128) <> 0
+            ChkDMXfaceLOWResolution.Checked = (DMXFACEconsole.DMXface.SETUP.TriggerSetup And ClsSETUP.FadeSetupBit_LOWresolution) <> 0
             ChkDMXfaceHighResolution.Checked = Not ChkDMXfaceLOWResolution.Checked
         End If
 

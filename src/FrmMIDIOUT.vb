@@ -231,7 +231,7 @@ Public Class FrmMIDIOUT
     ''' skipped. Decoding stops after four messages, and any bytes beyond that are not shown.
     ''' </summary>
     Private Sub SHOW_MIDI_DATA()
-        For r As Integer = 0 To 3
+        For r As Integer = 0 To ENTRYs - 1
             cmbMIDIDATA(r).Text = ""
             cmbMIDICH(r).Visible = False
             cmbMIDICH(r).Text = ""
@@ -326,7 +326,7 @@ Public Class FrmMIDIOUT
     ''' </summary>
     Private Sub CmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ReDim MIDI_DATA(-1)
-        For r As Integer = 0 To 3
+        For r As Integer = 0 To ENTRYs - 1
             Dim hasCMD As Boolean = False
             Dim tCMD As _MIDI_COMMAND
             For CMD As _MIDI_COMMAND = _MIDI_COMMAND.NoteOff To _MIDI_COMMAND.SysExclusive
@@ -435,7 +435,7 @@ Public Class FrmMIDIOUT
         ' otherwise row 0.
         Dim tINDEX As Integer = -1
         ' find first index without a command
-        For r As Integer = 0 To 3
+        For r As Integer = 0 To ENTRYs - 1
             If cmbMIDIDATA(r).Text = "" Then
                 tINDEX = r
                 Exit For

@@ -157,7 +157,7 @@ Partial Public Class FrmPROGRAMMEDITOR
             ' 3839.
             If targetIDX >= 0 AndAlso targetIDX <> DragSourceIDX Then
                 'Move the source program to target place.
-                DMXfaceLIB.MoveObjects_Add(CType(CUShort((DragSourceIDX << 4) + 4096), ObjectNr), CType(CUShort((targetIDX << 4) + 4096), ObjectNr), "")
+                DMXfaceLIB.MoveObjects_Add(CType(CUShort((DragSourceIDX << 4) + ObjectNr.PROGRAM), ObjectNr), CType(CUShort((targetIDX << 4) + ObjectNr.PROGRAM), ObjectNr), "")
             End If
         End If
         ' The cursor and drag source are reset on every mouse up, including drops onto the same

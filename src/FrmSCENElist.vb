@@ -133,7 +133,7 @@ Public Class FrmSCENElist
     CNT = 0
     For rw = 0 To DG.Rows.Count - 1
       ' A row counts if the row or any of its cells is selected. Exactly two rows are required.
-      If DG.Rows(rw).Selected Or DG.Rows(rw).Cells(0).Selected Or DG.Rows(rw).Cells(1).Selected Then
+      If DG.Rows(rw).Selected Or DG.Rows(rw).Cells(COL_CALL).Selected Or DG.Rows(rw).Cells(COL_SZENE).Selected Then
         If selRW1 = -1 Then
           selRW1 = rw
         Else

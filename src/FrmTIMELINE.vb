@@ -239,7 +239,7 @@ Public Class FrmTIMELINE
 
 		' The undo snapshot is taken before Initialize wipes the timeline, so it holds the
 		' previous contents.
-		UNDO_Add(CType(16384 + DestTimeLine.myINDEX, ObjectNr), " Change of ")
+		UNDO_Add(CType(ObjectNr.TIMELINE + DestTimeLine.myINDEX, ObjectNr), " Change of ")
 
 		DestTimeLine.Initialize(-1)
 

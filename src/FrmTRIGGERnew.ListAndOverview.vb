@@ -417,7 +417,7 @@ Partial Public Class FrmTRIGGERnew
 			cmbINPORTS.Items.Clear()
 
 			INPORTobjects(0) = ObjectNr.PORTS
-			INPORTobjects(1) = ObjectNr.PORTS + 2048
+			INPORTobjects(1) = ObjectNr.BUSPORT
 
 			Call OBJECTStoLISTBOX(cmbINPORTS, INPORTobjects, "", "", Nothing)
 
