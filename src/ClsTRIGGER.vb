@@ -80,8 +80,8 @@ Public Class ClsTRIGGER
         If (OPORT >= 255) Then Return REPLACED
         OPORT = OPORT + 1
         If (INPORTnumber = OPORT) Then
-            Dim NPORT As Integer = DMXfaceLIB.ObjectToPortOld(newOBJECT)
-            If (NPORT >= 255) Then INPORTnumber = 0 Else INPORTnumber = NPORT + 1
+            ' A new object that is not a port gives 255, which wraps to 0 (no input port).
+            INPORTnumber = (DMXfaceLIB.ObjectToPortOld(newOBJECT) + 1) And 255
             REPLACED = True
         End If
         Return REPLACED
