@@ -100,6 +100,9 @@ Public Module Program
     Public Function StartMain(dataPath As String) As FrmDMXFACE
         DMXFACEconsole.DATAPATH = dataPath
         Dim main As FrmDMXFACE = Global.VelvaLin.My.MyProject.Forms.FrmDMXFACE
+        ' The display's pointer starts at its centre, over a fader, whose hover text would replace
+        ' the status line (txtINFO) that tests read.
+        Cursor.Position = Drawing.Point.Empty
         main.Show()
         Return main
     End Function
