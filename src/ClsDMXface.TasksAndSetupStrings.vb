@@ -154,7 +154,7 @@ Partial Public Class ClsDMXface
             BYTEtoHEX8(CByte(SourceDATA.TriggerSetup)) & vbCrLf '<-- DMXFACE ASCII OK
 
         If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.DMXfaceName)) Then sSTRING = sSTRING & "SYN:" &
-            SETUP.DMXfaceName & vbCrLf '<-- DMXFACE ASCII OK
+            SourceDATA.DMXfaceName & vbCrLf '<-- DMXFACE ASCII OK
 
         If ((Not OnlyChangeBits) Or (SourceSetup.ChangeBits And ClsSETUP.SetupBits.BusAddress)) Then sSTRING = sSTRING & "SYA:" &
             BYTEtoHEX8(CByte(SourceDATA.BUSaddress)) & vbCrLf '<-- DMXFACE ASCII OK
@@ -231,20 +231,20 @@ Partial Public Class ClsDMXface
                         ' The name is cut to 32 characters after the "SYN:" prefix.
                         .DMXfaceName = Mid(Lines(i), 1 + 4, 32)
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.DMXfaceName
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.DMXfaceName
 
                     Case "SYA"
-                        .BUSaddress = CInt(Val(Mid(Lines(i), 1 + 4)))
+                        .BUSaddress = CInt(Val("&H" & Mid(Lines(i), 1 + 4, 2)))
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.BusAddress
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.BusAddress
 
                     Case "STM"
                         ' Skips the "01" that the builder puts before the object byte and reads
                         ' the following two hex characters.
                         .StartObject = CallOldToObject(CByte(Val("&H" & Mid(Lines(i), 1 + 6, 2))), ObjectNr.ALLOFF)
-                        If DMXFACEconsole.DMXface.SETUP.StartObject = &HFFF Then DMXFACEconsole.DMXface.SETUP.StartObject = &HFFE
+                        If .StartObject = &HFFF Then .StartObject = &HFFE
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.StartObject
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.StartObject
 
                     Case "TPR"
                         Dim TaskString As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -272,7 +272,7 @@ Partial Public Class ClsDMXface
                             .TASK_OBJECT(3) = CallOldToObject(Asc(TaskString(15)), ObjectNr.NOTHNG)
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.Tasks
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.Tasks
 
                     Case "RGB"
                         ' Each field is optional by length. Without the fourth byte, the start
@@ -280,11 +280,11 @@ Partial Public Class ClsDMXface
                         Dim RgbString As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
                         Dim RGBstart As Integer = 0
                         If RgbString.Length >= 1 Then RGBstart = Asc(RgbString(0))
-                        If RgbString.Length >= 3 Then DMXFACEconsole.DMXface.SETUP.RGBclkDIVIDER = (Asc(RgbString(1)) << 8) + Asc(RgbString(2))
+                        If RgbString.Length >= 3 Then .RGBclkDIVIDER = (Asc(RgbString(1)) << 8) + Asc(RgbString(2))
                         If RgbString.Length >= 4 Then RGBstart += Asc(RgbString(3)) * 256
                         .RGBstartDMX = DMXOLDtoOBJECT(RGBstart)
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.RGBsetup
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.RGBsetup
 
                     Case "PWM"
                         Dim PwmString As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -301,13 +301,13 @@ Partial Public Class ClsDMXface
                             Next n
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.OutportToDMX
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.OutportToDMX
 
                     Case "TTS"
                         .TriggerSetup = CInt(Val("&H" & Mid(Lines(i), 1 + 4, 2)))
-                        If .TriggerSetup = 255 Then DMXFACEconsole.DMXface.SETUP.TriggerSetup = 1
+                        If .TriggerSetup = 255 Then .TriggerSetup = 1
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.TriggerSetup
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.TriggerSetup
 
                     Case "RS2"
                         Dim rs232String As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -321,7 +321,7 @@ Partial Public Class ClsDMXface
                         .SerialPort1_DMXSTART = 0
                         .SerialPort1_DMX_WINDOW = 0
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.SerialPort1
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.SerialPort1
 
                     Case "SP2"
                         ' Reset first, so a short line leaves these at zero rather than at old
@@ -349,7 +349,7 @@ Partial Public Class ClsDMXface
                         End If
 
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.SerialPort2
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.SerialPort2
 
                     Case "ACS"
                         Dim ACS_SEND_String As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -359,7 +359,7 @@ Partial Public Class ClsDMXface
                             .ACTIVE_SEND_ADR = Asc(ACS_SEND_String(2))
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.ActiveSend
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.ActiveSend
 
                     Case "DAL"
                         Dim dali_String As String = STRINGofHEX(Mid(Lines(i), 1 + 4), 2)
@@ -375,7 +375,7 @@ Partial Public Class ClsDMXface
                             If Asc(dali_String(1)) And &H80 Then .SerialPort2_MODE = MODE.DALI_SENDGROUP
                         End If
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.SerialPort2
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.SerialPort2
 
                     Case "LED"
                         Dim LedArray() As Integer = Nothing
@@ -388,7 +388,7 @@ Partial Public Class ClsDMXface
                         End If
                         If LedArray.Length = 3 Then .LEDblue = LedArray(2)
                         .HasChanged = True
-                        DestSetup.ChangeBits += ClsSETUP.SetupBits.LedSetup
+                        DestSetup.ChangeBits = DestSetup.ChangeBits Or ClsSETUP.SetupBits.LedSetup
 
                 End Select
             Next i

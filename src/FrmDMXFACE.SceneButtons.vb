@@ -347,8 +347,8 @@ Partial Public Class FrmDMXFACE
                 DMXFACEconsole.DMXface.GetFade10telByString(txtFADEtime.Text, DMXFACEconsole.DMXface.currentSCENE.FADEtime)
 
         End Select
-        DMXFACEconsole.StartTIMER()
 DROPOUT:
+        DMXFACEconsole.StartTIMER()
     End Sub
 
     Private Sub CmdRELEASE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRELEASE.Click

@@ -183,9 +183,9 @@ Public Class FrmEDITserial
     ''' <remarks></remarks>
     Private Sub SHOW_DATA()
 
-        ' Fills the line boxes from the SEQ_DATA pairs. Empty pairs and the DMX _257/_513 commands
-        ' take no line, so after loading a line can sit at a lower index than the pair it came
-        ' from. The next compile of that line writes to the pair at the line's own index.
+        ' Fills the line boxes from the SEQ_DATA pairs, each pair on the line of its own index, as
+        ' the compile of a line writes to that pair. Empty pairs and the DMX _257/_513 commands
+        ' leave their line empty.
         Dim IDX As Integer
         'check sequencs size is numbers of commands
         If SEQ_DATA.Length < MAX_LINES * 2 - 1 Then
@@ -219,9 +219,10 @@ Public Class FrmEDITserial
                     SEQcommands.DMXas7BIT_257, SEQcommands.DMXas7BIT_513, SEQcommands.DMXfromTABLEnoLEAD_257, SEQcommands.DMXfromTABLEnoLEAD_513,
                     SEQcommands.DMXasDEZIMALnoTRAIL_257, SEQcommands.DMXasDEZIMALnoTRAIL_513
 
-                    ' These variants get no editor line; the message only reports that one was
-                    ' found.
+                    ' These variants are not shown: their line stays empty, and the message only
+                    ' reports that one was found.
                     MsgBox("SEQ: " & SEQ_IDX & " CMD: " & CType(SEQ_DATA(CMD_idx), SEQcommands).ToString & "detected")
+                    IDX += 1
 
                 Case SEQcommands.CurrentDate, SEQcommands.CurrentTime
                     cmbTYPE(IDX).Text = SEQcode_TEXT(CType(SEQ_DATA(CMD_idx), SEQcommands))
@@ -241,10 +242,11 @@ Public Class FrmEDITserial
                     txtDATA(IDX).Text = "Up to position: " & SEQ_DATA(CMD_idx + 1) + 1.ToString
                     IDX += 1
 
-                ' No command takes no line, so the following commands move up in the view.
+                ' No command leaves its line empty, so the following commands keep their lines.
                 Case &HFFFF  'no command
                     cmbTYPE(IDX).Text = ""
                     txtDATA(IDX).Text = ""
+                    IDX += 1
 
                 Case Else  'others
                     cmbTYPE(IDX).Text = SEQcode_TEXT(CType(SEQ_DATA(CMD_idx), SEQcommands))

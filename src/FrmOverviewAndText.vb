@@ -506,7 +506,7 @@ Public Class FrmOverviewAndText
                     If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.SEQUENCE(data).TEXT Then Return True
                 Next
             Case ObjectNr.DMXOUT
-                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.DMX_LIMIT_SCENE - 1
+                For rowNr As Integer = 0 To DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL - 1
                     data = DMXfaceLIB.ToInteger(DG.Rows(rowNr).Cells(0).Value, 0, Integer.MaxValue, 0, True) - 1
                     If DG.Rows(rowNr).Cells(1).Value <> DMXFACEconsole.DMXface.DMX_Channels(data).TEXT Then Return True
                 Next

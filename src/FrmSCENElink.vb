@@ -202,8 +202,16 @@ Public Class FrmSCENElink
 
             ReDim ARRAYofCOPIED(SZarray.Count - 1)
             ReDim SZposNEW(SZarray.Count - 1)
+            ' The sources are copied aside first, so a destination that overlaps a source not yet
+            ' copied does not overwrite it.
+            Dim SOURCES(SZarray.Count - 1) As ClsSCENE
             For cnt = 0 To SZarray.Count - 1
-                DMXFACEconsole.DMXface.COPY_SCENE(DMXFACEconsole.DMXface.SCENE(SZarray(cnt) - 1), DMXFACEconsole.DMXface.SCENE(POSnew + cnt - 1))
+                SOURCES(cnt) = New ClsSCENE
+                SOURCES(cnt).Initialize(DMXFACEconsole.DMXface.DMX_LIMIT_TOTAL)
+                DMXFACEconsole.DMXface.COPY_SCENE(DMXFACEconsole.DMXface.SCENE(SZarray(cnt) - 1), SOURCES(cnt))
+            Next
+            For cnt = 0 To SZarray.Count - 1
+                DMXFACEconsole.DMXface.COPY_SCENE(SOURCES(cnt), DMXFACEconsole.DMXface.SCENE(POSnew + cnt - 1))
                 ARRAYofCOPIED(cnt) = POSnew + cnt
                 If DMXFACEconsole.DMXface.SCENE(POSnew + cnt - 1).TEXT = "" Then DMXFACEconsole.DMXface.SCENE(POSnew + cnt - 1).TEXT = "Copy of Scene " & POSnew + cnt
                 SZposNEW(cnt) = POSnew + cnt                    'ARRAY with the new scene position

@@ -194,6 +194,15 @@ Partial Public Class FrmTRIGGERnew
         txtDALIadr.Text = ""
         txtDALIbyte.Text = ""
         Call COMPILE_DALI()
+        ' COMPILE_DALI leaves the data alone when the fields are empty, so the cleared condition,
+        ' three zero bytes, is stored here.
+        If WorkBuff(currINDEX).DALI <> New String(Chr(0), 3) Then
+            WorkBuff(currINDEX).DALI = New String(Chr(0), 3)
+            WorkBuff(currINDEX).HasChanged = True
+            SHOW_TRIGGER_LIST()
+            CREATE_OVERVIEW(currINDEX, FrmTRIGGERnew.OVtypes.DALI)
+            OBJECTdisable(pnlDALI)
+        End If
     End Sub
 
 #End Region

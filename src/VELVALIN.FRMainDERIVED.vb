@@ -348,7 +348,6 @@ Public Class FrmDMXINtoSCENE
                 ' and the rows below it are left out.
                 If Trim(.Cells(0).Value) <> "" Then
                     If .Cells(0).Value.ToString.ToUpper = "CUT" Then
-                        OACTIVE += 1
                         Exit For
                     End If
                     ' Val reads the point as decimal separator in every culture; a comma (as Format
@@ -526,7 +525,7 @@ nachzaehlen:
 
             U += 1
         End While
-        lastCREATEDscene = S
+        lastCREATEDscene = S + 1
         If IsNothing(DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1)) Then
             DMXFACEconsole.DMXface.TIMELINE(TIMELINEnr - 1) = New ClsTIMELINE
         End If
@@ -660,8 +659,8 @@ nachzaehlen:
         End If
         Dim errCOUNT As Integer = 0
         lbSTATUS.Text = "Write scenes"
-        ' SCENE indexes are 0-based, and lastCREATEDscene is inclusive.
-        For SNR = firstSCENEnr - 1 To lastCREATEDscene
+        ' SCENE indexes are 0-based, and lastCREATEDscene is the 1-based number of the last scene.
+        For SNR = firstSCENEnr - 1 To lastCREATEDscene - 1
             DMXFACEconsole.DMXface.SCENE(SNR).TEXT = "Scene " & CStr(SNR + 1)
             lbSTATUS.Text = "Write scene " & CStr(SNR + 1)
             Application.DoEvents()

@@ -27,6 +27,9 @@ Public Class ConnectionTests
     Public Sub J2_ReconnectsAtStartAndKeepsStatusLive()
         WithDevice(Sub(dev)
                        Dim main = StartOnline(dev)
+                       ' Cancel at SAVE SCENE on a scene timer left without calls keeps the status poll going.
+                       DMXFACEconsole.DMXface.currentSCENE.TIMERaction = 1
+                       Assert.Single(Answered(Sub() main.cmdSAVEchanges.PerformClick(), answers:={DialogResult.Cancel}))
                        dev.State.Outports = 5
                        Assert.True(WaitFor(Function() DMXFACEconsole.DMXface.OUTPORT(0).DIGITAL <> 0 AndAlso DMXFACEconsole.DMXface.OUTPORT(2).DIGITAL <> 0, 8000), "outports polled")
                        dev.State.DmxOut(0) = 77

@@ -262,7 +262,7 @@ Public Class ConsoleJobsTests
     Public Sub J17_OverviewRenamesPastesNumberedNamesAndExportsCsv()
         OnUi(Sub()
                  Dim main = StartMain(NewDataPath())
-                 GoOffline(main, DMXfaceTYPES.DMXfaceXH)
+                 GoOffline(main, DMXfaceTYPES.DMXfaceXHpro)
                  Dim dmx = DMXFACEconsole.DMXface
                  main.mnuPortnamesAndText.PerformClick()
                  Dim ov = Application.OpenForms.OfType(Of FrmOverviewAndText)().Single()
@@ -292,6 +292,12 @@ Public Class ConsoleJobsTests
                  Dim lines = File.ReadAllLines(csv & ".csv")
                  Assert.Equal(dmx.SCENE.Length + 1, lines.Length)
                  Assert.StartsWith("2;Spot 2;", lines(2))
+
+                 ' A name typed for a channel past the scene channels is offered for saving when the table is left.
+                 ov.cmdDMXchannels.PerformClick()
+                 ov.DG.Rows(300).Cells(1).Value = "Fog"
+                 Assert.Single(Answered(Sub() ov.CmdTimelines.PerformClick()))
+                 Assert.Equal("Fog", dmx.DMX_Channels(300).TEXT)
                  CloseMain(main)
              End Sub)
     End Sub

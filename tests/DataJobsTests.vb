@@ -31,6 +31,7 @@ Public Class DataJobsTests
                  Dim save = If(compatible, main.MnuSaveSetupbefore555, main.MnuSaveSetupfrom555)
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
                  FillSetup(DMXFACEconsole.DMXface)
+                 DMXFACEconsole.DMXface.SETUP.BUSaddress = 10
                  Answered(Sub() save.PerformClick(), Path.Combine(dir, "a"))
                  CloseMain(main)
 
@@ -45,6 +46,13 @@ Public Class DataJobsTests
                  Assert.Equal("Dimmer", dmx.DMX_Channels(5).TEXT)
                  Answered(Sub() save.PerformClick(), Path.Combine(dir, "b"))
                  Assert.Equal(Body(Path.Combine(dir, "a.dmxface")), Body(Path.Combine(dir, "b.dmxface")))
+                 Assert.Equal(10, dmx.SETUP.BUSaddress)
+
+                 ' A file that also holds a DALI line marks serial port 2 and active send for the upload, each once.
+                 File.AppendAllText(Path.Combine(dir, "a.dmxface"), "DAL:0085" & vbCrLf)
+                 Answered(Sub() main.mnuLoadSetup.PerformClick(), Path.Combine(dir, "a.dmxface"))
+                 Dim sent = ClsSETUP.SetupBits.SerialPort2 Or ClsSETUP.SetupBits.ActiveSend
+                 Assert.Equal(sent, dmx.SETUP.ChangeBits And sent)
                  CloseMain(main)
              End Sub)
     End Sub
@@ -182,6 +190,17 @@ Public Class DataJobsTests
                  link.txtNEWPOS.Text = "100"
                  link.cmdCOPY.PerformClick()
                  Assert.Equal("Copy of Scene 132", dmx.SCENE(131).TEXT)
+
+                 ' A copy onto its own sources takes each source as it was before the copy.
+                 link.Close()
+                 For i = 1 To 3 : dmx.SCENE(i).CHANNELflag(0) = 1 : dmx.SCENE(i).CHANNELvalue(0) = i : Next
+                 main.cmdSZlink.PerformClick()
+                 For Each b In {"CHB1", "CHB2", "CHB3"} : Press(Find(Of SCENEbutton)(main, b)) : Next
+                 main.cmdSZlink.PerformClick()
+                 link = Application.OpenForms.OfType(Of FrmSCENElink)().Single()
+                 link.txtNEWPOS.Text = "3"
+                 link.cmdCOPY.PerformClick()
+                 Assert.Equal({1, 1, 2, 3}, {1, 2, 3, 4}.Select(Function(i) CInt(dmx.SCENE(i).CHANNELvalue(0))).ToArray())
                  CloseMain(main)
              End Sub)
     End Sub

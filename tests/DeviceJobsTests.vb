@@ -124,6 +124,14 @@ Public Class DeviceJobsTests
                        Assert.Equal({0, 0}, {CInt(tl(3)), CInt(tl(7))})
                        Dim t0 = tl(0) * 256 + tl(1), t1 = tl(4) * 256 + tl(5)
                        Assert.InRange(t1 - t0, 17, 27)
+
+                       ' "cut" in a time cell drops that row and the rows below; the one scene left is written from scene 1.
+                       frm.DG.Rows(2).Cells(0).Value = "cut"
+                       frm.txtFIRSTscene.Text = "1"
+                       frm.cmdSZENES.PerformClick()
+                       Assert.Equal(2, frm.DG.Rows.Count)
+                       Assert.Empty(Answered(Sub() frm.cmdWRITE.PerformClick()))
+                       Assert.Equal({200, &H90}, {CInt(dev.State.GetObject(0)(238)), CInt(dev.State.GetObject(0)(239))})
                        CloseMain(main)
                    End Sub)
     End Sub

@@ -65,6 +65,7 @@ Public Class EditorsTests
                  Dim main = StartMain(NewDataPath())
                  GoOffline(main, DMXfaceTYPES.DMXfaceXH)
                  Dim dmx = DMXFACEconsole.DMXface
+                 dmx.SETUP.SerialPort2_MODE = MODE.DALI_SENDCHANNEL
                  main.mnuINPORTTrigger.PerformClick()
                  Dim f = main.TRIGGEReditor
                  f.lstTRIGGER.SelectedIndex = 1 : Raise(f.lstTRIGGER, "OnClick")
@@ -74,6 +75,13 @@ Public Class EditorsTests
                  f.cmdSAVE.PerformClick()
                  Assert.Equal("Door", dmx.TRIGGER(1).TEXT)
                  Assert.Equal(2, dmx.TRIGGER(1).INPORTnumber)
+                 ' A DALI condition typed, saved, then cleared and saved is gone.
+                 f.txtDALIadr.Text = "5" : f.txtDALIbyte.Text = "200" : Raise(f.txtDALIbyte, "OnLeave")
+                 f.cmdSAVE.PerformClick()
+                 Assert.Equal(Chr(1) & Chr(5) & Chr(200), dmx.TRIGGER(1).DALI)
+                 f.cmdDALIclear.PerformClick()
+                 f.cmdSAVE.PerformClick()
+                 Assert.Equal(New String(Chr(0), 3), dmx.TRIGGER(1).DALI)
                  f.cmdRELOAD.PerformClick()
                  Assert.Equal("S3", f.txtCALL1.Text)
                  f.cmdCOPY.PerformClick()
@@ -140,11 +148,16 @@ Public Class EditorsTests
                  Dim dmx = DMXFACEconsole.DMXface
                  Dim f = OpenSequences(main)
                  Dim ser = EditStep(Of FrmEDITserial)(f, 0, "SERIALPORT 1")
-                 ser.pnl.Controls.Find("0", False).OfType(Of TextBox)().First(Function(t) Not t.ReadOnly AndAlso t.Text = "").Text = "A"
-                 ser.GetType().GetMethod("COMPILE_LINE", Flags).Invoke(ser, {0})
+                 ser.pnl.Controls.Find("2", False).OfType(Of TextBox)().First(Function(t) Not t.ReadOnly AndAlso t.Text = "").Text = "A"
+                 ser.GetType().GetMethod("COMPILE_LINE", Flags).Invoke(ser, {2})
+                 ' Redrawn (HEX and back), the step stays on its line, where an edit replaces it.
+                 ser.cmdHEXmode.PerformClick() : ser.cmdHEXmode.PerformClick()
+                 Dim a = ser.pnl.Controls.OfType(Of TextBox)().First(Function(t) t.Text.EndsWith(">  A"))
+                 a.Text = "B"
+                 ser.GetType().GetMethod("COMPILE_LINE", Flags).Invoke(ser, {CInt(a.Name)})
                  ser.cmdOK.PerformClick()
                  NameIt("Hello")
-                 Assert.Equal({SEQcommands.ADD_ASCII, 65US}, dmx.SEQUENCE(0).Data)
+                 Assert.Equal({SEQcommands.ADD_ASCII, 66US}, dmx.SEQUENCE(0).Data)
                  Dim bus = EditStep(Of frmEDITbusCMD)(f, 1, "BUS COMMAND")
                  bus.cmbADR.Text = "Bus Adr: 3" : bus.cmbPAR1.Text = "S5"
                  bus.cmdOK.PerformClick()
